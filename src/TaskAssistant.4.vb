@@ -638,7 +638,7 @@ Public ReadOnly Property Steps(ByVal ipStartStep As StepInfo) As ICollection
   Public Function RefreshStep(ByVal pStep As StepInfo) As Boolean
     If pStep Is Nothing Then Return False
     ' Update state-related node properties
-    If pStep.Status = StepInfo.enumStepStatus.statusClosed Then
+    If pStep.Status = StepInfo.enumStepStatus.enumStepExecuted Then
       ' Modify checked state of node based on step state
       If Not mbShowStepState Then
         ' Requires pStep.TreeNode to be set. A step that is not in the tree makes this throw.

@@ -12,7 +12,6 @@ Imports Esri.Apf.Apps.TaskAssistantSDK.TaskManagement
 Partial Public Class TaskAssistant
     Inherits Esri.Apf.Windows.Controls.BaseControl
 
-    Private Const WM_KEYDOWN As Integer = &H100
 
     ''The Tree View used to display the task sequence.
 
@@ -470,8 +469,8 @@ Partial Public Class TaskAssistant
             Dim oStep As StepInfo = CType(e.Node.Tag, StepInfo)
             ' Selecting a locked step unlocks it, but only when step locking and step order
             ' are off and step state is shown.
-            If oStep.Status = StepInfo.enumStepStatus.Locked AndAlso Not LockSteps And Not EnforceStepOrder And mbShowStepState Then
-                oStep.Status = StepInfo.enumStepStatus.Unlocked
+            If oStep.Status = StepInfo.enumStepStatus.enumDisabledExecuted AndAlso Not LockSteps And Not EnforceStepOrder And mbShowStepState Then
+                oStep.Status = StepInfo.enumStepStatus.enumStepExecuted
             End If
             OnBeforeStepSelected(New StepEventArgs(oStep))
         End If

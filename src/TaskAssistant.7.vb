@@ -17,8 +17,6 @@ Imports Esri.Apf.Windows
 Partial Public Class TaskAssistant
     Inherits BaseControl
 
-    Const WM_PAINT As Int32 = &HF 'windows user message to force repaint
-    Const WM_ERASEBKGND As Int32 = &H14 'windows user message to repaint background
 
     'These fields track where we initially clicked
 

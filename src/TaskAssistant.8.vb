@@ -497,7 +497,7 @@ Partial Public Class TaskAssistant
 
         Dim sWorkflowFiles As String
         Dim bLoadSuccess As Boolean
-        Dim pUserParams As ConfigParameters = mpCurrentUserProfile.UserProfileParameters 'from Task Assistant Profile
+        Dim pUserParams As ConfigParameters = mpCurrentUserProfile.UserParams 'from Task Assistant Profile
         Dim stmp As String
 
         stmp = sMXDNameToCheck

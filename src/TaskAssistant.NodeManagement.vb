@@ -71,7 +71,7 @@ Partial Public Class TaskAssistant
                         ' Only the presence of "OverwriteStyles" is tested, not its value. Once
                         ' the user has ticked "do not show again", the comparison and dialog are
                         ' skipped and bOverwrite stays True.
-                        If Not mpCurrentUserProfile.Item(False).HasParameter("OverwriteStyles") Then
+                        If Not mpCurrentUserProfile.UserParams(False).HasParameter("OverwriteStyles") Then
                             pNewStepInfoStyles = ReadWriteStepInfoStyle.ReadStylesFromFile(sStyleFile)
                             'determine if we need to process the new style file separately
                             'find out if there are existing styles with the same name but different style properties
@@ -113,7 +113,7 @@ Partial Public Class TaskAssistant
                 If pfrmOverwriteStyles.ShowDialog() = DialogResult.OK Then
                     bOverwrite = pfrmOverwriteStyles.OverwriteAllStyles
                     If pfrmOverwriteStyles.DoNotShowDialogAgain Then
-                        mpCurrentUserProfile.Item(False).RawParameters.Add("OverwriteStyles", True)
+                        mpCurrentUserProfile.UserParams(False).RawParameters.Add("OverwriteStyles", True)
                         mpCurrentUserProfile.WriteParams()
                     End If
                     ' The choice becomes the control-wide action. Later opens no longer match
@@ -424,7 +424,7 @@ Partial Public Class TaskAssistant
         Dim bContainsUnsupportedWorkflowElements As Boolean = False
 
         ' Without a host, edit templates are assumed to be in use and classic snapping is not.
-        Dim icStep = Me(ipStartStep)
+        Dim icStep = Steps(ipStartStep)
         Dim bUseClassicSnapping As Boolean = False
         Dim bUsingEditTemplates As Boolean = True
         If Not (mHost Is Nothing) Then

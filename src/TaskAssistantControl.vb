@@ -95,10 +95,10 @@ Partial Public Class TaskAssistant
             End If
         Else
             ' This marker is drawn only when there are no validation items, EnforceStepOrder is
-            ' on, and the step is Not_Started with a Pending evaluation.
+            ' on, and the step is not executed and still to be evaluated.
             If (EnforceStepOrder AndAlso _
-                (tvi.Status = StepInfo.enumStepStatus.Not_Started And _
-                tvi.Evaluation = StepInfo.enumStepEvaluation.Pending)) Then
+                (tvi.Status = StepInfo.enumStepStatus.enumNotExecuted And _
+                tvi.Evaluation = StepInfo.enumStepEvaluation.enumEvaluate)) Then
                 e.Graphics.DrawImageUnscaled(ImageListWorkflow.Images(0), iLeftNodeEdge, e.Node.Bounds.Top, 4, 16)
                 iLeftNodeEdge = iLeftNodeEdge + 6
             End If
@@ -118,10 +118,10 @@ Partial Public Class TaskAssistant
             If bIsValidating Then forecolor = CType(sender, TreeView).ForeColor
         Else
             If bIsValidating Then
-                Dim styleinfo As StepNodeStyleInfo
-                styleinfo = tvi.Style
+                Dim styleinfo As StepInfoStyle
+                styleinfo = tvi.NodeStyle
                 If Not styleinfo Is Nothing Then
-                    forecolor = styleinfo.Style.FontColor
+                    forecolor = styleinfo.FontColor
                 End If
             End If
         End If
@@ -734,7 +734,7 @@ Partial Public Class TaskAssistant
         If si IsNot Nothing Then
             ' Reset Step is enabled only for a Complete step. If there is no step under the mouse,
             ' it is disabled.
-            Me.mnuResetStep.Enabled = (si.Status = StepInfo.enumStepStatus.Complete)
+            Me.mnuResetStep.Enabled = (si.Status = StepInfo.enumStepStatus.enumStepExecuted)
         Else
             Me.mnuResetStep.Enabled = False
         End If

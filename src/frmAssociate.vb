@@ -31,7 +31,7 @@ Public Class frmAssociate
 
   Private Sub frmAssociate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     ' Init runs on Load, after the hosted control exists.
-    CtlAssociate1.Init(mpUserParams(False), msCurrentWorkflow)
+    CtlAssociate1.Init(mpUserParams.UserParams(False), msCurrentWorkflow)
   End Sub
 
   ''' <summary>

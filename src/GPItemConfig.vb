@@ -1,0 +1,17 @@
+Public Class GPItemConfig
+
+    Public Enum GPToolType
+        enumToolBox
+        enumToolSet
+        enumTool
+    End Enum
+
+    Public msName As String
+
+    Public msDisplayName As String
+
+    Public msDescription As String
+
+    Public mToolType As GPItemConfig.GPToolType
+
+End Class

@@ -1,0 +1,4 @@
+Public Interface ITaskAssistantControlHost
+    Function UsingEditTemplates() As Boolean
+    Function UsingClassicSnapping() As Boolean
+End Interface

@@ -1,0 +1,10 @@
+Public Enum enumValidationItemType
+    [error]
+    badDataFrame
+    badLayer
+    badTargetLayer
+    badTemplate
+    BadDesignDescription
+    BadDesignConfig
+    BadDesignParentConfig
+End Enum

@@ -1,0 +1,13 @@
+' Stand-in for the outside Esri.Apf framework (Esri.Apf.Windows), which can't be had here.
+Namespace Esri.Apf.Windows
+    Public Class MRUMenuItemEvent
+        Inherits EventArgs
+
+        Public ReadOnly Property MRUItemText As String
+            Get
+                Throw New NotImplementedException()
+            End Get
+        End Property
+
+    End Class
+End Namespace
