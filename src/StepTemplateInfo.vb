@@ -1,3 +1,6 @@
+''' <summary>
+''' The feature template that a step makes current: a template of a layer.
+''' </summary>
 Public Class StepTemplateInfo
 
     Public Property LayerName As String

@@ -1,3 +1,6 @@
+''' <summary>
+''' The layer (and subtype) that a step makes the edit target, in a data frame.
+''' </summary>
 Public Class TargetLayerItem
 
     Public Property LayerName As String
@@ -9,7 +12,7 @@ Public Class TargetLayerItem
     Public Property DataFrameName As String
 
     Public Function Clone() As TargetLayerItem
-        Throw New NotImplementedException()
+        Return CType(Me.MemberwiseClone(), TargetLayerItem)
     End Function
 
 End Class
