@@ -87,20 +87,6 @@ Public Class StepInfo
         Throw New NotImplementedException()
     End Sub
 
-    Public ReadOnly Property ValidationItems As ValidationItemList
-        Get
-            Throw New NotImplementedException()
-        End Get
-    End Property
-
-    Public Sub ResetValidationItems()
-        Throw New NotImplementedException()
-    End Sub
-
-    Public Function Validate(ByVal bUsingEditTemplates As Boolean, ByVal bUsingClassicSnapping As Boolean) As String
-        Throw New NotImplementedException()
-    End Function
-
     Public ReadOnly Property FollowingSteps As ArrayList
         Get
             Throw New NotImplementedException()
