@@ -110,35 +110,39 @@ Namespace Esri.Apf.Windows
         ''' SizeHeightToText is set.
         ''' </summary>
         Protected Overridable Sub OnMessageChanged()
-            If Me.mbSizeHeightToText Then
-                Dim tText As Size = Me.MeasureMessage(Me.ClientSize.Width - 2 * TEXT_MARGIN)
-                Me.SizeToMessage(New Size(Me.ClientSize.Width - 2 * TEXT_MARGIN, tText.Height))
-            End If
+            If Me.mbSizeHeightToText Then Me.SizeToMessage(Me.ClientSize.Width - 2 * TEXT_MARGIN)
         End Sub
 
         ''' <summary>
-        ''' The size the message takes when wrapped at iMaxWidth pixels.
+        ''' The width the message takes when its lines are wrapped at iMaxWidth pixels.
         ''' </summary>
-        Protected Function MeasureMessage(ByVal iMaxWidth As Integer) As Size
+        Protected Function MessageWidth(ByVal iMaxWidth As Integer) As Integer
+            Return Me.MeasureMessage(iMaxWidth).Width
+        End Function
+
+        ''' <summary>
+        ''' Gives the text area the width iTextWidth and the height of the message wrapped at
+        ''' that width, and keeps the popup on the screen it is on.
+        ''' </summary>
+        Protected Sub SizeToMessage(ByVal iTextWidth As Integer)
+            Me.ClientSize = New Size(iTextWidth + 2 * TEXT_MARGIN, Me.ClientSize.Height)
+            Dim iHeight As Integer = Me.MeasureMessage(iTextWidth).Height
+            ' RTF can use larger fonts than the box's own font: take the box's own layout when it is taller.
+            If Me.mrtbMessage.TextLength > 0 AndAlso Me.mrtbMessage.IsHandleCreated Then
+                Dim ptLast As Point = Me.mrtbMessage.GetPositionFromCharIndex(Me.mrtbMessage.TextLength - 1)
+                iHeight = Math.Max(iHeight, ptLast.Y + Me.mrtbMessage.Font.Height + 2)
+            End If
+            Me.ClientSize = New Size(iTextWidth + 2 * TEXT_MARGIN, iHeight + 2 * TEXT_MARGIN)
+            Me.KeepOnScreen()
+        End Sub
+
+        Private Function MeasureMessage(ByVal iMaxWidth As Integer) As Size
             Dim sText As String = Me.mrtbMessage.Text
             If sText.Length = 0 Then sText = " "
             Dim tSize As Size = TextRenderer.MeasureText(sText, Me.mrtbMessage.Font, New Size(Math.Max(iMaxWidth, 1), Integer.MaxValue), _
                                                          TextFormatFlags.WordBreak Or TextFormatFlags.TextBoxControl Or TextFormatFlags.NoPrefix)
-            ' RTF can use larger fonts than the box's own font: take the box's own layout when it is taller.
-            If Me.mrtbMessage.TextLength > 0 AndAlso Me.mrtbMessage.IsHandleCreated Then
-                Dim ptLast As Point = Me.mrtbMessage.GetPositionFromCharIndex(Me.mrtbMessage.TextLength - 1)
-                tSize.Height = Math.Max(tSize.Height, ptLast.Y + Me.mrtbMessage.Font.Height)
-            End If
             Return New Size(tSize.Width + 2, tSize.Height + 2)
         End Function
-
-        ''' <summary>
-        ''' Gives the text area the size tText and keeps the popup on the screen it is on.
-        ''' </summary>
-        Protected Sub SizeToMessage(ByVal tText As Size)
-            Me.ClientSize = New Size(tText.Width + 2 * TEXT_MARGIN, tText.Height + 2 * TEXT_MARGIN)
-            Me.KeepOnScreen()
-        End Sub
 
         Private Sub KeepOnScreen()
             Dim tArea As Rectangle = Screen.FromPoint(Me.Location).WorkingArea

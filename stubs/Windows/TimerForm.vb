@@ -35,7 +35,7 @@ Namespace Esri.Apf.Windows
 
         Protected Overrides Sub OnMessageChanged()
             If Me.mbSizeToText Then
-                Me.SizeToMessage(Me.MeasureMessage(MAX_TEXT_WIDTH))
+                Me.SizeToMessage(Me.MessageWidth(MAX_TEXT_WIDTH))
             Else
                 MyBase.OnMessageChanged()
             End If
