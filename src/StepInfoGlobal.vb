@@ -1,13 +1,29 @@
+''' <summary>
+''' The frame and indentation of the workflow XML that WorkflowWriter and WorkflowInfo write.
+''' </summary>
 Public Class StepInfoGlobal
 
-    Public Shared ReadOnly sTab As String
+    ''' <summary>
+    ''' One level of indentation: the workflow elements and the root_task tags sit one level in.
+    ''' </summary>
+    Public Shared ReadOnly sTab As String = New String(" "c, 4)
 
-    Public Shared ReadOnly sHEADER As String
+    ''' <summary>
+    ''' Opens a workflow document: the XML declaration (paste and drop look for "&lt;?xml version")
+    ''' and the root element.
+    ''' </summary>
+    Public Shared ReadOnly sHEADER As String = "<?xml version=""1.0"" encoding=""utf-8""?>" & vbNewLine & "<root>" & vbNewLine
 
-    Public Shared ReadOnly sFOOTER As String
+    ''' <summary>
+    ''' Closes the root element that sHEADER opens.
+    ''' </summary>
+    Public Shared ReadOnly sFOOTER As String = "</root>" & vbNewLine
 
-    Public Shared ReadOnly sIndentChar As Char
+    Public Shared ReadOnly sIndentChar As Char = " "c
 
-    Public Shared ReadOnly Indent As Integer
+    ''' <summary>
+    ''' The number of sIndentChar per level, as sTab.
+    ''' </summary>
+    Public Shared ReadOnly Indent As Integer = 4
 
 End Class
