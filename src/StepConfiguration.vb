@@ -1,16 +1,34 @@
 Imports Esri.Apf.Apps.TaskAssistantSDK.Common
 
+''' <summary>
+''' The one configuration that all steps share: the styles, and what the host's open map holds.
+''' </summary>
 Public Class StepConfiguration
 
+    Private Shared mInstance As StepConfiguration
+    Private mStyleManager As StyleManager
+
+    ''' <summary>
+    ''' The shared configuration, made on first use.
+    ''' </summary>
     Public Shared ReadOnly Property Instance As StepConfiguration
         Get
-            Throw New NotImplementedException()
+            If mInstance Is Nothing Then
+                mInstance = New StepConfiguration
+            End If
+            Return mInstance
         End Get
     End Property
 
+    ''' <summary>
+    ''' The one StyleManager that all controls share, made on first use.
+    ''' </summary>
     Public ReadOnly Property StyleManager As StyleManager
         Get
-            Throw New NotImplementedException()
+            If Me.mStyleManager Is Nothing Then
+                Me.mStyleManager = New StyleManager()
+            End If
+            Return Me.mStyleManager
         End Get
     End Property
 
