@@ -1,8 +1,31 @@
+Imports System.Collections.Specialized
+
+''' <summary>
+''' A layer of a data frame of the open map, with the names of its subtypes (empty when the layer
+''' has none).
+''' </summary>
 Public Class LayerItemConfig
+
+    Private msLayerName As String
+    Private mSubtypes As StringCollection
+
+    Public Sub New(ByVal sLayerName As String, ByVal colSubtypes As StringCollection)
+        Me.msLayerName = sLayerName
+        Me.mSubtypes = colSubtypes
+    End Sub
 
     Public ReadOnly Property LayerName As String
         Get
-            Throw New NotImplementedException()
+            Return Me.msLayerName
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The names of the layer's subtypes, any of which can be the edit target.
+    ''' </summary>
+    Public ReadOnly Property Subtypes As StringCollection
+        Get
+            Return Me.mSubtypes
         End Get
     End Property
 
