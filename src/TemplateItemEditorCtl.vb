@@ -1,23 +1,83 @@
+''' <summary>
+''' A picker of a feature template: the data frame's layers, each with its templates below it.
+''' A selected template is the pick; a selected layer is not.
+''' </summary>
 Public Class TemplateItemEditorCtl
     Inherits UserControl
 
+    Private WithEvents tvwTemplates As TreeView
+
+    Public Sub New()
+        MyBase.New()
+        Me.tvwTemplates = New TreeView
+        Me.tvwTemplates.Dock = DockStyle.Fill
+        Me.tvwTemplates.HideSelection = False
+        Me.Controls.Add(Me.tvwTemplates)
+    End Sub
+
+    ''' <summary>
+    ''' Whether the control sits in a step's designer rather than in a fix dialog.
+    ''' </summary>
     Public Property HostedInDesigner As Boolean
 
+    ''' <summary>
+    ''' Lists the layers (LayerItemConfig), each with those of the templates (StepTemplateInfo) in
+    ''' lstComposites that belong to it, and selects the layer named sSelected ("" for none).
+    ''' </summary>
     Public Sub PopulateLayerListWithLayers(ByVal lstLayers As IList, ByVal lstComposites As IList, ByVal sSelected As String)
-        Throw New NotImplementedException()
+        Me.tvwTemplates.BeginUpdate()
+        Me.tvwTemplates.Nodes.Clear()
+        For Each pLayer As LayerItemConfig In lstLayers
+            Dim nLayer As TreeNode = Me.tvwTemplates.Nodes.Add(pLayer.LayerName)
+            For Each pTemplate As StepTemplateInfo In lstComposites
+                If String.Compare(pTemplate.LayerName, pLayer.LayerName, True) = 0 Then
+                    nLayer.Nodes.Add(pTemplate.TemplateName).Tag = pTemplate
+                End If
+            Next
+            If sSelected <> "" AndAlso String.Compare(pLayer.LayerName, sSelected, True) = 0 Then
+                Me.tvwTemplates.SelectedNode = nLayer
+            End If
+        Next
+        Me.tvwTemplates.ExpandAll()
+        Me.tvwTemplates.EndUpdate()
     End Sub
 
+    ''' <summary>
+    ''' Selects pTemplate's template when it is listed, else its layer when that is listed.
+    ''' Nothing (a workflow without templates) selects nothing.
+    ''' </summary>
     Public Sub SetCurrentTemplate(ByVal pTemplate As StepTemplateInfo)
-        Throw New NotImplementedException()
+        If pTemplate Is Nothing Then Exit Sub
+        For Each nLayer As TreeNode In Me.tvwTemplates.Nodes
+            If String.Compare(nLayer.Text, pTemplate.LayerName, True) = 0 Then
+                Me.tvwTemplates.SelectedNode = nLayer
+                For Each nTemplate As TreeNode In nLayer.Nodes
+                    If String.Compare(nTemplate.Text, pTemplate.TemplateName, True) = 0 Then
+                        Me.tvwTemplates.SelectedNode = nTemplate
+                    End If
+                Next
+            End If
+        Next
     End Sub
 
+    ''' <summary>
+    ''' A new StepTemplateInfo of the selected template, or Nothing when no template is selected.
+    ''' </summary>
     Public Function GetSelectedTemplate() As StepTemplateInfo
-        Throw New NotImplementedException()
+        If Not Me.SelectionMade Then Return Nothing
+        Dim pSelected As StepTemplateInfo = Me.tvwTemplates.SelectedNode.Tag
+        Dim pTemplate As New StepTemplateInfo
+        pTemplate.LayerName = pSelected.LayerName
+        pTemplate.TemplateName = pSelected.TemplateName
+        Return pTemplate
     End Function
 
+    ''' <summary>
+    ''' True while a template (not a layer) is selected.
+    ''' </summary>
     Public ReadOnly Property SelectionMade As Boolean
         Get
-            Throw New NotImplementedException()
+            Return Me.tvwTemplates.SelectedNode IsNot Nothing AndAlso Me.tvwTemplates.SelectedNode.Tag IsNot Nothing
         End Get
     End Property
 
