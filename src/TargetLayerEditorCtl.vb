@@ -6,7 +6,7 @@
 Public Class TargetLayerEditorCtl
     Inherits UserControl
 
-    Private WithEvents tvwLayers As TreeView
+    Friend WithEvents tvwLayers As TreeView
 
     ''' <summary>
     ''' Raised when the user has picked an entry; SelectedTargetLayer then holds it.

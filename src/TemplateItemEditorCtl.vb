@@ -5,7 +5,7 @@
 Public Class TemplateItemEditorCtl
     Inherits UserControl
 
-    Private WithEvents tvwTemplates As TreeView
+    Friend WithEvents tvwTemplates As TreeView
 
     Public Sub New()
         MyBase.New()
