@@ -9,11 +9,17 @@ Public Class LayerItemConfig
     Private msLayerName As String
     Private mSubtypes As StringCollection
 
+    ''' <summary>
+    ''' A layer with the given name and subtype names.
+    ''' </summary>
     Public Sub New(ByVal sLayerName As String, ByVal colSubtypes As StringCollection)
         Me.msLayerName = sLayerName
         Me.mSubtypes = colSubtypes
     End Sub
 
+    ''' <summary>
+    ''' The layer's name in the data frame.
+    ''' </summary>
     Public ReadOnly Property LayerName As String
         Get
             Return Me.msLayerName

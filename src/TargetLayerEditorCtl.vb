@@ -13,6 +13,9 @@ Public Class TargetLayerEditorCtl
     ''' </summary>
     Public Event CloseCtrl()
 
+    ''' <summary>
+    ''' An empty picker; InitTargetLayerSelections fills it.
+    ''' </summary>
     Public Sub New()
         MyBase.New()
         Me.tvwLayers = New TreeView

@@ -7,6 +7,9 @@ Public Class TemplateItemEditorCtl
 
     Friend WithEvents tvwTemplates As TreeView
 
+    ''' <summary>
+    ''' An empty picker; PopulateLayerListWithLayers fills it.
+    ''' </summary>
     Public Sub New()
         MyBase.New()
         Me.tvwTemplates = New TreeView

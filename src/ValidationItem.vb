@@ -49,6 +49,9 @@ Public Class ValidationItem
         End Get
     End Property
 
+    ''' <summary>
+    ''' What kind of fault the finding is, which tells the validation list's Fix what to open.
+    ''' </summary>
     Public ReadOnly Property ValidationType As enumValidationItemType
         Get
             Return Me.mValidationType
