@@ -1,0 +1,174 @@
+Imports System.Drawing
+Imports Esri.Apf.Apps.TaskAssistantSDK.Common
+
+''' <summary>
+''' Step styles: style files, the StyleManager's merge rules and image indices, the Style Manager
+''' dialog, and styles travelling with a workflow.
+''' </summary>
+Public Class StyleTests
+
+    Private Shared Function Square(ByVal c As Color) As Bitmap
+        Dim bmp As New Bitmap(16, 16)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(c)
+        End Using
+        Return bmp
+    End Function
+
+    Private Shared Function TempFile(ByVal sExt As String) As String
+        Return Path.Combine(Path.GetTempPath(), "StyleTests-" & Guid.NewGuid().ToString("N") & "." & sExt)
+    End Function
+
+    Private Shared Function UniqueName() As String
+        Return "Custom " & Guid.NewGuid().ToString("N")
+    End Function
+
+    Private Shared Function MakeStyle(ByVal sName As String, ByVal c As Color) As StepInfoStyle
+        Dim pStyle As StepInfoStyle = ReadWriteStepInfoStyle.MakeStyle(sName, False, Square(c), Nothing, Nothing)
+        pStyle.FontColor = c
+        Return pStyle
+    End Function
+
+    Private Shared Sub WriteStyleFile(ByVal sFile As String, ByVal ParamArray styles() As StepInfoStyle)
+        Dim pList As New StepInfoStyleList()
+        For Each pStyle As StepInfoStyle In styles
+            pList.Add(pStyle)
+        Next
+        ReadWriteStepInfoStyle.ExportStylesToFile(pList, sFile)
+    End Sub
+
+    <Fact>
+    Public Sub StyleFileKeepsNamesImagesColoursAndFontStyles()
+        Dim sFile As String = TempFile("style")
+        Dim pFull As StepInfoStyle = ReadWriteStepInfoStyle.MakeStyle("Full", False, Square(Color.Red), Square(Color.Green), Nothing)
+        pFull.StateImage(StepInfoStyle.enumStyleImage.InvalidEvaluatedImage) = Square(Color.Blue)
+        pFull.FontColor = Color.FromArgb(255, 10, 20, 30)
+        pFull.FontStyle = FontStyle.Bold Or FontStyle.Italic
+        Dim pPlain As New StepInfoStyle("Plain & <simple>", False)
+        Try
+            WriteStyleFile(sFile, pFull, pPlain)
+            Dim pRead As IList = ReadWriteStepInfoStyle.ReadStylesFromFile(sFile)
+
+            Assert.Equal(2, pRead.Count)
+            Assert.True(pFull.IsIdentical(CType(pRead(0), StepInfoStyle)))
+            Assert.True(pPlain.IsIdentical(CType(pRead(1), StepInfoStyle)))
+            ' No colour stays no colour (the tree's), not transparent black.
+            Assert.True(CType(pRead(1), StepInfoStyle).FontColor.IsEmpty)
+            Assert.Null(CType(pRead(0), StepInfoStyle).StateImage(StepInfoStyle.enumStyleImage.SelectedImage))
+        Finally
+            File.Delete(sFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub IsIdenticalNoticesEachDifference()
+        Dim pStyle As StepInfoStyle = MakeStyle("A", Color.Red)
+        Assert.True(pStyle.IsIdentical(MakeStyle("A", Color.Red)))
+
+        Assert.False(pStyle.IsIdentical(MakeStyle("B", Color.Red)))
+        Dim pOther As StepInfoStyle = MakeStyle("A", Color.Red)
+        pOther.FontStyle = FontStyle.Bold
+        Assert.False(pStyle.IsIdentical(pOther))
+        pOther = MakeStyle("A", Color.Red)
+        pOther.FontColor = Color.Blue
+        Assert.False(pStyle.IsIdentical(pOther))
+        pOther = MakeStyle("A", Color.Red)
+        CType(pOther.DefaultImage, Bitmap).SetPixel(3, 3, Color.Black)
+        Assert.False(pStyle.IsIdentical(pOther))
+        pOther = MakeStyle("A", Color.Red)
+        pOther.StateImage(StepInfoStyle.enumStyleImage.OpenImage) = Square(Color.Red)
+        Assert.False(pStyle.IsIdentical(pOther))
+        ' An unset colour differs from black.
+        pOther = MakeStyle("A", Color.Red)
+        pOther.FontColor = Color.Empty
+        Dim pBlack As StepInfoStyle = MakeStyle("A", Color.Red)
+        pBlack.FontColor = Color.FromArgb(0)
+        Assert.False(pOther.IsIdentical(pBlack))
+    End Sub
+
+    <Fact>
+    Public Sub AddAndReadStyleFileHonourOverwrite()
+        Dim pManager As New StyleManager()
+        Dim sName As String = UniqueName()
+        Dim sNew As String = UniqueName()
+        Dim sFile As String = TempFile(StyleManager.TaskManagerStyleExt)
+        Try
+            pManager.Add(MakeStyle(sName, Color.Red), True)
+            pManager.Add(MakeStyle(sName, Color.Blue), False)
+            Assert.Equal(Color.Red.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
+            Dim iCount As Integer = pManager.StepInfoStyles.Count
+
+            WriteStyleFile(sFile, MakeStyle(sName, Color.Green), MakeStyle(sNew, Color.Yellow))
+            pManager.ReadStyleFile(sFile, False, False)
+            Assert.Equal(Color.Red.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
+            Assert.NotNull(pManager.FindStyle(sNew))
+            Assert.Equal(New String() {sNew}, pManager.SavedStyles.Cast(Of String)().ToArray())
+
+            pManager.ResetSessionStyleLists()
+            pManager.ReadStyleFile(sFile, True, False)
+            Assert.Equal(Color.Green.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
+            Assert.Equal(iCount + 1, pManager.StepInfoStyles.Count)
+            Assert.Equal(2, pManager.SavedStyles.Count)
+            Assert.True(pManager.FindStyle(sName).ImageIndex >= 0)
+        Finally
+            File.Delete(sFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImageIndecesPointIntoTheImageListAndStayPut()
+        Dim pManager As New StyleManager()
+        Dim imgRed As Bitmap = Square(Color.Red)
+        Dim pStyle As StepInfoStyle = ReadWriteStepInfoStyle.MakeStyle(UniqueName(), False, imgRed, Square(Color.Green), imgRed)
+        pManager.Add(pStyle, True)
+
+        Assert.Equal(pStyle.ImageIndex, pStyle.SelectedImageIndex)
+        Assert.NotEqual(pStyle.ImageIndex, pStyle.OpenImageIndex)
+        Assert.Equal(-1, pStyle.ExecutedImageIndex)
+        Assert.Equal(Color.Green.ToArgb(), CType(pManager.ImageList.Images(pStyle.OpenImageIndex), Bitmap).GetPixel(8, 8).ToArgb())
+
+        Dim iOpen As Integer = pStyle.OpenImageIndex
+        pStyle.StateImage(StepInfoStyle.enumStyleImage.DefaultImage) = Square(Color.Blue)
+        pManager.UpdateAllStyleImageIndeces()
+        Assert.Equal(iOpen, pStyle.OpenImageIndex)
+        Assert.Equal(pManager.ImageList.Images.Count - 1, pStyle.ImageIndex)
+        Assert.Equal(Color.Blue.ToArgb(), CType(pManager.ImageList.Images(pStyle.ImageIndex), Bitmap).GetPixel(8, 8).ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub DialogAddsChangesAndRemovesACustomStyle()
+        Dim pManager As New StyleManager()
+        Dim iUpdates As Integer = 0
+        AddHandler pManager.StylesUpdated, Sub(s, e) iUpdates += 1
+        Dim sName As String = UniqueName()
+        Dim sImage As String = TempFile("png")
+        Square(Color.Magenta).Save(sImage, Imaging.ImageFormat.Png)
+        Try
+            Using frm As New frmStyleManager(pManager)
+                frm.Show()
+                frm.txtName.Text = sName
+                frm.btnAdd.PerformClick()
+                Dim pStyle As StepInfoStyle = pManager.FindStyle(sName)
+                Assert.NotNull(pStyle)
+                Assert.Equal(sName, CStr(frm.lstStyles.SelectedItem))
+
+                frm.chkBold.Checked = True
+                frm.SetStyleImage(pStyle, sImage)
+                Assert.Equal(FontStyle.Bold, pStyle.FontStyle)
+                Assert.Equal(Color.Magenta.ToArgb(), CType(pManager.ImageList.Images(pStyle.ImageIndex), Bitmap).GetPixel(8, 8).ToArgb())
+                Dim pSaved As StepInfoStyle = ReadWriteStepInfoStyle.ReadStylesFromFile(StyleManager.CustomStylesFile).Cast(Of StepInfoStyle)().First(Function(p) p.Name = sName)
+                Assert.True(pStyle.IsIdentical(pSaved))
+                Assert.Equal(New String() {sName}, pManager.SavedStyles.Cast(Of String)().ToArray())
+
+                frm.btnRemove.PerformClick()
+                Assert.Null(pManager.FindStyle(sName))
+                Assert.Equal(New String() {sName}, pManager.RemovedStyles.Cast(Of String)().ToArray())
+                Assert.DoesNotContain(ReadWriteStepInfoStyle.ReadStylesFromFile(StyleManager.CustomStylesFile).Cast(Of StepInfoStyle)(), Function(p) p.Name = sName)
+                Assert.Equal(4, iUpdates)
+            End Using
+        Finally
+            File.Delete(sImage)
+        End Try
+    End Sub
+
+End Class
