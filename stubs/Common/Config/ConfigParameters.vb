@@ -106,6 +106,8 @@ Namespace Esri.Apf.Common.Config
             If mpParams.Count = 0 Then Return ""
             Dim settings As New XmlWriterSettings()
             settings.Indent = bIndent
+            ' The text is written to files as UTF-8, so it must not declare the string's UTF-16.
+            settings.OmitXmlDeclaration = True
             Dim sb As New StringBuilder()
             Using w As XmlWriter = XmlWriter.Create(New StringWriter(sb), settings)
                 w.WriteStartElement(msName)

@@ -1,0 +1,90 @@
+Imports System.Collections.Specialized
+Imports System.Reflection
+Imports Esri.Apf.Common.Config
+
+''' <summary>
+''' Map-document associations, the user profile and auto-load. Each test gets its own current-user
+''' data folder: under Mono the user's application data follows XDG_CONFIG_HOME.
+''' </summary>
+Public Class AssociationTests
+    Implements IDisposable
+
+    Private ReadOnly msOldConfigHome As String
+    Private ReadOnly msHome As String
+    Private ReadOnly mbOldAutoLoad As Boolean
+    Private ReadOnly msParcels As String = TestHost.DataFile("AssocParcels.xml")
+    Private ReadOnly msRoads As String = TestHost.DataFile("AssocRoads.xml")
+
+    Public Sub New()
+        msOldConfigHome = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        msHome = Path.Combine(Path.GetTempPath(), "assoc-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(msHome)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", msHome)
+        mbOldAutoLoad = TAConfig.Instance.AutoLoadWorkflows
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", msOldConfigHome)
+        TAConfig.Instance.AutoLoadWorkflows = mbOldAutoLoad
+        Directory.Delete(msHome, True)
+    End Sub
+
+#Region "helpers"
+
+    Private Shared Function ProfileFile(ByVal sFolder As String) As String
+        Return Path.Combine(sFolder, "TaskAssistantUserProfile.xml")
+    End Function
+
+    Private Shared Sub WriteProfile(ByVal sFolder As String, ByVal ParamArray sPairs() As String)
+        Dim pParams As New ConfigParameters("UserProfile")
+        For i As Integer = 0 To sPairs.Length - 1 Step 2
+            pParams.WriteString(sPairs(i)) = sPairs(i + 1)
+        Next
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllText(ProfileFile(sFolder), pParams.WriteToXML(True))
+    End Sub
+
+    Private Shared Function ReadProfile() As ConfigParameters
+        Return ConfigParameters.ReadFromXMLFile("UserProfile", ProfileFile(TAMCommon.CurrentUserDataPath))
+    End Function
+
+    Private Shared Function Roots(ByVal host As TestHost) As String
+        Return String.Join(",", host.TA.TreeView.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+    End Function
+
+    ''' <summary>
+    ''' The file dialog behind a Mono dialog form, or Nothing for any other form.
+    ''' </summary>
+    Private Shared Function FileDialogOf(ByVal f As Form) As FileDialog
+        Dim fld As FieldInfo = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If fld Is Nothing Then Return Nothing
+        Return TryCast(fld.GetValue(f), FileDialog)
+    End Function
+
+    ''' <summary>
+    ''' Types sFile into a Mono file dialog and presses its Open/Save button, as a user does.
+    ''' </summary>
+    Private Shared Sub ChooseFile(ByVal dlg As FileDialog, ByVal sFile As String)
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = sFile
+        DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dlg), Button).PerformClick()
+    End Sub
+
+#End Region
+
+    <Fact>
+    Public Sub UserProfile_MissingHere_IsTakenFromTheNewestEarlierVersionWithoutOverwriteStyles()
+        Dim sVersion As String = New TAMRegistryHelper().GetMajorMinorProductVersion
+        WriteProfile(Path.Combine(TAMCommon.CurrentUserTAMPath, "9.3"), "City.mxd", "old")
+        WriteProfile(Path.Combine(TAMCommon.CurrentUserTAMPath, "10.0"), "version", "10.0", "OverwriteStyles", "True", "City.mxd", msParcels)
+        WriteProfile(Path.Combine(TAMCommon.CurrentUserTAMPath, "99.0"), "City.mxd", "later")
+
+        Dim pParams As ConfigParameters = New UserProfileParameters(TAMCommon.CurrentUserDataPath).UserParams
+        For Each p As ConfigParameters In {pParams, ReadProfile()}
+            Assert.Equal(msParcels, p.ReadString("City.mxd"))
+            Assert.Equal(sVersion, p.ReadString("version"))
+            Assert.False(p.HasParameter("OverwriteStyles"))
+        Next
+    End Sub
+
+End Class
