@@ -1,0 +1,148 @@
+Imports Esri.Apf.Windows
+
+''' <summary>
+''' The example host: a form holding a real TaskAssistant, doing the map application's part. It
+''' hands itself in as the control's host, sets the mode, opens the workflow files named on the
+''' command line, loads the map description that ships with it and fills the palette. Its Host
+''' menu starts what only a host starts: validation, workflow properties, the summary viewer and
+''' the auto-load of workflows when a map document opens.
+''' </summary>
+''' <remarks>
+''' Command line: [-design | -execute | -view] [-edittemplates] [-classicsnapping] [workflow.xml ...].
+''' Without a mode switch the control stays in execute-only mode, as it starts.
+''' </remarks>
+Public Class frmExample
+    Implements ITaskAssistantControlHost
+
+    Private Const sMAP_DESCRIPTION As String = "SampleMap.xml"
+
+    Private mbEditTemplates As Boolean
+    Private mbClassicSnapping As Boolean
+    Private meMode As TaskAssistant.enumTAMode = TaskAssistant.enumTAMode.modeExecuteOnly
+    Private msWorkflowFiles As New List(Of String)
+    Private msViewedWorkflow As String = ""
+    Private WithEvents mfrmViewer As frmTaskAssistantViewer
+
+    <STAThread()> _
+    Public Shared Sub Main(ByVal sArgs() As String)
+        Application.EnableVisualStyles()
+        Application.Run(New frmExample(sArgs))
+    End Sub
+
+    ''' <summary>
+    ''' Reads the switches and the workflow files from the command line.
+    ''' </summary>
+    Public Sub New(ByVal sArgs() As String)
+        InitializeComponent()
+
+        For Each sArg As String In sArgs
+            Select Case sArg.ToLowerInvariant()
+                Case "-design"
+                    Me.meMode = TaskAssistant.enumTAMode.modeDesign
+                Case "-execute"
+                    Me.meMode = TaskAssistant.enumTAMode.modeExecuteOnly
+                Case "-view"
+                    Me.meMode = TaskAssistant.enumTAMode.modeViewOnly
+                Case "-edittemplates"
+                    Me.mbEditTemplates = True
+                Case "-classicsnapping"
+                    Me.mbClassicSnapping = True
+                Case Else
+                    Me.msWorkflowFiles.Add(Path.GetFullPath(sArg))
+            End Select
+        Next
+
+        Me.TaskAssistant1.Host = Me
+    End Sub
+
+#Region "ITaskAssistantControlHost"
+
+    ''' <summary>
+    ''' True when the -edittemplates switch was given.
+    ''' </summary>
+    Public Function UsingEditTemplates() As Boolean Implements ITaskAssistantControlHost.UsingEditTemplates
+        Return Me.mbEditTemplates
+    End Function
+
+    ''' <summary>
+    ''' True when the -classicsnapping switch was given.
+    ''' </summary>
+    Public Function UsingClassicSnapping() As Boolean Implements ITaskAssistantControlHost.UsingClassicSnapping
+        Return Me.mbClassicSnapping
+    End Function
+
+#End Region
+
+    ''' <summary>
+    ''' Once the control has started: the mode, the map, the palette and the workflows.
+    ''' </summary>
+    Private Sub frmExample_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Me.TaskAssistant1.Mode = Me.meMode
+
+        Dim pCmdItem As New ArcCommandItemConfig
+        pCmdItem.msProgId = "esriArcMapUI.ZoomInTool"
+        pCmdItem.msCaption = "Zoom In"
+        pCmdItem.msMessage = "Zoom in on the map"
+        pCmdItem.msParams = ""
+        Me.TaskAssistant1.AddItemToPalette(pCmdItem)
+
+        Dim pGPItem As New GPItemConfig
+        pGPItem.msName = "Analysis Tools;Buffer_analysis"
+        pGPItem.msDisplayName = "Buffer"
+        pGPItem.msDescription = "Buffer features by a distance"
+        pGPItem.mToolType = GPItemConfig.GPToolType.enumTool
+        Me.TaskAssistant1.AddItemToPalette(pGPItem)
+
+        For Each sFile As String In Me.msWorkflowFiles
+            Me.TaskAssistant1.OpenWorkflow(sFile)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ArcMap would run the chosen command or tool; the example says which it would run.
+    ''' </summary>
+    Private Sub TaskAssistant1_PaletteItemClicked(ByVal sender As Object, ByVal e As ArcGISToolStripMenuItemEventArgs) Handles TaskAssistant1.PaletteItemClicked
+        Me.lblStatus.Text = "Would run: " & e.ArcGISToolStripMenuItem.Text
+    End Sub
+
+#Region "Host menu"
+
+    Private Sub mnuValidate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuValidate.Click
+        Me.TaskAssistant1.ValidateNodes()
+    End Sub
+
+    Private Sub mnuWorkflowProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWorkflowProperties.Click
+        Me.TaskAssistant1.WorkflowProperties()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the summary of the current workflow's file in the viewer, reusing an open viewer.
+    ''' </summary>
+    Private Sub mnuViewSummary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewSummary.Click
+        Me.msViewedWorkflow = Me.TaskAssistant1.WorkflowFile
+        If Me.mfrmViewer Is Nothing OrElse Me.mfrmViewer.IsDisposed Then
+            Me.mfrmViewer = New frmTaskAssistantViewer
+        End If
+        Me.mfrmViewer.WorkflowText = Me.TaskAssistant1.TransformWorkflow(Me.msViewedWorkflow, Me.mfrmViewer.ShowCheckboxes)
+        Me.mfrmViewer.Show(Me)
+    End Sub
+
+    ''' <summary>
+    ''' The viewer's Show checkboxes item: the summary again, with or without check boxes.
+    ''' </summary>
+    Private Sub mfrmViewer_ReloadWorkflow(ByVal sender As Object, ByVal e As System.EventArgs) Handles mfrmViewer.ReloadWorkflow
+        Me.mfrmViewer.WorkflowText = Me.TaskAssistant1.TransformWorkflow(Me.msViewedWorkflow, Me.mfrmViewer.ShowCheckboxes)
+    End Sub
+
+    ''' <summary>
+    ''' What ArcMap does when a map document opens: load the workflows associated with it.
+    ''' </summary>
+    Private Sub mnuOpenMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenMap.Click
+        If Me.dlgOpenMap.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+            Me.TaskAssistant1.AutoLoadWorkflows(Me.dlgOpenMap.FileName, True)
+        End If
+    End Sub
+
+#End Region
+
+End Class
