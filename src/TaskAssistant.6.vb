@@ -596,7 +596,8 @@ Partial Public Class TaskAssistant
         Dim bLoadInProgress As Boolean
         If sWorkflows.Length = 0 Then
             Log("AutoLoadWorkflows: No workflows found for '" & sMXDNameToCheck & "'")
-            If bPrompt Then
+            ' Only when the current user's profile, read next, has no link either.
+            If bPrompt AndAlso Not mpCurrentUserProfile.UserParams.HasParameter(sMXDFileName) Then
                 MsgBox(String.Format(My.Resources.sWorkflowAutoloadNoneFound, sMXDNameToCheck) _
                        & vbCrLf & vbCrLf & String.Format(My.Resources.sWorkflowAutoloadCheckConfig, sMXDNameToCheck), _
                        MsgBoxStyle.OkCancel + MsgBoxStyle.Exclamation, String.Format(My.Resources.sWorkflowAutoloadNoneFoundCaption, sMXDNameToCheck))

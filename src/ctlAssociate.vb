@@ -528,10 +528,8 @@ Public Class ctlAssociate
         Get
             Dim sMXD As String = MXDWithPath()
             'need to remove the path
-            Dim idx As Integer
-            ' With no backslash this returns -1, so Substring(0) keeps the whole text.
-            idx = sMXD.LastIndexOf("\")
-            Return sMXD.Substring(idx + 1)
+            ' Split as AutoLoadWorkflows splits the map it is given, on every platform.
+            Return IO.Path.GetFileName(sMXD)
         End Get
         Set(ByVal Value As String)
             edtMXD.Text = Value

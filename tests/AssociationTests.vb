@@ -70,7 +70,79 @@ Public Class AssociationTests
         DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dlg), Button).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Runs the user's clicks on f from its own message loop once the answerer's tick is over, so
+    ''' that the dialogs they open are answered too; leaves f open.
+    ''' </summary>
+    Private Shared Function Later(ByVal f As Form, ByVal clicks As Action) As DialogResult?
+        f.BeginInvoke(clicks)
+        Return Nothing
+    End Function
+
 #End Region
+
+    <Fact>
+    Public Sub Associate_TwoWorkflowsWithOneMap_CloseWritesBothToTheProfile()
+        ' The map as the Browse button fills it in: a full path.
+        Dim sMap As String = Path.Combine(msHome, "maps", "City.mxd")
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If Not TypeOf f Is frmAssociate Then Return DialogResult.OK
+                                                     Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                     Return Later(f, Sub()
+                                                                         ctl.edtMXD.Text = sMap
+                                                                         ctl.edtWorkflow.Text = msParcels
+                                                                         ctl.btnAssociate.PerformClick()
+                                                                         ctl.edtWorkflow.Text = msRoads
+                                                                         ctl.btnAssociate.PerformClick()
+                                                                         ctl.btnClose.PerformClick()
+                                                                     End Sub)
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+                Assert.Equal(1, answerer.Seen.Count)
+            End Using
+        End Using
+        Assert.Equal(msParcels & "," & msRoads, ReadProfile().ReadString("City.mxd"))
+    End Sub
+
+    <Fact>
+    Public Sub AutoLoadWorkflows_OpensEveryWorkflowLinkedToTheMap()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads)
+        TAConfig.Instance.AutoLoadWorkflows = True
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+            Assert.True(host.TA.AutoLoadWorkflows(Path.Combine(msHome, "elsewhere", "City.mxd"), True))
+            Assert.Equal("Parcels,Roads", Roots(host))
+            Assert.Empty(answerer.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoLoadWorkflows_MissingWorkflowFile_IsReportedAndTheRestOpen()
+        Dim sMissing As String = Path.Combine(msHome, "Gone.xml")
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & sMissing & "," & msRoads)
+        TAConfig.Instance.AutoLoadWorkflows = True
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+            Assert.True(host.TA.AutoLoadWorkflows("City.mxd", True))
+            Assert.Equal("Parcels,Roads", Roots(host))
+            Assert.Equal(1, answerer.Seen.Count)
+            Assert.Contains(sMissing, answerer.Seen(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoLoadWorkflows_SwitchedOffOrNoLink_OpensNothingAndSaysSo()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels)
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+            TAConfig.Instance.AutoLoadWorkflows = False
+            Assert.False(host.TA.AutoLoadWorkflows("City.mxd", True))
+            TAConfig.Instance.AutoLoadWorkflows = True
+            Assert.False(host.TA.AutoLoadWorkflows("Harbour.mxd", True))
+            Assert.Equal("", Roots(host))
+            Assert.Equal(2, answerer.Seen.Count)
+            Assert.Contains("City.mxd", answerer.Seen(0))
+            Assert.Contains("Harbour.mxd", answerer.Seen(1))
+        End Using
+    End Sub
 
     <Fact>
     Public Sub UserProfile_MissingHere_IsTakenFromTheNewestEarlierVersionWithoutOverwriteStyles()
