@@ -106,6 +106,45 @@ Public Class AssociationTests
     End Sub
 
     <Fact>
+    Public Sub ExportedAssociations_ImportAgainUnchanged()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads)
+        Dim sExport As String = Path.Combine(msHome, "exported.xml")
+        Dim sListed As New List(Of String)
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If TypeOf f Is frmAssociate Then
+                                                         Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                         Dim listed As Action = Sub() sListed.Add(String.Join(";", ctl.lstMXD.Items.Cast(Of Object)()) & "=" & String.Join(";", ctl.lstWorkflows.Items.Cast(Of Object)()))
+                                                         Return Later(f, Sub()
+                                                                             ctl.btnExport.PerformClick()
+                                                                             ctl.btnRemoveAll.PerformClick()
+                                                                             listed()
+                                                                             ctl.btnImport.PerformClick()
+                                                                             listed()
+                                                                             ctl.btnClose.PerformClick()
+                                                                         End Sub)
+                                                     ElseIf TypeOf f Is frmImportExportAssociations Then
+                                                         Dim frm As frmImportExportAssociations = DirectCast(f, frmImportExportAssociations)
+                                                         Return Later(f, Sub()
+                                                                             frm.btnSelectAll.PerformClick()
+                                                                             frm.btnImportExport.PerformClick()
+                                                                             ' Export leaves the form open.
+                                                                             If frm.SelectedItems Is Nothing Then frm.btnClose.PerformClick()
+                                                                         End Sub)
+                                                     ElseIf FileDialogOf(f) IsNot Nothing Then
+                                                         Return Later(f, Sub() ChooseFile(FileDialogOf(f), sExport))
+                                                     End If
+                                                     Return DialogResult.Yes
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(msParcels & "," & msRoads, ConfigParameters.ReadFromXMLFile("Associations", sExport).ReadString("City.mxd"))
+        Assert.Equal({"=", "City.mxd=" & msParcels & " ;" & msRoads & " "}, sListed)
+        Assert.Equal(msParcels & "," & msRoads, ReadProfile().ReadString("City.mxd"))
+    End Sub
+
+    <Fact>
     Public Sub AutoLoadWorkflows_OpensEveryWorkflowLinkedToTheMap()
         WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads)
         TAConfig.Instance.AutoLoadWorkflows = True
@@ -157,6 +196,34 @@ Public Class AssociationTests
             Assert.Equal(sVersion, p.ReadString("version"))
             Assert.False(p.HasParameter("OverwriteStyles"))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ChooseWorkflow_NextTimeStartsInTheFolderLastUsed()
+        Dim sStartedIn As String = Nothing
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If TypeOf f Is frmAssociate Then
+                                                         Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                         Return Later(f, Sub()
+                                                                             ctl.btnWorkflow.PerformClick()
+                                                                             ctl.btnClose.PerformClick()
+                                                                         End Sub)
+                                                     End If
+                                                     Dim dlg As FileDialog = FileDialogOf(f)
+                                                     If dlg Is Nothing Then Return DialogResult.OK
+                                                     If sStartedIn Is Nothing Then
+                                                         sStartedIn = ""
+                                                         Return Later(f, Sub() ChooseFile(dlg, msRoads))
+                                                     End If
+                                                     sStartedIn = dlg.InitialDirectory
+                                                     Return DialogResult.Cancel
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+                host.TA.mnuAssociateWorkflow.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(Path.GetDirectoryName(msRoads), sStartedIn.TrimEnd(Path.DirectorySeparatorChar))
     End Sub
 
 End Class
