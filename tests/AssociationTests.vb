@@ -145,6 +145,31 @@ Public Class AssociationTests
     End Sub
 
     <Fact>
+    Public Sub Remove_DropsTheSelectedWorkflows_OrTheWholeMapWhenNoneIsSelected()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads, "Harbour.mxd", msRoads)
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If Not TypeOf f Is frmAssociate Then Return DialogResult.OK
+                                                     Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                     Return Later(f, Sub()
+                                                                         ctl.lstMXD.SelectedIndices.Clear()
+                                                                         ctl.lstMXD.SelectedIndices.Add(0)
+                                                                         ctl.lstWorkflows.SelectedIndices.Add(0)
+                                                                         ctl.btnRemove.PerformClick()
+                                                                         ctl.lstMXD.SelectedIndices.Clear()
+                                                                         ctl.lstMXD.SelectedIndices.Add(1)
+                                                                         ctl.btnRemove.PerformClick()
+                                                                         ctl.btnClose.PerformClick()
+                                                                     End Sub)
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(msRoads, ReadProfile().ReadString("City.mxd"))
+        Assert.False(ReadProfile().HasParameter("Harbour.mxd"))
+    End Sub
+
+    <Fact>
     Public Sub AutoLoadWorkflows_OpensEveryWorkflowLinkedToTheMap()
         WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads)
         TAConfig.Instance.AutoLoadWorkflows = True
