@@ -6,9 +6,16 @@ Namespace Esri.Apf.Windows.Controls
     ''' </summary>
     Public Class BaseControl
         Inherits UserControl
+        Implements IMessageFilter
 
         ''' <summary>Width of the popup; its height follows the text.</summary>
         Private Const POPUP_WIDTH As Integer = 320
+
+        Private Const WM_KEYDOWN As Integer = &H100
+        Private Const WM_NCLBUTTONDOWN As Integer = &HA1
+        Private Const WM_LBUTTONDOWN As Integer = &H201
+        Private Const WM_RBUTTONDOWN As Integer = &H204
+        Private Const WM_MBUTTONDOWN As Integer = &H207
 
         Private mfrmPopup As InfoForm
         Private msPopupTitle As String = ""
@@ -16,8 +23,9 @@ Namespace Esri.Apf.Windows.Controls
 #Region "Popup"
         ''' <summary>
         ''' Shows the text of objToShow in a popup whose top left corner is at ptLocation (in this
-        ''' control's coordinates). The popup closes when it loses the focus or another popup
-        ''' opens. A caption given to the 3-argument overload is its first line.
+        ''' control's coordinates). The popup closes on a key or a mouse button pressed outside it,
+        ''' when it loses the focus, or when another popup opens. A caption given to the
+        ''' 3-argument overload is its first line.
         ''' </summary>
         Protected Overridable Sub ShowPopup(ByVal objToShow As Object, ByVal ptLocation As Point)
             Dim sText As String = ""
@@ -31,6 +39,7 @@ Namespace Esri.Apf.Windows.Controls
             Me.mfrmPopup.Message = sText
             Me.mfrmPopup.InitialLocation = Me.PointToScreen(ptLocation)
             AddHandler Me.mfrmPopup.Deactivate, AddressOf Me.Popup_Deactivate
+            Application.AddMessageFilter(Me)
             Me.mfrmPopup.Show(Me)
             Me.mfrmPopup.Activate()
         End Sub
@@ -55,12 +64,28 @@ Namespace Esri.Apf.Windows.Controls
 
         Private Sub ClosePopup()
             If Me.mfrmPopup IsNot Nothing Then
+                Application.RemoveMessageFilter(Me)
                 RemoveHandler Me.mfrmPopup.Deactivate, AddressOf Me.Popup_Deactivate
                 Me.mfrmPopup.Close()
                 Me.mfrmPopup.Dispose()
                 Me.mfrmPopup = Nothing
             End If
         End Sub
+
+        ''' <summary>
+        ''' While a popup is open: a key or a mouse button pressed in any window but the popup
+        ''' closes it. The message itself goes on as usual.
+        ''' </summary>
+        Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            Select Case m.Msg
+                Case WM_KEYDOWN, WM_NCLBUTTONDOWN, WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_MBUTTONDOWN
+                    Dim pTarget As Control = Control.FromHandle(m.HWnd)
+                    If Me.mfrmPopup IsNot Nothing AndAlso (pTarget Is Nothing OrElse pTarget.TopLevelControl IsNot Me.mfrmPopup) Then
+                        Me.ClosePopup()
+                    End If
+            End Select
+            Return False
+        End Function
 
         Protected Overrides Sub OnHandleDestroyed(ByVal e As EventArgs)
             Me.ClosePopup()
