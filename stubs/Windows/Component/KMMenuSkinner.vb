@@ -345,7 +345,7 @@ Namespace Esri.Apf.Windows.Component
             TextRenderer.DrawText(g, item.Text, pFont, tText, cText, eFlags Or TextFormatFlags.Left)
             Dim sShortcut As String = ShortcutText(item)
             If sShortcut.Length > 0 Then
-                TextRenderer.DrawText(g, sShortcut, pFont, tText, cText, eFlags Or TextFormatFlags.Right Or TextFormatFlags.NoPrefix)
+                TextRenderer.DrawText(g, sShortcut, pFont, tText, cText, eFlags Or TextFormatFlags.Right Or TextFormatFlags.NoPrefix Or TextFormatFlags.NoClipping)
             End If
             If item.IsParent Then
                 Me.DrawSubmenuArrow(g, New Rectangle(tBounds.Right - ARROW_WIDTH, tBounds.Top, ARROW_WIDTH, tBounds.Height), cText)
