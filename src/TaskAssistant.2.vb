@@ -159,7 +159,11 @@ Partial Public Class TaskAssistant
 
         ' init the dropdown to null so that we can control whether a dropdown is raised 
         ' or the event is fired depending on whether there is a selected palette
-        Me.tbtnPalette.DropDown = Nothing
+        ' Mono's setter stores Nothing and then throws a NullReferenceException.
+        Try
+            Me.tbtnPalette.DropDown = Nothing
+        Catch ex As NullReferenceException
+        End Try
 
         Log("Done Constructor")
     End Sub

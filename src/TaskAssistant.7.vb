@@ -111,7 +111,11 @@ Partial Public Class TaskAssistant
 
         tbtnPalette.ToolTipText = ""
         tbtnPalette.Image = ImageListTA.Images(mEmptyButtonIndex)
-        tbtnPalette.DropDown = Nothing
+        ' Mono's setter stores Nothing and then throws a NullReferenceException.
+        Try
+            tbtnPalette.DropDown = Nothing
+        Catch ex As NullReferenceException
+        End Try
         tbtnPalette.DropDownItems.Clear()
         tbtnPalette.Enabled = False
         tbtnPalette.Visible = False
