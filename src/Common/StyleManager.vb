@@ -42,11 +42,11 @@ Namespace Common
         End Sub
 
         ''' <summary>
-        ''' The folder of the user's custom styles file.
+        ''' The folder of the user's custom styles file, in the user's data folder.
         ''' </summary>
         Public Shared ReadOnly Property StepInfoStyleFolder As String
             Get
-                Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TaskAssistant", "StepInfoStyles")
+                Return Path.Combine(TAMCommon.CurrentUserDataPath, "StepInfoStyles")
             End Get
         End Property
 
