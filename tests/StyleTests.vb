@@ -171,4 +171,162 @@ Public Class StyleTests
         End Try
     End Sub
 
+#Region "With the control"
+
+    ''' <summary>
+    ''' A copy of TwoRoots.xml in a folder of its own, the step of the given name styled with the
+    ''' given style name; returns the copy's path.
+    ''' </summary>
+    Private Shared Function WorkflowCopy(ByVal sStepName As String, ByVal sStyleName As String) As String
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "StyleTests-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sDir)
+        Dim sFile As String = Path.Combine(sDir, "Flow.xml")
+        Dim sXml As String = File.ReadAllText(TestHost.DataFile("TwoRoots.xml"))
+        If sStepName IsNot Nothing Then
+            sXml = sXml.Replace("<name>" & sStepName & "</name>", "<name>" & sStepName & "</name><style>" & sStyleName & "</style>")
+        End If
+        File.WriteAllText(sFile, sXml)
+        Return sFile
+    End Function
+
+    Private Shared Function StyleFileBeside(ByVal sWorkflow As String) As String
+        Return Path.Combine(Path.GetDirectoryName(sWorkflow), "Flow." & StyleManager.TaskManagerStyleExt)
+    End Function
+
+    Private Shared Function FindStep(ByVal host As TestHost, ByVal sName As String) As StepInfo
+        Return host.TA.Steps.Cast(Of StepInfo)().First(Function(p) p.Name = sName)
+    End Function
+
+    <Fact>
+    Public Sub CustomStyleSavedWithAWorkflowComesBackWhenItIsOpened()
+        Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
+        Dim sName As String = UniqueName()
+        Dim sFile As String = WorkflowCopy(Nothing, Nothing)
+        Try
+            Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.OK)
+                host.TA.OpenWorkflow(sFile)
+                pManager.SaveStyle(MakeStyle(sName, Color.Red))
+                Dim pStep As StepInfo = FindStep(host, "Edit boundaries")
+                pStep.NodeStyle = pManager.FindStyle(sName)
+                host.TA.SaveWorkflow(sFile)
+
+                Assert.Contains(ReadWriteStepInfoStyle.ReadStylesFromFile(StyleFileBeside(sFile)).Cast(Of StepInfoStyle)(), Function(p) p.Name = sName)
+            End Using
+            ' Opened where the user's styles don't have it.
+            pManager.RemoveStyle(pManager.FindStyle(sName))
+            pManager.ResetSessionStyleLists()
+            Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+                host.TA.OpenWorkflow(sFile)
+                Dim pStep As StepInfo = FindStep(host, "Edit boundaries")
+                Assert.Equal(sName, pStep.NodeStyle.Name)
+                Assert.Equal(Color.Red.ToArgb(), pStep.TreeNode.ForeColor.ToArgb())
+                Assert.Equal(pStep.NodeStyle.ImageIndex, pStep.TreeNode.ImageIndex)
+            End Using
+        Finally
+            If pManager.FindStyle(sName) IsNot Nothing Then pManager.RemoveStyle(pManager.FindStyle(sName))
+            pManager.ResetSessionStyleLists()
+            Directory.Delete(Path.GetDirectoryName(sFile), True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Opens, in design mode, a workflow whose style file has the user's style sName in blue
+    ''' (the user's is red) and a new style sNew, answering frmOverwriteStyles with the given
+    ''' choice. Returns the tree's text; iAsked counts the frmOverwriteStyles shown.
+    ''' </summary>
+    Private Shared Function OpenWithStyleConflict(ByVal sName As String, ByVal sNew As String, ByVal bNewOnly As Boolean, ByVal eAnswer As DialogResult, ByRef iAsked As Integer) As String
+        Dim sFile As String = WorkflowCopy("Edit boundaries", sName)
+        Dim iCount As Integer = 0
+        Try
+            WriteStyleFile(StyleFileBeside(sFile), MakeStyle(sName, Color.Blue), MakeStyle(sNew, Color.Green))
+            Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+                Using answerer As New DialogAnswerer(Function(f)
+                                                         If TypeOf f Is frmOverwriteStyles Then
+                                                             iCount += 1
+                                                             If bNewOnly Then CType(f.Controls.Find("radNewStyles", True)(0), RadioButton).Checked = True
+                                                             Return eAnswer
+                                                         End If
+                                                         Return DialogResult.OK
+                                                     End Function)
+                    host.TA.OpenWorkflow(sFile)
+                End Using
+                iAsked = iCount
+                Return host.TreeText()
+            End Using
+        Finally
+            Directory.Delete(Path.GetDirectoryName(sFile), True)
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub StyleFileThatDiffersAsksWhetherToOverwrite()
+        Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
+        Dim sName As String = UniqueName()
+        Dim sNew As String = UniqueName()
+        Dim iAsked As Integer
+        pManager.SaveStyle(MakeStyle(sName, Color.Red))
+        Try
+            ' Cancel: nothing is opened and the styles stay as they were.
+            Assert.DoesNotContain("Edit boundaries", OpenWithStyleConflict(sName, sNew, False, DialogResult.Cancel, iAsked))
+            Assert.Equal(1, iAsked)
+            Assert.Equal(Color.Red.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
+            Assert.Null(pManager.FindStyle(sNew))
+
+            ' Add new only: the user's style is kept, the new one comes in and is saved.
+            Assert.Contains("Edit boundaries", OpenWithStyleConflict(sName, sNew, True, DialogResult.OK, iAsked))
+            Assert.Equal(1, iAsked)
+            Assert.Equal(Color.Red.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
+            Assert.NotNull(pManager.FindStyle(sNew))
+            Assert.Contains(ReadWriteStepInfoStyle.ReadStylesFromFile(StyleManager.CustomStylesFile).Cast(Of StepInfoStyle)(), Function(p) p.Name = sNew)
+
+            ' Overwrite: the workflow's style replaces the user's.
+            OpenWithStyleConflict(sName, sNew, False, DialogResult.OK, iAsked)
+            Assert.Equal(1, iAsked)
+            Assert.Equal(Color.Blue.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
+        Finally
+            For Each sStyle As String In New String() {sName, sNew}
+                If pManager.FindStyle(sStyle) IsNot Nothing Then pManager.RemoveStyle(pManager.FindStyle(sStyle))
+            Next
+            pManager.ResetSessionStyleLists()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemovingAStyleInTheDialogRestylesItsStepsWithTheDefaultStyle()
+        Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
+        Dim sName As String = UniqueName()
+        pManager.SaveStyle(MakeStyle(sName, Color.Red))
+        Dim sFile As String = WorkflowCopy(Nothing, Nothing)
+        Try
+            Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.OK)
+                host.TA.OpenWorkflow(sFile)
+                Dim pLeaf As StepInfo = FindStep(host, "Edit boundaries")
+                Dim pParent As StepInfo = FindStep(host, "Prepare map")
+                For Each pStep As StepInfo In New StepInfo() {pLeaf, pParent}
+                    pStep.NodeStyle = pManager.FindStyle(sName)
+                    host.TA.RefreshStep(pStep)
+                Next
+                Assert.Equal(Color.Red.ToArgb(), pLeaf.TreeNode.ForeColor.ToArgb())
+
+                pManager.ResetSessionStyleLists()
+                Using frm As New frmStyleManager(pManager)
+                    frm.Show()
+                    frm.lstStyles.SelectedItem = sName
+                    frm.btnRemove.PerformClick()
+                End Using
+
+                Assert.Same(pManager.TaskStyle, pLeaf.NodeStyle)
+                Assert.Same(pManager.ParentStyle, pParent.NodeStyle)
+                Assert.Equal(pManager.TaskStyle.ImageIndex, pLeaf.TreeNode.ImageIndex)
+                Assert.NotEqual(Color.Red.ToArgb(), pLeaf.TreeNode.ForeColor.ToArgb())
+            End Using
+        Finally
+            If pManager.FindStyle(sName) IsNot Nothing Then pManager.RemoveStyle(pManager.FindStyle(sName))
+            pManager.ResetSessionStyleLists()
+            Directory.Delete(Path.GetDirectoryName(sFile), True)
+        End Try
+    End Sub
+
+#End Region
+
 End Class
