@@ -292,6 +292,48 @@ Public Class StyleTests
     End Sub
 
     <Fact>
+    Public Sub StyleManagerMenuOpensTheDialogAndItsChangesShowOnTheSteps()
+        Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
+        Dim sName As String = UniqueName()
+        Dim sNew As String = UniqueName()
+        pManager.SaveStyle(MakeStyle(sName, Color.Red))
+        pManager.ResetSessionStyleLists()
+        Dim sFile As String = WorkflowCopy("Edit boundaries", sName)
+        Try
+            Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+                Using answerer As New DialogAnswerer(Function(f)
+                                                         Dim frm As frmStyleManager = TryCast(f, frmStyleManager)
+                                                         If frm IsNot Nothing Then
+                                                             frm.lstStyles.SelectedItem = sName
+                                                             frm.chkBold.Checked = True
+                                                             frm.txtName.Text = sNew
+                                                             frm.btnAdd.PerformClick()
+                                                         End If
+                                                         Return DialogResult.OK
+                                                     End Function)
+                    host.TA.OpenWorkflow(sFile)
+                    Dim pStep As StepInfo = FindStep(host, "Edit boundaries")
+                    Assert.False(pStep.TreeNode.NodeFont.Bold)
+
+                    host.TA.mnuStyleManager.PerformClick()
+
+                    Assert.Contains(answerer.Seen, Function(s) s.StartsWith("Style Manager"))
+                    Assert.True(pStep.TreeNode.NodeFont.Bold)
+                    Assert.NotNull(pManager.FindStyle(sNew))
+                    Assert.Equal(0, pManager.SavedStyles.Count)
+                    Assert.Equal(StyleManager.StepInfoStyleFolder, TaskAssistantControlGlobal.LastUsedStylePath)
+                End Using
+            End Using
+        Finally
+            For Each sStyle As String In New String() {sName, sNew}
+                If pManager.FindStyle(sStyle) IsNot Nothing Then pManager.RemoveStyle(pManager.FindStyle(sStyle))
+            Next
+            pManager.ResetSessionStyleLists()
+            Directory.Delete(Path.GetDirectoryName(sFile), True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RemovingAStyleInTheDialogRestylesItsStepsWithTheDefaultStyle()
         Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
         Dim sName As String = UniqueName()
