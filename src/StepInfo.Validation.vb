@@ -102,7 +102,8 @@ Partial Public Class StepInfo
     ''' True when the step runs a command or tool or sets a map property.
     ''' </summary>
     Private Function HasConfiguration() As Boolean
-        Return Me.DataFrame <> "" OrElse Me.LayerInfo.Count > 0 OrElse Me.TargetLayer IsNot Nothing OrElse Me.TemplateItem IsNot Nothing
+        Return Me.mCommandItems.Count > 0 OrElse Me.mGPItems.Count > 0 OrElse _
+               Me.DataFrame <> "" OrElse Me.LayerInfo.Count > 0 OrElse Me.TargetLayer IsNot Nothing OrElse Me.TemplateItem IsNot Nothing
     End Function
 
     Private Shared Function ContainsName(ByVal colNames As IEnumerable, ByVal sName As String) As Boolean
