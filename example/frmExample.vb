@@ -53,6 +53,7 @@ Public Class frmExample
         Next
 
         Me.TaskAssistant1.Host = Me
+        StepConfiguration.Instance.LoadMapDescription(Path.Combine(Application.StartupPath, sMAP_DESCRIPTION))
     End Sub
 
 #Region "ITaskAssistantControlHost"
