@@ -53,6 +53,8 @@ Public Class frmExample
         Next
 
         Me.TaskAssistant1.Host = Me
+        ' The data files (the summary's XSLT) are copied beside the program, as an install would.
+        TAConfig.Instance.InstallDataPath = Application.StartupPath
         StepConfiguration.Instance.LoadMapDescription(Path.Combine(Application.StartupPath, sMAP_DESCRIPTION))
     End Sub
 
