@@ -606,12 +606,12 @@ Partial Public Class TaskAssistant
             ' every write.
             ReadWriteStepInfoStyle.ExportStylesToFile(CurrentWorkflowStyles, sstyleFile)
 
-            ' Only writes that raise events record the file as the current workflow's file. A
+            ' Only writes that raise events record the file as the current workflow's file
+            ' (OnEndWriteWorkflowToFile, after it puts the previous file in the recent list). A
             ' write with bDoEvents False leaves the target of later saves unchanged.
             If bDoEvents Then
                 Dim sDate As String = ""
                 Dim sTime As String = ""
-                mCurrentWorkflow.FileName = sFile
                 TextFileIO.GetFileInfo(sFile, sDate, sTime)
                 mCurrentWorkflow.LastSaved = sDate
                 OnEndWriteWorkflowToFile(New WorkflowEventArgs(sFile))
