@@ -368,6 +368,27 @@ Public Class StepModelTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ResetStep_UnderEnforcedOrder_MakesItTheNextStepAndIgnoresTheFollowingOnes()
+        Using host As TestHost = OpenTwoRoots()
+            host.TA.EnforceStepOrder = True
+            Dim pStep As StepInfo = StepOf(host, "Prepare map")
+            pStep.Status = StepInfo.enumStepStatus.enumStepExecuted
+            SelectNode(host, "Prepare map")
+            RightClick(host, "Prepare map")
+            GetType(ContextMenu).GetMethod("OnPopup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(host.TA.ctxmenuWorkflow, New Object() {EventArgs.Empty})
+            Assert.True(host.TA.mnuResetStep.Enabled)
+            host.TA.mnuResetStep.PerformClick()
+            Assert.Equal(StepInfo.enumStepStatus.enumNotExecuted, pStep.Status)
+            Assert.Equal(StepInfo.enumStepEvaluation.enumEvaluate, pStep.Evaluation)
+            For Each sText As String In {"Zoom to area of interest", "Edit boundaries", "Quality control", "Buffer edited parcels"}
+                Assert.Equal(StepInfo.enumStepEvaluation.enumIgnore, StepOf(host, sText).Evaluation)
+            Next
+            Assert.Equal(StepInfo.enumStepEvaluation.enumEvaluate, StepOf(host, "Edit parcels").Evaluation)
+        End Using
+    End Sub
+
 #End Region
 
 End Class
