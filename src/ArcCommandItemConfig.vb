@@ -1,3 +1,7 @@
+''' <summary>
+''' An ArcMap command that the host puts in the control's palette (AddItemToPalette): its prog id,
+''' caption, message (the tooltip), parameters and image.
+''' </summary>
 Public Class ArcCommandItemConfig
 
     Public msProgId As String
@@ -8,6 +12,9 @@ Public Class ArcCommandItemConfig
 
     Public msParams As String
 
+    ''' <summary>
+    ''' The palette item's image; Nothing for none.
+    ''' </summary>
     Public mBmpImage As Bitmap
 
 End Class

@@ -1,3 +1,7 @@
+''' <summary>
+''' A geoprocessing toolbox, toolset or tool that the host puts in the control's palette
+''' (AddItemToPalette); its type picks the palette image.
+''' </summary>
 Public Class GPItemConfig
 
     Public Enum GPToolType
