@@ -51,6 +51,28 @@ Public Class HostJobsTests
     End Sub
 
     <Fact>
+    Public Sub ValidateNodes_ListsTheStepsThatDontFitTheHostsMap_ButNotInViewOnlyMode()
+        ' The example's map description and workflow, copied here by the reference to the example.
+        StepConfiguration.Instance.LoadMapDescription(ExampleFile("SampleMap.xml"))
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly)
+            host.TA.OpenWorkflow(ExampleFile("SampleWorkflow.xml"))
+
+            host.TA.ValidateNodes()
+
+            Assert.True(host.TA.ValidatingSteps)
+            Dim frm As frmValidate = Application.OpenForms.OfType(Of frmValidate)().Single(Function(f) f.Visible)
+            Assert.Equal({"Edit fire hydrants"}, frm.tvwStepItems.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
+            host.TA.ResetNodes()
+        End Using
+
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeViewOnly)
+            host.TA.OpenWorkflow(ExampleFile("SampleWorkflow.xml"))
+            host.TA.ValidateNodes()
+            Assert.False(host.TA.ValidatingSteps)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TransformWorkflow_ListsEveryStepInTreeOrder_WithACheckBoxPerStepWhenAsked()
         Dim sOldDataPath As String = TAConfig.Instance.InstallDataPath
         ' The summary's XSLT files are copied beside the library, as the example host finds them.
@@ -100,6 +122,10 @@ Public Class HostJobsTests
             Assert.Same(pGPMenuItem, pClicked(0))
         End Using
     End Sub
+
+    Private Shared Function ExampleFile(ByVal sName As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sName)
+    End Function
 
     Private Shared Function CountCheckBoxes(ByVal sHtml As String) As Integer
         Return Regex.Matches(sHtml, "<input[^>]*type\s*=\s*[""']checkbox[""']", RegexOptions.IgnoreCase).Count
