@@ -21,6 +21,7 @@ Public Class frmStyleManager
     Friend WithEvents chkItalic As New CheckBox()
     Friend WithEvents chkUnderline As New CheckBox()
     Friend WithEvents btnRemove As New Button()
+    Friend WithEvents lblName As New Label()
     Friend WithEvents txtName As New TextBox()
     Friend WithEvents btnAdd As New Button()
     Friend WithEvents btnClose As New Button()
@@ -36,7 +37,7 @@ Public Class frmStyleManager
 
     Private Sub InitializeComponent()
         Me.SuspendLayout()
-        Me.lstStyles.SetBounds(12, 12, 170, 212)
+        Me.lstStyles.SetBounds(12, 12, 170, 196)
         Me.picImage.SetBounds(194, 12, 20, 20)
         Me.picImage.SizeMode = PictureBoxSizeMode.CenterImage
         Me.picImage.BorderStyle = BorderStyle.FixedSingle
@@ -52,13 +53,15 @@ Public Class frmStyleManager
         Me.chkUnderline.Text = "Underline"
         Me.btnRemove.SetBounds(194, 150, 126, 24)
         Me.btnRemove.Text = "Remove"
+        Me.lblName.SetBounds(12, 214, 170, 18)
+        Me.lblName.Text = "New style name:"
         Me.txtName.SetBounds(12, 234, 170, 24)
         Me.btnAdd.SetBounds(194, 232, 126, 24)
         Me.btnAdd.Text = "Add"
         Me.btnClose.SetBounds(194, 270, 126, 24)
         Me.btnClose.Text = "Close"
         Me.btnClose.DialogResult = DialogResult.OK
-        Me.Controls.AddRange(New Control() {Me.lstStyles, Me.picImage, Me.btnImage, Me.btnFontColor, Me.chkBold, Me.chkItalic, Me.chkUnderline, Me.btnRemove, Me.txtName, Me.btnAdd, Me.btnClose})
+        Me.Controls.AddRange(New Control() {Me.lstStyles, Me.picImage, Me.btnImage, Me.btnFontColor, Me.chkBold, Me.chkItalic, Me.chkUnderline, Me.btnRemove, Me.lblName, Me.txtName, Me.btnAdd, Me.btnClose})
         Me.AcceptButton = Me.btnAdd
         Me.CancelButton = Me.btnClose
         Me.ClientSize = New Size(334, 306)
