@@ -1,6 +1,7 @@
 Imports System.Collections.Specialized
 Imports System.Reflection
 Imports Esri.Apf.Common.Config
+Imports Esri.Apf.Apps.TaskAssistantSDK.Common
 
 ''' <summary>
 ''' Map-document associations, the user profile and auto-load. Each test gets its own current-user
@@ -221,6 +222,44 @@ Public Class AssociationTests
             Assert.Equal(sVersion, p.ReadString("version"))
             Assert.False(p.HasParameter("OverwriteStyles"))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub OverwriteStyles_DoNotShowAgain_IsKeptInTheProfileAndNotAskedAgain()
+        Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
+        Dim sStyle As String = "Assoc " & Guid.NewGuid().ToString("N")
+        Dim sFlow As String = Path.Combine(msHome, "Flow.xml")
+        File.WriteAllText(sFlow, File.ReadAllText(msParcels).Replace("<name>Parcels</name>", "<name>Parcels</name><style>" & sStyle & "</style>"))
+        Dim pList As New StepInfoStyleList()
+        pList.Add(ReadWriteStepInfoStyle.MakeStyle(sStyle, False, New Drawing.Bitmap(16, 16), Nothing, Nothing))
+        pList(0).FontColor = Drawing.Color.Blue
+        ReadWriteStepInfoStyle.ExportStylesToFile(pList, Path.Combine(msHome, "Flow." & StyleManager.TaskManagerStyleExt))
+        Dim iAsked As Integer = 0
+        Try
+            For i As Integer = 1 To 2
+                ' The user's own style of that name differs from the workflow's each time.
+                Dim pOwn As StepInfoStyle = ReadWriteStepInfoStyle.MakeStyle(sStyle, False, New Drawing.Bitmap(16, 16), Nothing, Nothing)
+                pOwn.FontColor = Drawing.Color.Red
+                pManager.SaveStyle(pOwn)
+                Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+                    Using answerer As New DialogAnswerer(Function(f)
+                                                             If TypeOf f Is frmOverwriteStyles Then
+                                                                 iAsked += 1
+                                                                 DirectCast(f, frmOverwriteStyles).chkDoNotShow.Checked = True
+                                                             End If
+                                                             Return DialogResult.OK
+                                                         End Function)
+                        host.TA.OpenWorkflow(sFlow)
+                        Assert.Equal("Parcels", Roots(host))
+                    End Using
+                End Using
+            Next
+            Assert.Equal(1, iAsked)
+            Assert.True(ReadProfile().HasParameter("OverwriteStyles"))
+        Finally
+            pManager.RemoveStyle(pManager.FindStyle(sStyle))
+            pManager.ResetSessionStyleLists()
+        End Try
     End Sub
 
     <Fact>
