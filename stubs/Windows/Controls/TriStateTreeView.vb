@@ -25,6 +25,8 @@ Namespace Esri.Apf.Windows.Controls
             MyBase.New()
             container.Add(Me)
             Me.CheckBoxes = True
+            ' The texts are drawn here, so the indeterminate nodes can get their mark.
+            Me.DrawMode = TreeViewDrawMode.OwnerDrawText
         End Sub
 
         ''' <summary>
@@ -68,6 +70,41 @@ Namespace Esri.Apf.Windows.Controls
                 End Try
             End If
             MyBase.OnAfterCheck(e)
+        End Sub
+
+        ''' <summary>
+        ''' Draws the node's text, on the highlight when it is selected, and a filled square in
+        ''' the check box of an indeterminate node. The check box is drawn Indent - 5 pixels left
+        ''' of the node's image or text.
+        ''' </summary>
+        Protected Overrides Sub OnDrawNode(ByVal e As DrawTreeNodeEventArgs)
+            MyBase.OnDrawNode(e)
+            Dim bSelected As Boolean = (e.State And TreeNodeStates.Selected) = TreeNodeStates.Selected
+            Dim cBack As Color = Me.BackColor
+            Dim cText As Color = Me.ForeColor
+            If e.Node.ForeColor <> Color.Empty Then cText = e.Node.ForeColor
+            If bSelected Then
+                cBack = SystemColors.Highlight
+                cText = SystemColors.HighlightText
+            End If
+            Dim pFont As Font = e.Node.NodeFont
+            If pFont Is Nothing Then pFont = Me.Font
+            Using pBack As New SolidBrush(cBack)
+                e.Graphics.FillRectangle(pBack, e.Bounds)
+            End Using
+            TextRenderer.DrawText(e.Graphics, e.Node.Text, pFont, e.Bounds, cText, _
+                                  TextFormatFlags.VerticalCenter Or TextFormatFlags.Left Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
+            If (e.State And TreeNodeStates.Focused) = TreeNodeStates.Focused Then
+                ControlPaint.DrawFocusRectangle(e.Graphics, e.Bounds, cText, cBack)
+            End If
+
+            If Me.mpIndeterminate.Contains(e.Node) Then
+                Dim tNode As Rectangle = e.Node.Bounds
+                Dim iBoxLeft As Integer = tNode.Left + 5 - Me.Indent
+                If Me.ImageList IsNot Nothing Then iBoxLeft -= Me.ImageList.ImageSize.Width + 3
+                Dim iMiddle As Integer = tNode.Top + tNode.Height \ 2
+                e.Graphics.FillRectangle(SystemBrushes.WindowText, New Rectangle(iBoxLeft + 3, iMiddle - 2, 6, 6))
+            End If
         End Sub
 
         Private Sub CascadeToChildren(ByVal node As TreeNode, ByVal value As TriStateTreeView.CheckState)
@@ -120,6 +157,10 @@ Namespace Esri.Apf.Windows.Controls
                 node.Checked = bChecked
             Else
                 Me.OnAfterCheck(New TreeViewEventArgs(node, TreeViewAction.Unknown))
+            End If
+            ' The row is redrawn for the indeterminate mark, which TreeNode.Checked knows nothing of.
+            If eOld = CheckState.Indeterminate OrElse value = CheckState.Indeterminate Then
+                Me.Invalidate(New Rectangle(0, node.Bounds.Top, Me.ClientSize.Width, node.Bounds.Height))
             End If
         End Sub
 
