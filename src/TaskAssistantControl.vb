@@ -732,7 +732,7 @@ Partial Public Class TaskAssistant
         'verify if reset step is disabled.  It is disabled when step was never affected
         Dim si As StepInfo = GetStepAt(Me.mptMouse)
         If si IsNot Nothing Then
-            ' Reset Step is enabled only for a Complete step. If there is no step under the mouse,
+            ' Reset Step is enabled only for an executed step. If there is no step under the mouse,
             ' it is disabled.
             Me.mnuResetStep.Enabled = (si.Status = StepInfo.enumStepStatus.enumStepExecuted)
         Else
