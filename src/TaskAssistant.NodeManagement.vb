@@ -470,6 +470,7 @@ Partial Public Class TaskAssistant
 
                 For Each suElement As String In suElements
                     Dim tUEstep As New StepInfo(suElement)
+                    tUEstep.ReadOnly = True
                     If Not tstepStyle Is Nothing Then
                         tUEstep.NodeStyle = tstepStyle
                     End If

@@ -175,9 +175,11 @@ Friend Class WorkflowWriter
 
             While enumerator.MoveNext()
                 Dim nodeChild As TreeNode = CType(enumerator.Current, TreeNode)
+                ' A read-only step (a line about an unsupported element) is not saved.
+                Dim step1 As StepInfo = CType(nodeChild.Tag, StepInfo)
+                If step1.ReadOnly Then Continue While
                 msBuf.Append(sIndent & "<task_step>" + vbNewLine)
                 'write out this step's properties
-                Dim step1 As StepInfo = CType(nodeChild.Tag, StepInfo)
                 step1.WriteToWorkflowXMLString(msBuf, bUsingEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (depth + 1)))
                 step1 = Nothing
                 'write all descendents

@@ -222,10 +222,11 @@ Public Class StepModelTests
     End Sub
 
     <Fact>
-    Public Sub OpenInDesign_ShowsWhatTheEditingEnvironmentDoesNotSupport()
+    Public Sub OpenInDesign_ShowsWhatTheEditingEnvironmentDoesNotSupport_AndSaveLeavesItOut()
+        Dim sFile As String = TempFile("MapSteps.xml")
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             host.EditTemplates = True
-            host.TA.OpenWorkflow(TestHost.DataFile("MapSteps.xml"))
+            host.TA.OpenWorkflow(sFile)
             host.TA.TreeView.ExpandAll()
             Dim nodes As TreeNodeCollection = host.TA.TreeView.Nodes
             Assert.Equal(2, nodes.Count)
@@ -237,6 +238,14 @@ Public Class StepModelTests
             Assert.Contains("Target layer", nodeStep.Nodes(0).Text)
             Assert.Contains("Snapping on layer Parcels", nodeStep.Nodes(1).Text)
             Assert.Null(CType(nodeStep.Tag, StepInfo).TargetLayer)
+            host.TA.SaveWorkflow(sFile)
+        End Using
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            host.ClassicSnapping = True
+            host.TA.OpenWorkflow(sFile)
+            host.TA.TreeView.ExpandAll()
+            Assert.Equal("Map workflow" & vbLf & "  Draw parcels" & vbLf, host.TreeText())
+            Assert.DoesNotContain("Target layer", StepOf(host, "Draw parcels").ToStringInternal(False, True))
         End Using
     End Sub
 
