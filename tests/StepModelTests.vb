@@ -107,17 +107,18 @@ Public Class StepModelTests
     Public Sub DynamicXSLT_RewritesOldCommandIdsOnTopOfTheDefaultTransform()
         Dim ids As New Specialized.OrderedDictionary()
         ids.Add("OldVendor.ZoomCmd", "NewVendor.ZoomCmd")
-        Dim xslt As XmlDocument = New DynamicXSLT(TestHost.DataFile("Identity.xslt")).BuildXSLT(ids)
+        Dim xslt As XmlDocument = New DynamicXSLT(TAConfig.Instance.DefaultTransformFile).BuildXSLT(ids)
         Dim transform As New Xsl.XslCompiledTransform()
         transform.Load(xslt)
         Dim sw As New StringWriter()
         Using reader As XmlReader = XmlReader.Create(New StringReader(
-            "<root><root_task><name>W</name><arcmapcmditem>OldVendor.ZoomCmd;Tools;Zoom</arcmapcmditem>" &
+            "<root><root_task><name>W</name><diventryform>F</diventryform><arcmapcmditem>OldVendor.ZoomCmd;Tools;Zoom</arcmapcmditem>" &
             "<arcmapcmditem>Other.Cmd;Tools;Other</arcmapcmditem></root_task></root>"))
             transform.Transform(reader, Nothing, sw)
         End Using
         Assert.Contains("<arcmapcmditem>NewVendor.ZoomCmd;Tools;Zoom</arcmapcmditem>", sw.ToString())
         Assert.Contains("<arcmapcmditem>Other.Cmd;Tools;Other</arcmapcmditem>", sw.ToString())
+        Assert.DoesNotContain("diventryform", sw.ToString())
     End Sub
 
 #Region "Jobs through the control"
