@@ -9,7 +9,6 @@ Public Class StepModelTests
 
     Private Const sStepXml As String =
         "<task_step><name>Digitize &lt;parcel&gt; &amp; check</name>" &
-        "<description>{\rtf1\ansi Line one\par" & vbCrLf & "Line two\par}</description>" &
         "<arcmapcmditem>esriEditor.SketchTool;Editor;Sketch</arcmapcmditem>" &
         "<arcmapgpitem>Analysis Tools;Buffer_analysis</arcmapgpitem>" &
         "<dataframe>Layers</dataframe>" &
@@ -36,6 +35,7 @@ Public Class StepModelTests
         Dim pRoot As New StepInfo("Edit parcels")
         pRoot.Description.Description = "Plain text"
         Dim pStep As StepInfo = StepFromXml(sStepXml)
+        pStep.Description.Description = "{\rtf1\ansi Line one\par" & vbCrLf & "Line two\par}"
         Dim nodeRoot As TreeNode = tvw.Nodes.Add(pRoot.Name)
         nodeRoot.Tag = pRoot
         Dim nodeStep As TreeNode = nodeRoot.Nodes.Add(pStep.Name)
