@@ -9,7 +9,6 @@ Public Class StepModelTests
 
     Private Const sStepXml As String =
         "<task_step><name>Digitize &lt;parcel&gt; &amp; check</name>" &
-        "<description>{\rtf1\ansi Line one\par" & vbCrLf & "Line two\par}</description>" &
         "<arcmapcmditem>esriEditor.SketchTool;Editor;Sketch</arcmapcmditem>" &
         "<arcmapgpitem>Analysis Tools;Buffer_analysis</arcmapgpitem>" &
         "<dataframe>Layers</dataframe>" &
@@ -36,6 +35,7 @@ Public Class StepModelTests
         Dim pRoot As New StepInfo("Edit parcels")
         pRoot.Description.Description = "Plain text"
         Dim pStep As StepInfo = StepFromXml(sStepXml)
+        pStep.Description.Description = "{\rtf1\ansi Line one\par" & vbCrLf & "Line two\par}"
         Dim nodeRoot As TreeNode = tvw.Nodes.Add(pRoot.Name)
         nodeRoot.Tag = pRoot
         Dim nodeStep As TreeNode = nodeRoot.Nodes.Add(pStep.Name)
@@ -107,17 +107,18 @@ Public Class StepModelTests
     Public Sub DynamicXSLT_RewritesOldCommandIdsOnTopOfTheDefaultTransform()
         Dim ids As New Specialized.OrderedDictionary()
         ids.Add("OldVendor.ZoomCmd", "NewVendor.ZoomCmd")
-        Dim xslt As XmlDocument = New DynamicXSLT(TestHost.DataFile("Identity.xslt")).BuildXSLT(ids)
+        Dim xslt As XmlDocument = New DynamicXSLT(TAConfig.Instance.DefaultTransformFile).BuildXSLT(ids)
         Dim transform As New Xsl.XslCompiledTransform()
         transform.Load(xslt)
         Dim sw As New StringWriter()
         Using reader As XmlReader = XmlReader.Create(New StringReader(
-            "<root><root_task><name>W</name><arcmapcmditem>OldVendor.ZoomCmd;Tools;Zoom</arcmapcmditem>" &
+            "<root><root_task><name>W</name><diventryform>F</diventryform><arcmapcmditem>OldVendor.ZoomCmd;Tools;Zoom</arcmapcmditem>" &
             "<arcmapcmditem>Other.Cmd;Tools;Other</arcmapcmditem></root_task></root>"))
             transform.Transform(reader, Nothing, sw)
         End Using
         Assert.Contains("<arcmapcmditem>NewVendor.ZoomCmd;Tools;Zoom</arcmapcmditem>", sw.ToString())
         Assert.Contains("<arcmapcmditem>Other.Cmd;Tools;Other</arcmapcmditem>", sw.ToString())
+        Assert.DoesNotContain("diventryform", sw.ToString())
     End Sub
 
 #Region "Jobs through the control"
@@ -222,10 +223,11 @@ Public Class StepModelTests
     End Sub
 
     <Fact>
-    Public Sub OpenInDesign_ShowsWhatTheEditingEnvironmentDoesNotSupport()
+    Public Sub OpenInDesign_ShowsWhatTheEditingEnvironmentDoesNotSupport_AndSaveLeavesItOut()
+        Dim sFile As String = TempFile("MapSteps.xml")
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             host.EditTemplates = True
-            host.TA.OpenWorkflow(TestHost.DataFile("MapSteps.xml"))
+            host.TA.OpenWorkflow(sFile)
             host.TA.TreeView.ExpandAll()
             Dim nodes As TreeNodeCollection = host.TA.TreeView.Nodes
             Assert.Equal(2, nodes.Count)
@@ -237,6 +239,14 @@ Public Class StepModelTests
             Assert.Contains("Target layer", nodeStep.Nodes(0).Text)
             Assert.Contains("Snapping on layer Parcels", nodeStep.Nodes(1).Text)
             Assert.Null(CType(nodeStep.Tag, StepInfo).TargetLayer)
+            host.TA.SaveWorkflow(sFile)
+        End Using
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            host.ClassicSnapping = True
+            host.TA.OpenWorkflow(sFile)
+            host.TA.TreeView.ExpandAll()
+            Assert.Equal("Map workflow" & vbLf & "  Draw parcels" & vbLf, host.TreeText())
+            Assert.DoesNotContain("Target layer", StepOf(host, "Draw parcels").ToStringInternal(False, True))
         End Using
     End Sub
 
