@@ -26,6 +26,7 @@ Partial Class frmExample
         Me.mnuHost = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuValidate = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuWorkflowProperties = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuStepStyle = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuViewSummary = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuOpenMap = New System.Windows.Forms.ToolStripMenuItem()
@@ -46,7 +47,7 @@ Partial Class frmExample
         '
         'mnuHost
         '
-        Me.mnuHost.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuValidate, Me.mnuWorkflowProperties, Me.mnuViewSummary, Me.mnuSeparator1, Me.mnuOpenMap})
+        Me.mnuHost.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuValidate, Me.mnuWorkflowProperties, Me.mnuStepStyle, Me.mnuViewSummary, Me.mnuSeparator1, Me.mnuOpenMap})
         Me.mnuHost.Name = "mnuHost"
         Me.mnuHost.Text = "&Host"
         '
@@ -59,6 +60,11 @@ Partial Class frmExample
         '
         Me.mnuWorkflowProperties.Name = "mnuWorkflowProperties"
         Me.mnuWorkflowProperties.Text = "Workflow &Properties"
+        '
+        'mnuStepStyle
+        '
+        Me.mnuStepStyle.Name = "mnuStepStyle"
+        Me.mnuStepStyle.Text = "Step st&yle"
         '
         'mnuViewSummary
         '
@@ -115,6 +121,7 @@ Partial Class frmExample
     Friend WithEvents mnuHost As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuValidate As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuWorkflowProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStepStyle As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuViewSummary As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuOpenMap As System.Windows.Forms.ToolStripMenuItem

@@ -1,11 +1,12 @@
 Imports Esri.Apf.Windows
+Imports Esri.Apf.Apps.TaskAssistantSDK.Common
 
 ''' <summary>
 ''' The example host: a form holding a real TaskAssistant, doing the map application's part. It
 ''' hands itself in as the control's host, sets the mode, opens the workflow files named on the
 ''' command line, loads the map description that ships with it and fills the palette. Its Host
-''' menu starts what only a host starts: validation, workflow properties, the summary viewer and
-''' the auto-load of workflows when a map document opens.
+''' menu starts what only a host starts: validation, workflow properties, a step's style, the
+''' summary viewer and the auto-load of workflows when a map document opens.
 ''' </summary>
 ''' <remarks>
 ''' Command line: [-design | -execute | -view] [-edittemplates] [-classicsnapping] [workflow.xml ...].
@@ -116,6 +117,30 @@ Public Class frmExample
 
     Private Sub mnuWorkflowProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWorkflowProperties.Click
         Me.TaskAssistant1.WorkflowProperties()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the Step style submenu with the StyleManager's styles, the selected step's own
+    ''' checked. Steps take a style only when one is selected in design mode.
+    ''' </summary>
+    Private Sub mnuHost_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHost.DropDownOpening
+        Dim pStep As StepInfo = Me.TaskAssistant1.SelectedStep
+        Me.mnuStepStyle.DropDownItems.Clear()
+        For Each pStyle As StepInfoStyle In StepConfiguration.Instance.StyleManager.StepInfoStyles
+            Dim mnuStyle As ToolStripItem = Me.mnuStepStyle.DropDownItems.Add(pStyle.Name, pStyle.DefaultImage, AddressOf Me.mnuStyle_Click)
+            CType(mnuStyle, ToolStripMenuItem).Checked = pStep IsNot Nothing AndAlso pStep.NodeStyle Is pStyle
+        Next
+        Me.mnuStepStyle.Enabled = pStep IsNot Nothing AndAlso Me.TaskAssistant1.Mode = TaskAssistant.enumTAMode.modeDesign
+    End Sub
+
+    ''' <summary>
+    ''' Gives the chosen style to the selected step; UpdateStep shows the step in it and marks the
+    ''' workflow changed, so the style is saved with the workflow and in the style file beside it.
+    ''' </summary>
+    Private Sub mnuStyle_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim pStep As StepInfo = Me.TaskAssistant1.SelectedStep
+        pStep.NodeStyle = StepConfiguration.Instance.StyleManager.FindStyle(CType(sender, ToolStripItem).Text)
+        Me.TaskAssistant1.UpdateStep(pStep)
     End Sub
 
     ''' <summary>
