@@ -230,6 +230,41 @@ Public Class StyleTests
     End Sub
 
     ''' <summary>
+    ''' The example host's Step style item: the style it gives the selected step shows on it, and
+    ''' UpdateStep marks the workflow changed, so Close All asks to save and Yes writes the style
+    ''' into the style file beside the workflow.
+    ''' </summary>
+    <Fact>
+    Public Sub StyleGivenByTheHostShowsOnTheStepAndIsSavedWhenTheWorkflowCloses()
+        Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
+        Dim sName As String = UniqueName()
+        pManager.SaveStyle(MakeStyle(sName, Color.Red))
+        Dim sFile As String = WorkflowCopy(Nothing, Nothing)
+        Try
+            Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.Yes)
+                host.TA.OpenWorkflow(sFile)
+                host.TA.SelectedStep = FindStep(host, "Edit boundaries")
+
+                ' As frmExample's mnuStyle_Click does.
+                Dim pStep As StepInfo = host.TA.SelectedStep
+                pStep.NodeStyle = pManager.FindStyle(sName)
+                host.TA.UpdateStep(pStep)
+                Assert.Equal(Color.Red.ToArgb(), pStep.TreeNode.ForeColor.ToArgb())
+
+                host.TA.mnuCloseAllWorkflows.PerformClick()
+
+                Assert.Equal(0, host.TA.TreeView.Nodes.Count)
+                Assert.True(File.Exists(StyleFileBeside(sFile)))
+                Assert.Contains(ReadWriteStepInfoStyle.ReadStylesFromFile(StyleFileBeside(sFile)).Cast(Of StepInfoStyle)(), Function(p) p.Name = sName)
+            End Using
+        Finally
+            If pManager.FindStyle(sName) IsNot Nothing Then pManager.RemoveStyle(pManager.FindStyle(sName))
+            pManager.ResetSessionStyleLists()
+            Directory.Delete(Path.GetDirectoryName(sFile), True)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Opens, in design mode, a workflow whose style file has the user's style sName in blue
     ''' (the user's is red) and a new style sNew, answering frmOverwriteStyles with the given
     ''' choice. Returns the tree's text; iAsked counts the frmOverwriteStyles shown.
