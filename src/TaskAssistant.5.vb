@@ -503,7 +503,7 @@ Partial Public Class TaskAssistant
         ' Toolbar and menu state follow the selection even when selection events are ignored.
         EnableToolbarButtons(tvwsteps.SelectedNode)
         EnableStepMenuItems(tvwsteps.SelectedNode)
-        e.Node.EnsureVisible()
+        If e.Node IsNot Nothing Then e.Node.EnsureVisible()
     End Sub
 
     Private Sub tvwsteps_BeforeExpand(ByVal sender As Object, ByVal e As TreeViewCancelEventArgs) Handles tvwsteps.BeforeExpand
