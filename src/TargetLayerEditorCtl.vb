@@ -7,6 +7,9 @@ Public Class TargetLayerEditorCtl
     Inherits UserControl
 
     Friend WithEvents tvwLayers As TreeView
+    ' The entry last picked (kept apart from the tree's selection, which Mono resets when the
+    ' dialog holding the picker closes).
+    Private mSelectedTargetLayer As TargetLayerItem = Nothing
 
     ''' <summary>
     ''' Raised when the user has picked an entry; SelectedTargetLayer then holds it.
@@ -30,8 +33,7 @@ Public Class TargetLayerEditorCtl
     ''' </summary>
     Public ReadOnly Property SelectedTargetLayer As TargetLayerItem
         Get
-            If Me.tvwLayers.SelectedNode Is Nothing Then Return Nothing
-            Return Me.tvwLayers.SelectedNode.Tag
+            Return Me.mSelectedTargetLayer
         End Get
     End Property
 
@@ -42,6 +44,7 @@ Public Class TargetLayerEditorCtl
     Public Sub InitTargetLayerSelections(ByVal lstLayers As IList, ByVal pCurrent As TargetLayerItem)
         Me.tvwLayers.BeginUpdate()
         Me.tvwLayers.Nodes.Clear()
+        Me.mSelectedTargetLayer = Nothing
         For Each pLayer As LayerItemConfig In lstLayers
             Dim nLayer As TreeNode = Me.tvwLayers.Nodes.Add(pLayer.LayerName)
             nLayer.Tag = NewTargetLayerItem(pLayer.LayerName, "")
@@ -71,17 +74,20 @@ Public Class TargetLayerEditorCtl
         If String.Compare(pItem.LayerName, pCurrent.LayerName, True) = 0 AndAlso _
            String.Compare(pItem.TargetLayerSubtype, pCurrent.TargetLayerSubtype, True) = 0 Then
             Me.tvwLayers.SelectedNode = pNode
+            Me.mSelectedTargetLayer = pItem
         End If
     End Sub
 
     Private Sub tvwLayers_NodeMouseClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs) Handles tvwLayers.NodeMouseClick
         Me.tvwLayers.SelectedNode = e.Node
+        Me.mSelectedTargetLayer = e.Node.Tag
         RaiseEvent CloseCtrl()
     End Sub
 
     Private Sub tvwLayers_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tvwLayers.KeyDown
         If e.KeyCode = Keys.Enter AndAlso Me.tvwLayers.SelectedNode IsNot Nothing Then
             e.Handled = True
+            Me.mSelectedTargetLayer = Me.tvwLayers.SelectedNode.Tag
             RaiseEvent CloseCtrl()
         End If
     End Sub

@@ -6,6 +6,9 @@ Public Class TemplateItemEditorCtl
     Inherits UserControl
 
     Friend WithEvents tvwTemplates As TreeView
+    ' The template of the node last selected, Nothing while a layer is (kept apart from the tree's
+    ' selection, which Mono resets when the dialog holding the picker closes).
+    Private mSelectedTemplate As StepTemplateInfo = Nothing
 
     ''' <summary>
     ''' An empty picker; PopulateLayerListWithLayers fills it.
@@ -30,6 +33,7 @@ Public Class TemplateItemEditorCtl
     Public Sub PopulateLayerListWithLayers(ByVal lstLayers As IList, ByVal lstComposites As IList, ByVal sSelected As String)
         Me.tvwTemplates.BeginUpdate()
         Me.tvwTemplates.Nodes.Clear()
+        Me.mSelectedTemplate = Nothing
         For Each pLayer As LayerItemConfig In lstLayers
             Dim nLayer As TreeNode = Me.tvwTemplates.Nodes.Add(pLayer.LayerName)
             For Each pTemplate As StepTemplateInfo In lstComposites
@@ -68,10 +72,9 @@ Public Class TemplateItemEditorCtl
     ''' </summary>
     Public Function GetSelectedTemplate() As StepTemplateInfo
         If Not Me.SelectionMade Then Return Nothing
-        Dim pSelected As StepTemplateInfo = Me.tvwTemplates.SelectedNode.Tag
         Dim pTemplate As New StepTemplateInfo
-        pTemplate.LayerName = pSelected.LayerName
-        pTemplate.TemplateName = pSelected.TemplateName
+        pTemplate.LayerName = Me.mSelectedTemplate.LayerName
+        pTemplate.TemplateName = Me.mSelectedTemplate.TemplateName
         Return pTemplate
     End Function
 
@@ -80,8 +83,12 @@ Public Class TemplateItemEditorCtl
     ''' </summary>
     Public ReadOnly Property SelectionMade As Boolean
         Get
-            Return Me.tvwTemplates.SelectedNode IsNot Nothing AndAlso Me.tvwTemplates.SelectedNode.Tag IsNot Nothing
+            Return Me.mSelectedTemplate IsNot Nothing
         End Get
     End Property
+
+    Private Sub tvwTemplates_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles tvwTemplates.AfterSelect
+        Me.mSelectedTemplate = e.Node.Tag
+    End Sub
 
 End Class
