@@ -76,6 +76,11 @@ Public Class ValidationTests
         Assert.Equal(4, frm.ErrorCount)
         Assert.Equal(3, frm.WarningCount)
         Assert.Contains("Show layers", frm.tvwStepItems.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+
+        ' Closing the list resets the workflow, which forgets every finding.
+        frm.btnClose.PerformClick()
+        Assert.False(frm.Visible)
+        Assert.All(mHost.TA.Steps.Cast(Of StepInfo)(), Sub(s) Assert.Equal(0, s.ValidationItems.Count))
     End Sub
 
     <Fact>
