@@ -1,6 +1,7 @@
 Imports System.Collections.Specialized
 Imports System.Reflection
 Imports Esri.Apf.Common.Config
+Imports Esri.Apf.Apps.TaskAssistantSDK.Common
 
 ''' <summary>
 ''' Map-document associations, the user profile and auto-load. Each test gets its own current-user
@@ -70,7 +71,143 @@ Public Class AssociationTests
         DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dlg), Button).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Runs the user's clicks on f from its own message loop once the answerer's tick is over, so
+    ''' that the dialogs they open are answered too; leaves f open.
+    ''' </summary>
+    Private Shared Function Later(ByVal f As Form, ByVal clicks As Action) As DialogResult?
+        f.BeginInvoke(clicks)
+        Return Nothing
+    End Function
+
 #End Region
+
+    <Fact>
+    Public Sub Associate_TwoWorkflowsWithOneMap_CloseWritesBothToTheProfile()
+        ' The map as the Browse button fills it in: a full path.
+        Dim sMap As String = Path.Combine(msHome, "maps", "City.mxd")
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If Not TypeOf f Is frmAssociate Then Return DialogResult.OK
+                                                     Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                     Return Later(f, Sub()
+                                                                         ctl.edtMXD.Text = sMap
+                                                                         ctl.edtWorkflow.Text = msParcels
+                                                                         ctl.btnAssociate.PerformClick()
+                                                                         ctl.edtWorkflow.Text = msRoads
+                                                                         ctl.btnAssociate.PerformClick()
+                                                                         ctl.btnClose.PerformClick()
+                                                                     End Sub)
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+                Assert.Equal(1, answerer.Seen.Count)
+            End Using
+        End Using
+        Assert.Equal(msParcels & "," & msRoads, ReadProfile().ReadString("City.mxd"))
+    End Sub
+
+    <Fact>
+    Public Sub ExportedAssociations_ImportAgainUnchanged()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads)
+        Dim sExport As String = Path.Combine(msHome, "exported.xml")
+        Dim sListed As New List(Of String)
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If TypeOf f Is frmAssociate Then
+                                                         Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                         Dim listed As Action = Sub() sListed.Add(String.Join(";", ctl.lstMXD.Items.Cast(Of Object)()) & "=" & String.Join(";", ctl.lstWorkflows.Items.Cast(Of Object)()))
+                                                         Return Later(f, Sub()
+                                                                             ctl.btnExport.PerformClick()
+                                                                             ctl.btnRemoveAll.PerformClick()
+                                                                             listed()
+                                                                             ctl.btnImport.PerformClick()
+                                                                             listed()
+                                                                             ctl.btnClose.PerformClick()
+                                                                         End Sub)
+                                                     ElseIf TypeOf f Is frmImportExportAssociations Then
+                                                         Dim frm As frmImportExportAssociations = DirectCast(f, frmImportExportAssociations)
+                                                         Return Later(f, Sub()
+                                                                             frm.btnSelectAll.PerformClick()
+                                                                             frm.btnImportExport.PerformClick()
+                                                                             ' Export leaves the form open.
+                                                                             If frm.SelectedItems Is Nothing Then frm.btnClose.PerformClick()
+                                                                         End Sub)
+                                                     ElseIf FileDialogOf(f) IsNot Nothing Then
+                                                         Return Later(f, Sub() ChooseFile(FileDialogOf(f), sExport))
+                                                     End If
+                                                     Return DialogResult.Yes
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(msParcels & "," & msRoads, ConfigParameters.ReadFromXMLFile("Associations", sExport).ReadString("City.mxd"))
+        Assert.Equal({"=", "City.mxd=" & msParcels & " ;" & msRoads & " "}, sListed)
+        Assert.Equal(msParcels & "," & msRoads, ReadProfile().ReadString("City.mxd"))
+    End Sub
+
+    <Fact>
+    Public Sub Remove_DropsTheSelectedWorkflows_OrTheWholeMapWhenNoneIsSelected()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads, "Harbour.mxd", msRoads)
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If Not TypeOf f Is frmAssociate Then Return DialogResult.OK
+                                                     Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                     Return Later(f, Sub()
+                                                                         ctl.lstMXD.SelectedIndices.Clear()
+                                                                         ctl.lstMXD.SelectedIndices.Add(0)
+                                                                         ctl.lstWorkflows.SelectedIndices.Add(0)
+                                                                         ctl.btnRemove.PerformClick()
+                                                                         ctl.lstMXD.SelectedIndices.Clear()
+                                                                         ctl.lstMXD.SelectedIndices.Add(1)
+                                                                         ctl.btnRemove.PerformClick()
+                                                                         ctl.btnClose.PerformClick()
+                                                                     End Sub)
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(msRoads, ReadProfile().ReadString("City.mxd"))
+        Assert.False(ReadProfile().HasParameter("Harbour.mxd"))
+    End Sub
+
+    <Fact>
+    Public Sub AutoLoadWorkflows_OpensEveryWorkflowLinkedToTheMap()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads)
+        TAConfig.Instance.AutoLoadWorkflows = True
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+            Assert.True(host.TA.AutoLoadWorkflows(Path.Combine(msHome, "elsewhere", "City.mxd"), True))
+            Assert.Equal("Parcels,Roads", Roots(host))
+            Assert.Empty(answerer.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoLoadWorkflows_MissingWorkflowFile_IsReportedAndTheRestOpen()
+        Dim sMissing As String = Path.Combine(msHome, "Gone.xml")
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & sMissing & "," & msRoads)
+        TAConfig.Instance.AutoLoadWorkflows = True
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+            Assert.True(host.TA.AutoLoadWorkflows("City.mxd", True))
+            Assert.Equal("Parcels,Roads", Roots(host))
+            Assert.Equal(1, answerer.Seen.Count)
+            Assert.Contains(sMissing, answerer.Seen(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoLoadWorkflows_SwitchedOffOrNoLink_OpensNothingAndSaysSo()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels)
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+            TAConfig.Instance.AutoLoadWorkflows = False
+            Assert.False(host.TA.AutoLoadWorkflows("City.mxd", True))
+            TAConfig.Instance.AutoLoadWorkflows = True
+            Assert.False(host.TA.AutoLoadWorkflows("Harbour.mxd", True))
+            Assert.Equal("", Roots(host))
+            Assert.Equal(2, answerer.Seen.Count)
+            Assert.Contains("City.mxd", answerer.Seen(0))
+            Assert.Contains("Harbour.mxd", answerer.Seen(1))
+        End Using
+    End Sub
 
     <Fact>
     Public Sub UserProfile_MissingHere_IsTakenFromTheNewestEarlierVersionWithoutOverwriteStyles()
@@ -85,6 +222,72 @@ Public Class AssociationTests
             Assert.Equal(sVersion, p.ReadString("version"))
             Assert.False(p.HasParameter("OverwriteStyles"))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub OverwriteStyles_DoNotShowAgain_IsKeptInTheProfileAndNotAskedAgain()
+        Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
+        Dim sStyle As String = "Assoc " & Guid.NewGuid().ToString("N")
+        Dim sFlow As String = Path.Combine(msHome, "Flow.xml")
+        File.WriteAllText(sFlow, File.ReadAllText(msParcels).Replace("<name>Parcels</name>", "<name>Parcels</name><style>" & sStyle & "</style>"))
+        Dim pList As New StepInfoStyleList()
+        pList.Add(ReadWriteStepInfoStyle.MakeStyle(sStyle, False, New Drawing.Bitmap(16, 16), Nothing, Nothing))
+        pList(0).FontColor = Drawing.Color.Blue
+        ReadWriteStepInfoStyle.ExportStylesToFile(pList, Path.Combine(msHome, "Flow." & StyleManager.TaskManagerStyleExt))
+        Dim iAsked As Integer = 0
+        Try
+            For i As Integer = 1 To 2
+                ' The user's own style of that name differs from the workflow's each time.
+                Dim pOwn As StepInfoStyle = ReadWriteStepInfoStyle.MakeStyle(sStyle, False, New Drawing.Bitmap(16, 16), Nothing, Nothing)
+                pOwn.FontColor = Drawing.Color.Red
+                pManager.SaveStyle(pOwn)
+                Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+                    Using answerer As New DialogAnswerer(Function(f)
+                                                             If TypeOf f Is frmOverwriteStyles Then
+                                                                 iAsked += 1
+                                                                 DirectCast(f, frmOverwriteStyles).chkDoNotShow.Checked = True
+                                                             End If
+                                                             Return DialogResult.OK
+                                                         End Function)
+                        host.TA.OpenWorkflow(sFlow)
+                        Assert.Equal("Parcels", Roots(host))
+                    End Using
+                End Using
+            Next
+            Assert.Equal(1, iAsked)
+            Assert.True(ReadProfile().HasParameter("OverwriteStyles"))
+        Finally
+            pManager.RemoveStyle(pManager.FindStyle(sStyle))
+            pManager.ResetSessionStyleLists()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChooseWorkflow_NextTimeStartsInTheFolderLastUsed()
+        Dim sStartedIn As String = Nothing
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using answerer As New DialogAnswerer(Function(f)
+                                                     If TypeOf f Is frmAssociate Then
+                                                         Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                                         Return Later(f, Sub()
+                                                                             ctl.btnWorkflow.PerformClick()
+                                                                             ctl.btnClose.PerformClick()
+                                                                         End Sub)
+                                                     End If
+                                                     Dim dlg As FileDialog = FileDialogOf(f)
+                                                     If dlg Is Nothing Then Return DialogResult.OK
+                                                     If sStartedIn Is Nothing Then
+                                                         sStartedIn = ""
+                                                         Return Later(f, Sub() ChooseFile(dlg, msRoads))
+                                                     End If
+                                                     sStartedIn = dlg.InitialDirectory
+                                                     Return DialogResult.Cancel
+                                                 End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+                host.TA.mnuAssociateWorkflow.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(Path.GetDirectoryName(msRoads), sStartedIn.TrimEnd(Path.DirectorySeparatorChar))
     End Sub
 
 End Class
