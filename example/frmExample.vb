@@ -27,6 +27,9 @@ Public Class frmExample
     <STAThread()> _
     Public Shared Sub Main(ByVal sArgs() As String)
         Application.EnableVisualStyles()
+        ' As a map application does, report an error in a command and go on (under Mono the
+        ' WebBrowser has no print dialog, so the control's Print button throws).
+        AddHandler Application.ThreadException, Sub(sender, e) MsgBox(e.Exception.Message, MsgBoxStyle.Exclamation)
         Application.Run(New frmExample(sArgs))
     End Sub
 
