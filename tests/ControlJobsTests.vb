@@ -31,6 +31,13 @@ Public Class ControlJobsTests
         Return host.TA.Steps.Cast(Of StepInfo)().Single(Function(s) s.Name = sText).TreeNode
     End Function
 
+    ''' <summary>
+    ''' The control's tooltip popup of that name (a private field).
+    ''' </summary>
+    Private Shared Function TooltipOf(ByVal host As TestHost, ByVal sName As String) As Form
+        Return GetType(TaskAssistant).GetProperty(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(host.TA)
+    End Function
+
     Private Shared Function Drop(ByVal host As TestHost, ByVal data As DataObject) As DragDropEffects
         Dim e As New DragEventArgs(data, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.None)
         Raise(host.TA.tvwsteps, "OnDragEnter", e)
@@ -91,10 +98,30 @@ Public Class ControlJobsTests
             AddHandler host.TA.ShowStepHelp, Sub(sender, e) pAsked.Add(e.StepInfo.Name)
             Raise(host.TA.tvwsteps, "OnNodeMouseHover", New TreeNodeMouseHoverEventArgs(NodeOf(host, "Edit parcels")))
             Assert.Equal({"Edit parcels"}, pAsked)
-            Dim frm As Esri.Apf.Windows.InfoForm = GetType(TaskAssistant).GetProperty("frmDescTooltip",
-                Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(host.TA)
+            Dim frm As Esri.Apf.Windows.InfoForm = TooltipOf(host, "frmDescTooltip")
             Assert.True(frm.Visible)
             Assert.Equal("Workflow for editing parcel boundaries.", frm.Message)
+            host.TA.HideTooltips(True)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HoverOverAnIgnoredStep_ShowsWhyItIsDisabled_ThenItsDescription()
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly)
+            host.TA.OpenWorkflow(TestHost.DataFile("TwoRoots.xml"))
+            host.TA.ShowTooltips = True
+            host.TA.EnforceStepOrder = True
+            Raise(host.TA.tvwsteps, "OnNodeMouseHover", New TreeNodeMouseHoverEventArgs(NodeOf(host, "Edit boundaries")))
+            Dim frmStatus As Esri.Apf.Windows.TimerForm = TooltipOf(host, "frmStatusTooltip")
+            Dim frmDesc As Esri.Apf.Windows.InfoForm = TooltipOf(host, "frmDescTooltip")
+            Assert.True(frmStatus.Visible)
+            Assert.Equal(Res.sStepDisabledNotExecuted & vbNewLine & vbNewLine & Res.sStepDisabledEnforceOrder, frmStatus.Message)
+            Assert.False(frmDesc.Visible)
+            ' The status tooltip hides itself after a while; the description takes its place.
+            frmStatus.Hide()
+            Application.DoEvents()
+            Assert.True(frmDesc.Visible)
+            Assert.Equal("Move vertices to the surveyed positions.", frmDesc.Message)
             host.TA.HideTooltips(True)
         End Using
     End Sub
