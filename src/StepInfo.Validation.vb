@@ -28,12 +28,15 @@ Partial Public Class StepInfo
     ''' step's data frame, a layer it lacks (badLayer), a target layer or subtype it lacks when
     ''' editing without templates (badTargetLayer), a template that is not one of its templates
     ''' when editing with templates (badTemplate). Warnings, for the designer: no description
-    ''' (BadDesignDescription), a step without children that does nothing (BadDesignConfig), a step
-    ''' with children that carries commands, tools or map properties (BadDesignParentConfig).
-    ''' Returns "" when nothing was found, else one line per finding.
+    ''' (BadDesignDescription), a step below the root without child steps that does nothing
+    ''' (BadDesignConfig), a step with child steps that carries commands, tools or map properties
+    ''' (BadDesignParentConfig). Read-only steps are not checked. Returns "" when nothing was found,
+    ''' else one line per finding.
     ''' </summary>
     Public Function Validate(ByVal bUsingEditTemplates As Boolean, ByVal bUsingClassicSnapping As Boolean) As String
         Me.ResetValidationItems()
+        ' A read-only step (a line about unsupported elements) is not part of the workflow.
+        If Me.ReadOnly Then Return ""
         Dim pConfig As StepConfiguration = StepConfiguration.Instance
 
         If Me.DataFrame <> "" AndAlso Not ContainsName(pConfig.GetDataFrameNames, Me.DataFrame) Then
@@ -79,7 +82,11 @@ Partial Public Class StepInfo
         End If
         ' The root of a workflow is left out of the configuration rule: it stands for the workflow.
         If Me.TreeNode IsNot Nothing Then
-            If Me.TreeNode.Nodes.Count > 0 Then
+            Dim bHasChildSteps As Boolean = False
+            For Each nChild As TreeNode In Me.TreeNode.Nodes
+                If Not CType(nChild.Tag, StepInfo).ReadOnly Then bHasChildSteps = True
+            Next
+            If bHasChildSteps Then
                 If Me.HasConfiguration() Then
                     Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.BadDesignParentConfig, _
                         "The step has child steps and also commands, tools or map properties.", ""))

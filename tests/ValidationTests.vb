@@ -70,6 +70,9 @@ Public Class ValidationTests
         Assert.Equal("BadDesignParentConfig", Findings("Parent with layers"))
         Assert.Equal("", Findings("Child"))
         Assert.Equal("", Findings("Map checks"))
+        ' Read-only lines about its unsupported template are neither findings nor child steps.
+        Assert.Equal("", Findings("Draw with a template"))
+        Assert.True(FindStep("Draw with a template").TreeNode.Nodes.Count > 0)
 
         Dim frm As frmValidate = ValidationForm()
         Assert.True(frm.Visible)
