@@ -128,7 +128,7 @@ Friend Class WorkflowReader
         If Not node Is Nothing Then Return True
 
         ' Starting in 10.1 beta 1 commands must not start with these
-        sXPath = "//arcmapcmditem[starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.MeasureTool') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.FindCommand') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.IdentifyTool')]"
+        sXPath = "//arcmapcmditem[starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.MeasureTool') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.Findcommand') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.IdentifyTool')]"
         node = domWorkflow.SelectSingleNode(sXPath)
         If Not node Is Nothing Then Return True
 
@@ -229,7 +229,7 @@ Friend Class WorkflowReader
                 Return True
             End If
             ' Starting in 10.1 beta 1 commands must not start with these
-            sXPath = "//arcmapcmditem[starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.MeasureTool') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.FindCommand') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.IdentifyTool')]"
+            sXPath = "//arcmapcmditem[starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.MeasureTool') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.Findcommand') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.IdentifyTool')]"
             nodeIter = nav.Select(sXPath)
             If Not nodeIter Is Nothing And nodeIter.Count > 0 Then
                 Return True

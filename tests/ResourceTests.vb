@@ -65,6 +65,16 @@ Public Class ResourceTests
     End Sub
 
     <Fact>
+    Public Sub OldWorkflow_WithOnlyARetiredFindCommand_IsUpgraded()
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), "FindCommand.xml")
+        File.WriteAllText(sFile, "<?xml version=""1.0""?><root><root_task><name>Find</name>" &
+                          "<arcmapcmditem>esriArcMapUI.FindCommand;Tools;Find</arcmapcmditem></root_task></root>")
+        Dim sXml As String = New WorkflowReader().ReadWorkflowFile(sFile)
+        Assert.Contains("<name>Find</name>", sXml)
+        Assert.DoesNotContain("arcmapcmditem", sXml)
+    End Sub
+
+    <Fact>
     Public Sub AboutBox_OpensWithTheEmbeddedImageAndTheVersion()
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             Dim pImage As Image = Nothing

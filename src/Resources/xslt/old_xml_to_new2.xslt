@@ -32,7 +32,7 @@
   <xsl:template match="arcmapcmditem[starts-with(normalize-space(translate(.,'CS','cs')),'esricore.') or starts-with(normalize-space(translate(.,'CS','cs')),'esrisurveycore.')]"/>
 
   <!-- Commands that steps can no longer run. -->
-  <xsl:template match="arcmapcmditem[starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.MeasureTool') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.FindCommand') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.IdentifyTool')]"/>
+  <xsl:template match="arcmapcmditem[starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.MeasureTool') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.Findcommand') or starts-with(normalize-space(translate(.,'CS','cs')),'esriArcMapUI.IdentifyTool')]"/>
   <xsl:template match="arcmapcmditem[starts-with(normalize-space(.),'TamChangeArcMapTOC.CParameterCmd')]"/>
   <xsl:template match="arcmapcmditem[starts-with(normalize-space(.),'esriArcMapUI.SelectFeaturesTool.1;Selection;Select Features') or starts-with(normalize-space(.),'esriArcMapUI.DataGraphOptionsMenuItem.5')]"/>
 
