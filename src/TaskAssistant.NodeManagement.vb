@@ -530,7 +530,7 @@ Partial Public Class TaskAssistant
             Log("SaveWorkflow: User picked '" & sFile & "'")
 
             ' The chosen folder is remembered as the starting folder for the next workflow dialog.
-            TaskAssistantControlGlobal.LastUsedWorkflowPath = FileName.GetPathFromFile(sFile, False)
+            If sFile.Length > 0 Then TaskAssistantControlGlobal.LastUsedWorkflowPath = FileName.GetPathFromFile(sFile, False)
         Else
             'flag is not set, the user hasn't specified save as, and have a workflow file previously saved or opened
             'write to the name of the workflow file used.

@@ -127,6 +127,19 @@ Public Class ControlJobsTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsCancelled_KeepsTheFolderLastUsed()
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            host.TA.OpenWorkflow(TestHost.DataFile("TwoRoots.xml"))
+            Dim sFolder As String = Path.GetDirectoryName(TestHost.DataFile("TwoRoots.xml"))
+            TaskAssistantControlGlobal.LastUsedWorkflowPath = sFolder
+            Using answerer As New DialogAnswerer(DialogResult.Cancel)
+                host.TA.SaveWorkflow(True, False)
+            End Using
+            Assert.Equal(sFolder, TaskAssistantControlGlobal.LastUsedWorkflowPath)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ResetWorkflow_FromTheMenu_ClearsExecutedSteps()
         Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly)
             host.TA.OpenWorkflow(TestHost.DataFile("TwoRoots.xml"))
