@@ -515,9 +515,9 @@ Public Class ctlAssociate
     Private Property MXDWithPath() As String
         Get
             Dim sMXD As String = edtMXD.Text()
-            'Do we have extension?
-            Dim idx As Integer = sMXD.IndexOf(".mxd")
-            If idx < 0 Then sMXD &= ".mxd"
+            'Do we have extension? (in any case; it is stored in lower case, as AutoLoadWorkflows looks it up)
+            Dim idx As Integer = sMXD.ToLower.IndexOf(".mxd")
+            If idx < 0 Then sMXD &= ".mxd" Else sMXD = sMXD.Remove(idx, 4).Insert(idx, ".mxd")
             Return sMXD
         End Get
         Set(ByVal Value As String)

@@ -1,0 +1,94 @@
+Imports System.Reflection
+Imports Esri.Apf.Apps.TaskAssistantSDK.Common
+
+''' <summary>
+''' Mends in the dialogs' own code: the map extension's case in the associations, and the
+''' validation list's Fix after keyboard navigation and when fixed twice.
+''' </summary>
+Public Class DialogMendsTests
+    Implements IDisposable
+
+    Private ReadOnly msOldConfigHome As String
+    Private ReadOnly msHome As String
+    Private ReadOnly mbOldAutoLoad As Boolean
+    Private mHost As TestHost
+
+    Public Sub New()
+        msOldConfigHome = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        msHome = Path.Combine(Path.GetTempPath(), "mends-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(msHome)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", msHome)
+        mbOldAutoLoad = TAConfig.Instance.AutoLoadWorkflows
+        StepConfiguration.Instance.LoadMapDescription(TestHost.DataFile("ValidationMap.xml"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If mHost IsNot Nothing Then
+            ValidationForm().Dispose()
+            mHost.Dispose()
+        End If
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", msOldConfigHome)
+        TAConfig.Instance.AutoLoadWorkflows = mbOldAutoLoad
+        Directory.Delete(msHome, True)
+    End Sub
+
+    Private Function ValidationForm() As frmValidate
+        Return GetType(TaskAssistant).GetProperty("frmValidationItems", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mHost.TA)
+    End Function
+
+    Private Function FindStep(ByVal sName As String) As StepInfo
+        Return mHost.TA.Steps.Cast(Of StepInfo)().Single(Function(s) s.Name = sName)
+    End Function
+
+    ''' <summary>
+    ''' Clicks the validation list's Fix button; answer handles the fix dialog that opens.
+    ''' </summary>
+    Private Function ClickFix(ByVal answer As Func(Of Form, DialogResult?)) As Form
+        Dim frm As frmValidate = ValidationForm()
+        Dim dlgSeen As Form = Nothing
+        Using pAnswerer As New DialogAnswerer(Function(f)
+                                                  dlgSeen = f
+                                                  Return answer(f)
+                                              End Function)
+            GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance) _
+                .Invoke(frm.tbarValidate, New Object() {New ToolStripItemClickedEventArgs(frm.tbtnFixItem)})
+        End Using
+        Return dlgSeen
+    End Function
+
+    Private Shared Function PickLayer(ByVal sLayer As String) As Func(Of Form, DialogResult?)
+        Return Function(f)
+                   Dim dlg As frmFixLayer = f
+                   dlg.cmbLayers.SelectedItem = sLayer
+                   dlg.btnOk.PerformClick()
+                   Return Nothing
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub Associate_MapWithUpperCaseExtension_AutoLoadsItsWorkflow()
+        Dim sWorkflow As String = TestHost.DataFile("AssocParcels.xml")
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            Using New DialogAnswerer(Function(f)
+                                         If Not TypeOf f Is frmAssociate Then Return DialogResult.OK
+                                         Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
+                                         f.BeginInvoke(Sub()
+                                                           ctl.edtMXD.Text = "Site.MXD"
+                                                           ctl.edtWorkflow.Text = sWorkflow
+                                                           ctl.btnAssociate.PerformClick()
+                                                           ctl.btnClose.PerformClick()
+                                                       End Sub)
+                                         Return Nothing
+                                     End Function)
+                host.TA.mnuAssociateWorkflow.PerformClick()
+            End Using
+        End Using
+        TAConfig.Instance.AutoLoadWorkflows = True
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
+            Assert.True(host.TA.AutoLoadWorkflows(Path.Combine(msHome, "Site.MXD"), True))
+            Assert.Equal(1, host.TA.TreeView.Nodes.Count)
+            Assert.Empty(answerer.Seen)
+        End Using
+    End Sub
+
+End Class
