@@ -341,8 +341,11 @@ Public Class frmValidate
                     strNewItem = iFixLayer.GetNewLayer(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame))
                     If strNewItem.Length > 0 Then
                         Dim iOldLayerInfo As LayerInfo = Nothing
-                        For Each iOldLayerInfo In curStepInfo.LayerInfo
-                            If iOldLayerInfo.Name.ToLower.CompareTo(strOldItem.ToLower) = 0 Then Exit For
+                        For Each iLayerInfo As LayerInfo In curStepInfo.LayerInfo
+                            If iLayerInfo.Name.ToLower.CompareTo(strOldItem.ToLower) = 0 Then
+                                iOldLayerInfo = iLayerInfo
+                                Exit For
+                            End If
                         Next
                         If iOldLayerInfo Is Nothing = False Then
                             Dim iNewLayerInfo As LayerInfo = _

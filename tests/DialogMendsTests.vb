@@ -91,4 +91,17 @@ Public Class DialogMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ValidationList_LayerFixedTwice_LeavesTheFirstReplacement()
+        mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
+        mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
+        mHost.TA.ValidateNodes()
+        ValidationForm().SelectStep(FindStep("Show layers"))
+        ClickFix(PickLayer("Parcels"))
+        ' The list still shows the missing layer until the workflow is validated again.
+        ClickFix(PickLayer("Roads"))
+
+        Assert.Equal("Roads,Parcels", String.Join(",", FindStep("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
+    End Sub
+
 End Class
