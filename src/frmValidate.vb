@@ -155,9 +155,11 @@ Public Class frmValidate
         If e.Node Is Nothing Then
             Exit Sub
         End If
-        ' Only mouse selections are handled here. The selection assigned in SelectStep arrives
-        ' with another action and is ignored, so it does not loop back into SelectStep.
-        If e.Action = TreeViewAction.ByMouse Then
+        ' Only mouse selections, and arrow keys onto an item, are handled here. The selection
+        ' assigned in SelectStep arrives with another action and is ignored, so it does not loop
+        ' back into SelectStep. A step node reached by the keys is left selected (moving it to its
+        ' first item would keep the Up key from passing it).
+        If e.Action = TreeViewAction.ByMouse OrElse (e.Action = TreeViewAction.ByKeyboard AndAlso e.Node.Parent IsNot Nothing) Then
             Dim itemSelected As Integer
             Dim stepSelected As Integer
             Dim selStep As TreeNode

@@ -92,6 +92,27 @@ Public Class DialogMendsTests
     End Sub
 
     <Fact>
+    Public Sub ValidationList_FixAfterArrowKeys_OpensTheFixOfTheItemSelected()
+        mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
+        mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
+        mHost.TA.ValidateNodes()
+        Dim tvw As TreeView = ValidationForm().tvwStepItems
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        ' Mono hands the action (here ByKeyboard) to BeforeSelect only and raises AfterSelect with
+        ' Unknown; AfterSelect is raised again with it, as Windows raises it.
+        Dim eAction As TreeViewAction = TreeViewAction.Unknown
+        AddHandler tvw.BeforeSelect, Sub(s, e) eAction = e.Action
+        ' Down from the first item, over the step nodes, to the item of "Show layers".
+        Do Until tvw.SelectedNode.Parent IsNot Nothing AndAlso tvw.SelectedNode.Parent.Text = "Show layers"
+            GetType(TreeView).GetMethod("OnKeyDown", flags).Invoke(tvw, New Object() {New KeyEventArgs(Keys.Down)})
+            GetType(TreeView).GetMethod("OnAfterSelect", flags).Invoke(tvw, New Object() {New TreeViewEventArgs(tvw.SelectedNode, eAction)})
+        Loop
+
+        Assert.IsType(Of frmFixLayer)(ClickFix(PickLayer("Parcels")))
+        Assert.Equal("Roads,Parcels", String.Join(",", FindStep("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
+    End Sub
+
+    <Fact>
     Public Sub ValidationList_LayerFixedTwice_LeavesTheFirstReplacement()
         mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
         mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
