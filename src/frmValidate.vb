@@ -312,13 +312,16 @@ Public Class frmValidate
         Dim itemNode As TreeNode = stepNode.Nodes(mSelItem)
         Dim curStepInfo As StepInfo = CType(stepNode.Tag, StepInfo)
         Dim validateItem As ValidationItem = Nothing
-        For Each validateItem In curStepInfo.ValidationItems
+        For Each iValidateItem As ValidationItem In curStepInfo.ValidationItems
             ' The tree node keeps only the item's text, so the validation item is found again by
             ' comparing text without regard to case.
-            If validateItem.ToStringInternal.ToLower.CompareTo(itemNode.Text.ToLower) = 0 Then
+            If iValidateItem.ToStringInternal.ToLower.CompareTo(itemNode.Text.ToLower) = 0 Then
+                validateItem = iValidateItem
                 Exit For
             End If
         Next
+        ' None when the step was reset since the list was loaded.
+        If validateItem Is Nothing Then Exit Sub
         Dim strNewItem As String = ""
         Select Case validateItem.ValidationType
             Case enumValidationItemType.badDataFrame

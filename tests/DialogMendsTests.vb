@@ -125,4 +125,24 @@ Public Class DialogMendsTests
         Assert.Equal("Roads,Parcels", String.Join(",", FindStep("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
     End Sub
 
+    <Fact>
+    Public Sub ValidationList_FixOfAStepResetSinceValidation_DoesNothing()
+        mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
+        mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
+        mHost.TA.ValidateNodes()
+        ' Reset Step on "Show layers" (run before) forgets its findings; the list still shows them.
+        Dim pStep As StepInfo = FindStep("Show layers")
+        pStep.Status = StepInfo.enumStepStatus.enumStepExecuted
+        mHost.TA.TreeView.SelectedNode = pStep.TreeNode
+        Dim bounds As Drawing.Rectangle = pStep.TreeNode.Bounds
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(mHost.TA.tvwsteps, New Object() {New MouseEventArgs(MouseButtons.Right, 1, bounds.X + 2, bounds.Y + 2, 0)})
+        mHost.TA.mnuResetStep.PerformClick()
+        Assert.Equal(0, pStep.ValidationItems.Count)
+        ValidationForm().SelectStep(pStep)
+
+        Assert.Null(ClickFix(Function(f) DialogResult.Cancel))
+        Assert.Equal("Roads,Rivers", String.Join(",", pStep.LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
+    End Sub
+
 End Class
