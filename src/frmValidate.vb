@@ -391,9 +391,14 @@ Public Class frmValidate
                     Dim newTemplate As StepTemplateInfo = iFixTemplate.GetNewTemplate(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame), StepConfiguration.Instance.GetCompositeTemplates(curStepInfo.DataFrame), curStepInfo.TemplateItem)
                     If Not (newTemplate Is Nothing) Then
                         curStepInfo.ForceProperties = True
-                        curStepInfo.TemplateItem.LayerName = newTemplate.LayerName
-                        curStepInfo.TemplateItem.TemplateName = newTemplate.TemplateName
-                        curStepInfo.ForceProperties = False
+                        ' Lowered again even when the step has lost its template since the list was
+                        ' loaded (moved to the root level) and the assignment throws.
+                        Try
+                            curStepInfo.TemplateItem.LayerName = newTemplate.LayerName
+                            curStepInfo.TemplateItem.TemplateName = newTemplate.TemplateName
+                        Finally
+                            curStepInfo.ForceProperties = False
+                        End Try
                     End If
                 Catch ex As Exception
                 Finally

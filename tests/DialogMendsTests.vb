@@ -145,4 +145,29 @@ Public Class DialogMendsTests
         Assert.Equal("Roads,Rivers", String.Join(",", pStep.LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
     End Sub
 
+    <Fact>
+    Public Sub ValidationList_TemplateFixOfAStepMovedToTheRoot_LeavesForcePropertiesOff()
+        mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
+        mHost.EditTemplates = True
+        mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationTemplates.xml"))
+        mHost.TA.ValidateNodes()
+        ' Moved left to the root level, the step drops its template; the list still shows it.
+        Dim pStep As StepInfo = FindStep("Draw dirt road")
+        mHost.TA.TreeView.SelectedNode = pStep.TreeNode
+        Using New DialogAnswerer(DialogResult.Yes)
+            GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance) _
+                .Invoke(mHost.TA.tbarTaskAssistant, New Object() {New ToolStripItemClickedEventArgs(mHost.TA.tbtnMoveStepLeft)})
+        End Using
+        Assert.Null(pStep.TreeNode.Parent)
+        ValidationForm().SelectStep(pStep)
+
+        ClickFix(Function(f)
+                     Dim dlg As frmFixTemplate = f
+                     dlg.ctrlTemplates.tvwTemplates.SelectedNode = dlg.ctrlTemplates.tvwTemplates.Nodes(1).Nodes(1)
+                     dlg.btnOk.PerformClick()
+                     Return Nothing
+                 End Function)
+        Assert.False(pStep.ForceProperties)
+    End Sub
+
 End Class
