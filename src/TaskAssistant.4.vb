@@ -616,6 +616,7 @@ Public ReadOnly Property Steps(ByVal ipStartStep As StepInfo) As ICollection
       End If
       ' 4.3.09 fix IE 1263
       mbIsDirty = True
+      OnStepUpdated(New StepEventArgs(pStep))
     End If
 
     'sync workflow name and description
