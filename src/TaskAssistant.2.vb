@@ -143,6 +143,7 @@ Partial Public Class TaskAssistant
 
         'Enable checkboxes for the tree view
         tvwsteps.CheckBoxes = True
+        tvwsteps.AttachNodeMouseClickHandler()
 
         'Create the error font
         errFont = New Font(tvwsteps.Font, tvwsteps.Font.Style)

@@ -877,9 +877,7 @@ Public Class MyTreeView
     Private Sub CustomTreeView_NodeMouseClick( _
      ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs)
         ' A click at least 20 pixels left of the label counts as a checkbox click. For example,
-        ' with the label's left edge at 60, a click at X=35 qualifies because 35 <= 40. This only
-        ' runs after AttachNodeMouseClickHandler; until then the flag stays False and every
-        ' double-click toggles.
+        ' with the label's left edge at 60, a click at X=35 qualifies because 35 <= 40.
         nodeLastClickedOnCheckBox = e.X <= e.Node.Bounds.Left - 20
     End Sub
 End Class

@@ -62,4 +62,17 @@ Public Class ControlMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DoubleClick_TogglesTheStep_UnlessTheClickWasOnItsCheckbox()
+        Using host As TestHost = OpenTwoRoots()
+            Dim node As TreeNode = NodeOf(host, "Prepare map")
+            host.TA.TreeView.SelectedNode = node
+            For Each iOffset As Integer In {2, -25}
+                Invoke(host.TA.tvwsteps, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, node.Bounds.Left + iOffset, node.Bounds.Top + 2))
+                Invoke(host.TA.tvwsteps, "WndProc", Message.Create(host.TA.tvwsteps.Handle, &H203, IntPtr.Zero, IntPtr.Zero))
+                Assert.False(node.IsExpanded)
+            Next
+        End Using
+    End Sub
+
 End Class
