@@ -319,7 +319,11 @@ Partial Public Class TaskAssistant
                 End If
                 OnBeginLoadWorkflowXML(New WorkflowXMLEventArgs(sWorkflowXML, bAppend))
                 LogEvents = False
-                mWorkflowReader.LoadWorkflowXML(tNodeStart, tNodeSibling, sWorkflowXML, bAppend)
+                If tNodeStart Is Nothing AndAlso tNodeSibling Is Nothing Then
+                    mWorkflowReader.LoadWorkflowXML(sWorkflowXML, bAppend)
+                Else
+                    mWorkflowReader.LoadWorkflowXML(tNodeStart, tNodeSibling, sWorkflowXML, bAppend)
+                End If
                 LogEvents = bLogEvents
                 OnEndLoadWorkflowXML(New WorkflowXMLEventArgs(sWorkflowXML, bAppend))
             Catch excpt As ApplicationException
@@ -338,7 +342,7 @@ Partial Public Class TaskAssistant
                 Dim iNextRootStep As Int32 = 0
                 If tnodeStartOfLoad Is Nothing Then
                     'not appending ... look at root level siblings, find first root-level step
-                    sNextStep = CType(tvwsteps.Nodes(0).Tag, StepInfo)
+                    If tvwsteps.Nodes.Count > 0 Then sNextStep = CType(tvwsteps.Nodes(0).Tag, StepInfo)
                 Else
                     'appending ... look for next sibling step being read as start of load operation
                     Dim iRootIdx = tvwsteps.Nodes.IndexOf(tnodeStartOfLoad)

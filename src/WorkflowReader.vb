@@ -507,7 +507,7 @@ Friend Class WorkflowReader
         mta.WorkflowItem.LastSaved = sDate
     End Sub
 
-    Private Sub LoadWorkflowXML(ByVal sWorkflowXML As String, ByVal bAppend As Boolean)
+    Friend Sub LoadWorkflowXML(ByVal sWorkflowXML As String, ByVal bAppend As Boolean)
 
         Dim sFirstNode As String = ReadFirstNodeXML(sWorkflowXML)
         Dim sContent As String = ReadWorkflowXML(sWorkflowXML, sFirstNode)

@@ -75,4 +75,17 @@ Public Class ControlMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OpenWorkflowXML_UpgradesAnOldFormat_AndReportsAnInvalidOne()
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.OK)
+            host.TA.OpenWorkflowXML("<?xml version=""1.0""?><root><other/></root>")
+            Assert.Equal("", host.TreeText())
+            Assert.Equal(1, answerer.Seen.Count)
+            host.TA.OpenWorkflowXML(File.ReadAllText(TestHost.DataFile("OldFormat.xml")))
+            host.TA.TreeView.ExpandAll()
+            Assert.Equal("Old workflow" & vbLf & "  Old step" & vbLf, host.TreeText())
+            Assert.Equal(1, answerer.Seen.Count)
+        End Using
+    End Sub
+
 End Class
