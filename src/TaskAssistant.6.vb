@@ -459,7 +459,9 @@ Partial Public Class TaskAssistant
                     Call ReadWorkflowFromXML(pTargetNode, pRootNode, s, True)
 
                     'If parent is nothing then we dropped the step to root
-                    If pTargetNode Is Nothing Then
+                    If pTargetNode Is Nothing AndAlso s.IndexOf("<root_task>") <> -1 Then
+                        ' A copied root (root_task) was read as a new root with all its children.
+                    ElseIf pTargetNode Is Nothing Then
                         'Need to update which node is root of which layer.
                         Call tvwsteps.Refresh() 'Need to refresh here to get most current node collection.
                         Dim pRootStepNode As TreeNode = Nothing

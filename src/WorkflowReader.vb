@@ -584,8 +584,8 @@ Friend Class WorkflowReader
             tNodeStart = Nothing
         End If
 
-        ' populate the workflow item
-        mta.WorkflowItem.PopulateFromWorkflowXmlNode(domWorkflow.DocumentElement)
+        ' populate the workflow item, unless steps are pasted under a node of the current workflow
+        If tNodeStart Is Nothing Then mta.WorkflowItem.PopulateFromWorkflowXmlNode(domWorkflow.DocumentElement)
 
         If rootNodes.Count > 0 Then
             ' In the root_task layout, tNodeSibling is ignored and every root_task is appended

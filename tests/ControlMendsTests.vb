@@ -88,4 +88,21 @@ Public Class ControlMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PasteStepWithChildren_KeepsTheWorkflowSettings_AndACopiedRootWhole()
+        Using host As TestHost = OpenTwoRoots(), answerer As New DialogAnswerer(DialogResult.Yes)
+            RightClick(host, "Quality control")
+            host.TA.mnuCopyStep.PerformClick()
+            WaitFor(Function() host.TA.mnuPasteStepChildren.Enabled)
+            RightClick(host, "Edit boundaries")
+            host.TA.mnuPasteStepChildren.PerformClick()
+            Assert.True(host.TA.WorkflowItem.LogHistory)
+            RightClick(host, Nothing)
+            host.TA.mnuPasteStepChildren.PerformClick()
+            host.TA.TreeView.ExpandAll()
+            Assert.Equal(sTwoRootsTree.Replace("  Edit boundaries" & vbLf, "  Edit boundaries" & vbLf & "  Quality control" & vbLf & "    Buffer edited parcels" & vbLf) &
+                         "Quality control" & vbLf & "  Buffer edited parcels" & vbLf, host.TreeText())
+        End Using
+    End Sub
+
 End Class
