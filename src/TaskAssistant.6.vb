@@ -371,7 +371,7 @@ Partial Public Class TaskAssistant
         mNodeCut = tvwsteps.SelectedNode
     End Sub
 
-    Private Sub CopyWorkflow(ByVal bCopyAll As Boolean)
+    Private Sub CopyWorkflow(ByVal bCopyAll As Boolean, Optional ByVal bUseSelectedNode As Boolean = False)
         If Me.Mode <> enumTAMode.modeDesign Then
             Return
         End If
@@ -380,9 +380,11 @@ Partial Public Class TaskAssistant
         Call ClearCutNode()
         Dim s As String
         If bCopyAll Then
-            ' Copy-all passes Nothing instead of a node. Otherwise the node under the last
-            ' recorded mouse point is serialized.
+            ' Copy-all passes Nothing instead of a node. Otherwise the selected node (toolbar) or
+            ' the node under the last recorded mouse point (context menu) is serialized.
             s = WriteWorkflowToString(Nothing)
+        ElseIf bUseSelectedNode Then
+            s = WriteWorkflowToString(tvwsteps.SelectedNode)
         Else
             s = WriteWorkflowToString(tvwsteps.GetNodeAt(mptMouse))
         End If

@@ -202,9 +202,9 @@ Partial Public Class TaskAssistant
             'Saves the workflow file
             SaveWorkflow(False, True)
         ElseIf e.ClickedItem Is tbtnCopyStep Then
-            mnuCopyStep.PerformClick()
+            CopyWorkflow(False, True)
         ElseIf e.ClickedItem Is tbtnPasteStep Then
-            mnuPasteStep.PerformClick()
+            PasteWorkflow(False, TaskAssistant.enumPasteSteps.enumPasteSingleStep, True)
         ElseIf e.ClickedItem Is tbtnMoveStepLeft Then
             If Me.tvwsteps.SelectedNode Is Nothing Then Return
             If Me.tvwsteps.SelectedNode.Parent Is Nothing Then

@@ -105,4 +105,18 @@ Public Class ControlMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ToolbarCopyAndPasteStep_UseTheSelectedStep()
+        Using host As TestHost = OpenTwoRoots()
+            RightClick(host, "Edit boundaries")
+            host.TA.TreeView.SelectedNode = NodeOf(host, "Buffer edited parcels")
+            ToolbarClick(host, host.TA.tbtnCopyStep)
+            WaitFor(Function() host.TA.mnuPasteStep.Enabled)
+            host.TA.TreeView.SelectedNode = NodeOf(host, "Zoom to area of interest")
+            ToolbarClick(host, host.TA.tbtnPasteStep)
+            host.TA.TreeView.ExpandAll()
+            Assert.Equal(sTwoRootsTree.Replace("    Zoom to area of interest" & vbLf, "    Zoom to area of interest" & vbLf & "    Buffer edited parcels" & vbLf), host.TreeText())
+        End Using
+    End Sub
+
 End Class
