@@ -119,4 +119,14 @@ Public Class ControlMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DeleteStep_OfAStepNotInTheTree_DoesNothing()
+        Using host As TestHost = OpenTwoRoots(), answerer As New DialogAnswerer(DialogResult.Yes)
+            host.TA.DoDeleteStep(New StepInfo("Loose"))
+            Application.DoEvents()
+            Assert.Empty(answerer.Seen)
+            Assert.Equal(sTwoRootsTree, host.TreeText())
+        End Using
+    End Sub
+
 End Class
