@@ -129,4 +129,17 @@ Public Class ControlMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SavedAuthorWithMarkup_ReadsBack()
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        Using host As TestHost = OpenTwoRoots()
+            host.TA.WorkflowItem.Author = "R&D <QA>"
+            host.TA.SaveWorkflow(sFile)
+        End Using
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.OK)
+            host.TA.OpenWorkflow(sFile)
+            Assert.Equal("R&D <QA>", host.TA.WorkflowItem.Author)
+        End Using
+    End Sub
+
 End Class
