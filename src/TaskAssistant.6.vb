@@ -157,7 +157,7 @@ Partial Public Class TaskAssistant
             If result = MsgBoxResult.Yes Then
                 CloseWorkflow(True)
             End If
-        Else
+        ElseIf pStep.TreeNode IsNot Nothing Then
             DoDeleteStep(pStep.TreeNode)
         End If
     End Sub
@@ -371,7 +371,7 @@ Partial Public Class TaskAssistant
         mNodeCut = tvwsteps.SelectedNode
     End Sub
 
-    Private Sub CopyWorkflow(ByVal bCopyAll As Boolean)
+    Private Sub CopyWorkflow(ByVal bCopyAll As Boolean, Optional ByVal bUseSelectedNode As Boolean = False)
         If Me.Mode <> enumTAMode.modeDesign Then
             Return
         End If
@@ -380,9 +380,11 @@ Partial Public Class TaskAssistant
         Call ClearCutNode()
         Dim s As String
         If bCopyAll Then
-            ' Copy-all passes Nothing instead of a node. Otherwise the node under the last
-            ' recorded mouse point is serialized.
+            ' Copy-all passes Nothing instead of a node. Otherwise the selected node (toolbar) or
+            ' the node under the last recorded mouse point (context menu) is serialized.
             s = WriteWorkflowToString(Nothing)
+        ElseIf bUseSelectedNode Then
+            s = WriteWorkflowToString(tvwsteps.SelectedNode)
         Else
             s = WriteWorkflowToString(tvwsteps.GetNodeAt(mptMouse))
         End If
@@ -459,7 +461,9 @@ Partial Public Class TaskAssistant
                     Call ReadWorkflowFromXML(pTargetNode, pRootNode, s, True)
 
                     'If parent is nothing then we dropped the step to root
-                    If pTargetNode Is Nothing Then
+                    If pTargetNode Is Nothing AndAlso s.IndexOf("<root_task>") <> -1 Then
+                        ' A copied root (root_task) was read as a new root with all its children.
+                    ElseIf pTargetNode Is Nothing Then
                         'Need to update which node is root of which layer.
                         Call tvwsteps.Refresh() 'Need to refresh here to get most current node collection.
                         Dim pRootStepNode As TreeNode = Nothing
