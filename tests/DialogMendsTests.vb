@@ -3,7 +3,7 @@ Imports Esri.Apf.Apps.TaskAssistantSDK.Common
 
 ''' <summary>
 ''' Mends in the dialogs' own code: the map extension's case in the associations, and the
-''' validation list's Fix after keyboard navigation and when fixed twice.
+''' validation list's Fix after keyboard navigation and on findings the step no longer has.
 ''' </summary>
 Public Class DialogMendsTests
     Implements IDisposable
