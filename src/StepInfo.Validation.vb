@@ -41,13 +41,13 @@ Partial Public Class StepInfo
 
         If Me.DataFrame <> "" AndAlso Not ContainsName(pConfig.GetDataFrameNames, Me.DataFrame) Then
             Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.badDataFrame, _
-                "The data frame '" & Me.DataFrame & "' is not in the map.", Me.DataFrame))
+                String.Format(My.Resources.sValidateBadDataFrame, Me.DataFrame), Me.DataFrame))
         Else
             Dim lstLayers As IList = pConfig.GetLayerItems(Me.DataFrame)
             For Each pLayerInfo As LayerInfo In Me.LayerInfo
                 If FindLayer(lstLayers, pLayerInfo.Name) Is Nothing Then
                     Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.badLayer, _
-                        "The layer '" & pLayerInfo.Name & "' is not in the data frame.", pLayerInfo.Name))
+                        String.Format(My.Resources.sValidateBadLayer, pLayerInfo.Name), pLayerInfo.Name))
                 End If
             Next
             If Not bUsingEditTemplates AndAlso Me.TargetLayer IsNot Nothing AndAlso Me.TargetLayer.LayerName <> "" Then
@@ -57,7 +57,7 @@ Partial Public Class StepInfo
                     Dim sTarget As String = Me.TargetLayer.LayerName
                     If Me.TargetLayer.TargetLayerSubtype <> "" Then sTarget = sTarget & "," & Me.TargetLayer.TargetLayerSubtype
                     Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.badTargetLayer, _
-                        "The target layer '" & sTarget & "' is not in the data frame.", sTarget))
+                        String.Format(My.Resources.sValidateBadTargetLayer, sTarget), sTarget))
                 End If
             End If
             If bUsingEditTemplates AndAlso Me.TemplateItem IsNot Nothing AndAlso Me.TemplateItem.TemplateName <> "" Then
@@ -71,14 +71,14 @@ Partial Public Class StepInfo
                 Next
                 If Not bFound Then
                     Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.badTemplate, _
-                        "The template '" & Me.TemplateItem.TemplateName & "' of layer '" & Me.TemplateItem.LayerName & "' is not in the data frame.", Me.TemplateItem.TemplateName))
+                        String.Format(My.Resources.sValidateBadTemplate, Me.TemplateItem.TemplateName, Me.TemplateItem.LayerName), Me.TemplateItem.TemplateName))
                 End If
             End If
         End If
 
         If Me.Description.DescriptionTextLength = 0 Then
             Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.BadDesignDescription, _
-                "The step has no description.", ""))
+                My.Resources.sValidateNoDescription, ""))
         End If
         ' The root of a workflow is left out of the configuration rule: it stands for the workflow.
         If Me.TreeNode IsNot Nothing Then
@@ -89,11 +89,11 @@ Partial Public Class StepInfo
             If bHasChildSteps Then
                 If Me.HasConfiguration() Then
                     Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.BadDesignParentConfig, _
-                        "The step has child steps and also commands, tools or map properties.", ""))
+                        My.Resources.sValidateParentConfigured, ""))
                 End If
             ElseIf Me.TreeNode.Parent IsNot Nothing AndAlso Not Me.HasConfiguration() Then
                 Me.mValidationItems.Add(New ValidationItem(enumValidationItemType.BadDesignConfig, _
-                    "The step has no commands, tools or map properties.", ""))
+                    My.Resources.sValidateNoConfiguration, ""))
             End If
         End If
 

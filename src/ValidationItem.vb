@@ -42,9 +42,9 @@ Public Class ValidationItem
     Public ReadOnly Property ToStringInternal As String
         Get
             If Me.IsError Then
-                Return "Error: " & Me.msValidationMsg
+                Return String.Format(My.Resources.sValidateErrorItem, Me.msValidationMsg)
             Else
-                Return "Warning: " & Me.msValidationMsg
+                Return String.Format(My.Resources.sValidateWarningItem, Me.msValidationMsg)
             End If
         End Get
     End Property

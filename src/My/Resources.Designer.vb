@@ -875,5 +875,59 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property sValidateBadDataFrame() As String
+            Get
+                Return ResourceManager.GetString("sValidateBadDataFrame", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateBadLayer() As String
+            Get
+                Return ResourceManager.GetString("sValidateBadLayer", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateBadTargetLayer() As String
+            Get
+                Return ResourceManager.GetString("sValidateBadTargetLayer", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateBadTemplate() As String
+            Get
+                Return ResourceManager.GetString("sValidateBadTemplate", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateNoDescription() As String
+            Get
+                Return ResourceManager.GetString("sValidateNoDescription", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateParentConfigured() As String
+            Get
+                Return ResourceManager.GetString("sValidateParentConfigured", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateNoConfiguration() As String
+            Get
+                Return ResourceManager.GetString("sValidateNoConfiguration", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateErrorItem() As String
+            Get
+                Return ResourceManager.GetString("sValidateErrorItem", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property sValidateWarningItem() As String
+            Get
+                Return ResourceManager.GetString("sValidateWarningItem", resourceCulture)
+            End Get
+        End Property
+
     End Module
 End Namespace
