@@ -1,9 +1,9 @@
 ' Stand-in for the outside Esri.Apf framework (Esri.Apf.Windows), which can't be had here.
 Namespace Esri.Apf.Windows
     ''' <summary>
-    ''' Watches the clipboard: while monitoring, a timer runs the check it was given and raises
-    ''' ClipboardChanged whenever the check's answer differs from the last one (the first answer
-    ''' is always raised).
+    ''' Watches the clipboard: while monitoring, a timer runs the check it was given whenever the
+    ''' clipboard's content changed, and raises ClipboardChanged whenever the check's answer
+    ''' differs from the last one (the first answer is always raised).
     ''' </summary>
     Public Class ClipboardMonitor
         Inherits System.ComponentModel.Component
@@ -18,6 +18,7 @@ Namespace Esri.Apf.Windows
         Private WithEvents mTimer As New Timer()
         Private mpCheckData As Func(Of Boolean)
         Private mbLastDataOk As Boolean?
+        Private msLastContent As String
 
         Public Sub New(ByVal container As IContainer)
             container.Add(Me)
@@ -48,6 +49,11 @@ Namespace Esri.Apf.Windows
         End Sub
 
         Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+            ' As a clipboard viewer is told of changes only, the check runs when the content changed.
+            Dim pData As IDataObject = Clipboard.GetDataObject()
+            Dim sContent As String = If(pData Is Nothing, "", String.Join("|", pData.GetFormats()) & "|" & CStr(pData.GetData(DataFormats.Text)))
+            If Me.mbLastDataOk.HasValue AndAlso sContent = Me.msLastContent Then Return
+            Me.msLastContent = sContent
             Dim bDataOk As Boolean = Me.mpCheckData()
             If Me.mbLastDataOk.HasValue AndAlso Me.mbLastDataOk.Value = bDataOk Then Return
             Me.mbLastDataOk = bDataOk
