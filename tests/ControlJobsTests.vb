@@ -6,29 +6,12 @@ Imports Res = Esri.Apf.Apps.TaskAssistantSDK.My.Resources.Resources
 ''' </summary>
 Public Class ControlJobsTests
 
-    Private Const sTwoRootsTree As String =
-        "Edit parcels" & vbLf & "  Prepare map" & vbLf & "    Zoom to area of interest" & vbLf & "    Check layer visibility" & vbLf &
-        "  Edit boundaries" & vbLf & "Quality control" & vbLf & "  Buffer edited parcels" & vbLf
-
     Private Const sOneStepXml As String =
         "<?xml version=""1.0""?><root><root_task><name>Pasted</name><task_step><name>Only step</name></task_step></root_task></root>"
-
-    ''' <summary>
-    ''' Calls a control's protected OnXxx method, as Mono's message loop does for a real event.
-    ''' </summary>
-    Private Shared Sub Raise(ByVal target As Object, ByVal sMethod As String, ByVal args As EventArgs)
-        target.GetType().GetMethod(sMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance,
-                                   Nothing, New Type() {args.GetType()}, Nothing).Invoke(target, New Object() {args})
-        Application.DoEvents()
-    End Sub
 
     Private Shared Function Expanded(ByVal host As TestHost) As String
         host.TA.TreeView.ExpandAll()
         Return host.TreeText()
-    End Function
-
-    Private Shared Function NodeOf(ByVal host As TestHost, ByVal sText As String) As TreeNode
-        Return host.TA.Steps.Cast(Of StepInfo)().Single(Function(s) s.Name = sText).TreeNode
     End Function
 
     ''' <summary>
@@ -40,8 +23,8 @@ Public Class ControlJobsTests
 
     Private Shared Function Drop(ByVal host As TestHost, ByVal data As DataObject) As DragDropEffects
         Dim e As New DragEventArgs(data, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.None)
-        Raise(host.TA.tvwsteps, "OnDragEnter", e)
-        If e.Effect = DragDropEffects.Copy Then Raise(host.TA.tvwsteps, "OnDragDrop", e)
+        TestHost.Raise(host.TA.tvwsteps, "OnDragEnter", e)
+        If e.Effect = DragDropEffects.Copy Then TestHost.Raise(host.TA.tvwsteps, "OnDragDrop", e)
         Return e.Effect
     End Function
 
@@ -63,7 +46,7 @@ Public Class ControlJobsTests
             Assert.Equal(DragDropEffects.Copy, Drop(host, files))
             Assert.Equal(DragDropEffects.Copy, Drop(host, New DataObject(DataFormats.Text, sOneStepXml)))
             Assert.Equal(DragDropEffects.None, Drop(host, New DataObject(DataFormats.Text, "Pasted")))
-            Assert.Equal(sTwoRootsTree & "Pasted" & vbLf & "  Only step" & vbLf, Expanded(host))
+            Assert.Equal(TestHost.TwoRootsTree & "Pasted" & vbLf & "  Only step" & vbLf, Expanded(host))
             Assert.Equal(TestHost.DataFile("TwoRoots.xml"), host.TA.WorkflowItem.FileName)
         End Using
     End Sub
@@ -85,7 +68,7 @@ Public Class ControlJobsTests
             Dim item As MenuItem = host.TA.mnuRecentWorkflow.MenuItems(0)
             Assert.EndsWith("TwoRoots.xml", item.Text)
             item.PerformClick()
-            Assert.Equal(sTwoRootsTree, Expanded(host))
+            Assert.Equal(TestHost.TwoRootsTree, Expanded(host))
         End Using
     End Sub
 
@@ -96,7 +79,7 @@ Public Class ControlJobsTests
             host.TA.ShowTooltips = True
             Dim pAsked As New List(Of String)
             AddHandler host.TA.ShowStepHelp, Sub(sender, e) pAsked.Add(e.StepInfo.Name)
-            Raise(host.TA.tvwsteps, "OnNodeMouseHover", New TreeNodeMouseHoverEventArgs(NodeOf(host, "Edit parcels")))
+            TestHost.Raise(host.TA.tvwsteps, "OnNodeMouseHover", New TreeNodeMouseHoverEventArgs(host.NodeOf("Edit parcels")))
             Assert.Equal({"Edit parcels"}, pAsked)
             Dim frm As Esri.Apf.Windows.InfoForm = TooltipOf(host, "frmDescTooltip")
             Assert.True(frm.Visible)
@@ -111,7 +94,7 @@ Public Class ControlJobsTests
             host.TA.OpenWorkflow(TestHost.DataFile("TwoRoots.xml"))
             host.TA.ShowTooltips = True
             host.TA.EnforceStepOrder = True
-            Raise(host.TA.tvwsteps, "OnNodeMouseHover", New TreeNodeMouseHoverEventArgs(NodeOf(host, "Edit boundaries")))
+            TestHost.Raise(host.TA.tvwsteps, "OnNodeMouseHover", New TreeNodeMouseHoverEventArgs(host.NodeOf("Edit boundaries")))
             Dim frmStatus As Esri.Apf.Windows.TimerForm = TooltipOf(host, "frmStatusTooltip")
             Dim frmDesc As Esri.Apf.Windows.InfoForm = TooltipOf(host, "frmDescTooltip")
             Assert.True(frmStatus.Visible)
@@ -149,7 +132,7 @@ Public Class ControlJobsTests
                 pStep.Status = StepInfo.enumStepStatus.enumStepExecuted
                 host.TA.RefreshStep(pStep)
             Next
-            Assert.True(NodeOf(host, "Edit boundaries").Checked)
+            Assert.True(host.NodeOf("Edit boundaries").Checked)
             host.TA.mnuResetWorkflow.PerformClick()
             Assert.All(host.TA.Steps.Cast(Of StepInfo)(), Sub(s)
                                                                Assert.Equal(StepInfo.enumStepStatus.enumNotExecuted, s.Status)
@@ -186,9 +169,9 @@ Public Class ControlJobsTests
                                                       e.StepInfo.Status = StepInfo.enumStepStatus.enumStepExecuted
                                                       host.TA.RefreshStep(e.StepInfo)
                                                   End Sub
-            host.TA.TreeView.SelectedNode = NodeOf(host, "Quality control")
+            host.TA.TreeView.SelectedNode = host.NodeOf("Quality control")
             Application.DoEvents()
-            Assert.True(NodeOf(host, "Quality control").Checked)
+            Assert.True(host.NodeOf("Quality control").Checked)
             host.TA.mnuShowCheckboxes.PerformClick()
             Assert.False(host.TA.tvwsteps.CheckBoxes)
             Assert.Equal(Res.sShowCheckboxes, host.TA.mnuShowCheckboxes.Text)
@@ -200,12 +183,12 @@ Public Class ControlJobsTests
         Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly)
             host.TA.OpenWorkflow(TestHost.DataFile("TwoRoots.xml"))
             host.TA.ShowCheckBoxes = True
-            Dim node As TreeNode = NodeOf(host, "Edit parcels")
+            Dim node As TreeNode = host.NodeOf("Edit parcels")
             Dim e As New TreeViewCancelEventArgs(node, False, TreeViewAction.ByMouse)
-            Raise(host.TA.tvwsteps, "OnBeforeCheck", e)
+            TestHost.Raise(host.TA.tvwsteps, "OnBeforeCheck", e)
             Assert.False(e.Cancel)
             host.TA.ShowAutoCheckOnSelectMenu = False
-            Raise(host.TA.tvwsteps, "OnBeforeCheck", e)
+            TestHost.Raise(host.TA.tvwsteps, "OnBeforeCheck", e)
             Assert.True(e.Cancel)
         End Using
     End Sub
@@ -214,7 +197,7 @@ Public Class ControlJobsTests
     Public Sub ModeSwitching_HidesEditingItems_ThenOpenClose_ThenToolbarAndMenu()
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             Dim ta As TaskAssistant = host.TA
-            Raise(ta.tvwsteps, "OnKeyDown", New KeyEventArgs(Keys.F12 Or Keys.Control))
+            TestHost.Raise(ta.tvwsteps, "OnKeyDown", New KeyEventArgs(Keys.F12 Or Keys.Control))
             Assert.Equal(TaskAssistant.enumTAMode.modeExecuteOnly, ta.Mode)
             Assert.False(ta.mnuNewStep.Visible Or ta.mnuSaveWorkflow.Visible Or ta.tbtnNewStep.Available Or ta.tbtnMoveStepUp.Available)
             Assert.True(ta.mnuOpenWorkflow.Visible And ta.mnuRecentWorkflow.Visible And ta.tbtnOpen.Available And ta.tbtnPrint.Available)
@@ -229,7 +212,7 @@ Public Class ControlJobsTests
             Assert.False(ta.tbarTaskAssistant.Visible)
             Assert.Null(ta.tvwsteps.ContextMenu)
             ' View-only can't be left with the keys.
-            Raise(ta.tvwsteps, "OnKeyDown", New KeyEventArgs(Keys.F12 Or Keys.Control))
+            TestHost.Raise(ta.tvwsteps, "OnKeyDown", New KeyEventArgs(Keys.F12 Or Keys.Control))
             Assert.Equal(TaskAssistant.enumTAMode.modeViewOnly, ta.Mode)
         End Using
     End Sub
@@ -244,7 +227,7 @@ Public Class ControlJobsTests
                 Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(host.TA)
             Try
                 Dim tvw As TreeView = frm.tvwStepItems
-                Dim click = Sub(item As ToolStripItem) Raise(frm.tbarValidate, "OnItemClicked", New ToolStripItemClickedEventArgs(item))
+                Dim click = Sub(item As ToolStripItem) TestHost.Raise(frm.tbarValidate, "OnItemClicked", New ToolStripItemClickedEventArgs(item))
                 Dim iSteps As Integer = tvw.Nodes.Count
                 Assert.Same(tvw.Nodes(0).Nodes(0), tvw.SelectedNode)
                 Assert.False(frm.tbtnPrevItem.Enabled)

@@ -50,8 +50,7 @@ Public Class DialogMendsTests
                                                   dlgSeen = f
                                                   Return answer(f)
                                               End Function)
-            GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance) _
-                .Invoke(frm.tbarValidate, New Object() {New ToolStripItemClickedEventArgs(frm.tbtnFixItem)})
+            TestHost.Raise(frm.tbarValidate, "OnItemClicked", New ToolStripItemClickedEventArgs(frm.tbtnFixItem))
         End Using
         Return dlgSeen
     End Function
@@ -134,9 +133,7 @@ Public Class DialogMendsTests
         Dim pStep As StepInfo = FindStep("Show layers")
         pStep.Status = StepInfo.enumStepStatus.enumStepExecuted
         mHost.TA.TreeView.SelectedNode = pStep.TreeNode
-        Dim bounds As Drawing.Rectangle = pStep.TreeNode.Bounds
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance) _
-            .Invoke(mHost.TA.tvwsteps, New Object() {New MouseEventArgs(MouseButtons.Right, 1, bounds.X + 2, bounds.Y + 2, 0)})
+        mHost.RightClick("Show layers")
         mHost.TA.mnuResetStep.PerformClick()
         Assert.Equal(0, pStep.ValidationItems.Count)
         ValidationForm().SelectStep(pStep)
@@ -155,8 +152,7 @@ Public Class DialogMendsTests
         Dim pStep As StepInfo = FindStep("Draw dirt road")
         mHost.TA.TreeView.SelectedNode = pStep.TreeNode
         Using New DialogAnswerer(DialogResult.Yes)
-            GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance) _
-                .Invoke(mHost.TA.tbarTaskAssistant, New Object() {New ToolStripItemClickedEventArgs(mHost.TA.tbtnMoveStepLeft)})
+            TestHost.Raise(mHost.TA.tbarTaskAssistant, "OnItemClicked", New ToolStripItemClickedEventArgs(mHost.TA.tbtnMoveStepLeft))
         End Using
         Assert.Null(pStep.TreeNode.Parent)
         ValidationForm().SelectStep(pStep)

@@ -123,76 +123,21 @@ Public Class StepModelTests
 
 #Region "Jobs through the control"
 
-    Private Const sTwoRootsTree As String =
-        "Edit parcels" & vbLf & "  Prepare map" & vbLf & "    Zoom to area of interest" & vbLf & "    Check layer visibility" & vbLf &
-        "  Edit boundaries" & vbLf & "Quality control" & vbLf & "  Buffer edited parcels" & vbLf
-
-    Private Shared Function OpenTwoRoots() As TestHost
-        Dim host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
-        host.TA.OpenWorkflow(TestHost.DataFile("TwoRoots.xml"))
-        host.TA.TreeView.ExpandAll()
-        Return host
-    End Function
-
     Private Shared Function TempFile(ByVal sCopyOf As String) As String
         Dim sFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
         If sCopyOf IsNot Nothing Then File.Copy(TestHost.DataFile(sCopyOf), sFile)
         Return sFile
     End Function
 
-    Private Shared Function FindNode(ByVal nodes As TreeNodeCollection, ByVal sText As String) As TreeNode
-        For Each node As TreeNode In nodes
-            If node.Text = sText Then Return node
-            Dim found As TreeNode = FindNode(node.Nodes, sText)
-            If found IsNot Nothing Then Return found
-        Next
-        Return Nothing
-    End Function
-
-    Private Shared Function StepOf(ByVal host As TestHost, ByVal sText As String) As StepInfo
-        Return CType(FindNode(host.TA.TreeView.Nodes, sText).Tag, StepInfo)
-    End Function
-
     Private Shared Sub SelectNode(ByVal host As TestHost, ByVal sText As String)
-        host.TA.TreeView.SelectedNode = FindNode(host.TA.TreeView.Nodes, sText)
+        host.TA.TreeView.SelectedNode = host.NodeOf(sText)
         Application.DoEvents()
-    End Sub
-
-    ''' <summary>
-    ''' A right mouse press on the node (Nothing: on empty space); the context menu items act on it.
-    ''' </summary>
-    Private Shared Sub RightClick(ByVal host As TestHost, ByVal sText As String)
-        Dim pt As New Drawing.Point(2, host.TA.TreeView.Height - 4)
-        If sText IsNot Nothing Then
-            Dim bounds As Drawing.Rectangle = FindNode(host.TA.TreeView.Nodes, sText).Bounds
-            pt = New Drawing.Point(bounds.X + 2, bounds.Y + 2)
-        End If
-        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(host.TA.tvwsteps, New Object() {New MouseEventArgs(MouseButtons.Right, 1, pt.X, pt.Y, 0)})
-    End Sub
-
-    ''' <summary>
-    ''' A click on an enabled toolbar button, which reaches the toolbar's ItemClicked as a mouse click does.
-    ''' </summary>
-    Private Shared Sub ToolbarClick(ByVal host As TestHost, ByVal item As ToolStripItem)
-        Assert.True(item.Enabled, item.Name)
-        GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(host.TA.tbarTaskAssistant, New Object() {New ToolStripItemClickedEventArgs(item)})
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
-        Dim tEnd As DateTime = DateTime.Now.AddSeconds(3)
-        While Not condition() AndAlso DateTime.Now < tEnd
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
     End Sub
 
     <Fact>
     Public Sub OpenWorkflow_ShowsTheRootTasksWithTheirNestedSteps()
-        Using host As TestHost = OpenTwoRoots()
-            Assert.Equal(sTwoRootsTree, host.TreeText())
+        Using host As TestHost = TestHost.OpenTwoRoots()
+            Assert.Equal(TestHost.TwoRootsTree, host.TreeText())
             Assert.Equal("Edit parcels", host.TA.WorkflowItem.Title)
         End Using
     End Sub
@@ -204,12 +149,12 @@ Public Class StepModelTests
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             host.ClassicSnapping = True
             host.TA.OpenWorkflow(sFile)
-            sBefore = StepOf(host, "Draw parcels").ToStringInternal(False, True)
+            sBefore = host.StepOf("Draw parcels").ToStringInternal(False, True)
             Assert.Contains("Style: Help", sBefore)
             Assert.Contains("Target layer: Parcels", sBefore)
             host.TA.RenameStep(CType(host.TA.TreeView.Nodes(0).Tag, StepInfo), "Map & <workflow>")
             Using answerer As New DialogAnswerer(DialogResult.OK)
-                ToolbarClick(host, host.TA.tbtnSave)
+                host.ToolbarClick(host.TA.tbtnSave)
                 Assert.Single(answerer.Seen)
             End Using
         End Using
@@ -217,7 +162,7 @@ Public Class StepModelTests
             host.ClassicSnapping = True
             host.TA.OpenWorkflow(sFile)
             Assert.Equal("Map & <workflow>" & vbLf & "  Draw parcels" & vbLf, host.TreeText())
-            Assert.Equal(sBefore, StepOf(host, "Draw parcels").ToStringInternal(False, True))
+            Assert.Equal(sBefore, host.StepOf("Draw parcels").ToStringInternal(False, True))
             Assert.Equal("Steps that set the map.", CType(host.TA.TreeView.Nodes(0).Tag, StepInfo).Description.Description)
         End Using
     End Sub
@@ -234,7 +179,7 @@ Public Class StepModelTests
             Dim pWarning As StepInfo = CType(nodes(0).Tag, StepInfo)
             Assert.True(pWarning.ReadOnly)
             Assert.Same(nodes(1).Tag, pWarning.LinkedSteps(0))
-            Dim nodeStep As TreeNode = FindNode(nodes, "Draw parcels")
+            Dim nodeStep As TreeNode = host.NodeOf("Draw parcels")
             Assert.Equal(2, nodeStep.Nodes.Count)
             Assert.Contains("Target layer", nodeStep.Nodes(0).Text)
             Assert.Contains("Snapping on layer Parcels", nodeStep.Nodes(1).Text)
@@ -246,16 +191,16 @@ Public Class StepModelTests
             host.TA.OpenWorkflow(sFile)
             host.TA.TreeView.ExpandAll()
             Assert.Equal("Map workflow" & vbLf & "  Draw parcels" & vbLf, host.TreeText())
-            Assert.DoesNotContain("Target layer", StepOf(host, "Draw parcels").ToStringInternal(False, True))
+            Assert.DoesNotContain("Target layer", host.StepOf("Draw parcels").ToStringInternal(False, True))
         End Using
     End Sub
 
     <Fact>
     Public Sub NewWorkflowAndNewStep_FromTheToolbar()
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
-            ToolbarClick(host, host.TA.tbtnNew)
+            host.ToolbarClick(host.TA.tbtnNew)
             Assert.Equal("Workflow" & vbLf, host.TreeText())
-            ToolbarClick(host, host.TA.tbtnNewStep)
+            host.ToolbarClick(host.TA.tbtnNewStep)
             Dim nodeNew As TreeNode = host.TA.TreeView.Nodes(0).Nodes(0)
             Assert.Same(nodeNew, host.TA.TreeView.SelectedNode)
             Assert.Equal(nodeNew.Text, CType(nodeNew.Tag, StepInfo).Name)
@@ -265,33 +210,33 @@ Public Class StepModelTests
 
     <Fact>
     Public Sub DeleteAndRenameStep_FromTheContextMenu()
-        Using host As TestHost = OpenTwoRoots()
-            RightClick(host, "Edit boundaries")
+        Using host As TestHost = TestHost.OpenTwoRoots()
+            host.RightClick("Edit boundaries")
             host.TA.mnuDeleteStep.PerformClick()
-            RightClick(host, "Prepare map")
+            host.RightClick("Prepare map")
             host.TA.mnuRenameStep.PerformClick()
             Dim nodeEdit As TreeNode = host.TA.TreeView.SelectedNode
             Assert.True(nodeEdit.IsEditing)
             host.TA.TreeView.Controls.OfType(Of TextBox)().First().Text = "Set up map"
             nodeEdit.EndEdit(False)
             Application.DoEvents()
-            Assert.Equal(sTwoRootsTree.Replace("  Edit boundaries" & vbLf, "").Replace("Prepare map", "Set up map"), host.TreeText())
+            Assert.Equal(TestHost.TwoRootsTree.Replace("  Edit boundaries" & vbLf, "").Replace("Prepare map", "Set up map"), host.TreeText())
             Assert.Equal("Set up map", CType(nodeEdit.Tag, StepInfo).Name)
         End Using
     End Sub
 
     <Fact>
     Public Sub MoveStep_UpDownLeftRight_FromTheToolbar()
-        Using host As TestHost = OpenTwoRoots()
+        Using host As TestHost = TestHost.OpenTwoRoots()
             SelectNode(host, "Check layer visibility")
-            ToolbarClick(host, host.TA.tbtnMoveStepUp)
-            Assert.Equal(sTwoRootsTree.Replace("    Zoom to area of interest" & vbLf, "").Replace("    Check layer visibility" & vbLf, "    Check layer visibility" & vbLf & "    Zoom to area of interest" & vbLf), host.TreeText())
-            ToolbarClick(host, host.TA.tbtnMoveStepDown)
-            Assert.Equal(sTwoRootsTree, host.TreeText())
-            ToolbarClick(host, host.TA.tbtnMoveStepLeft)
-            Assert.Equal(sTwoRootsTree.Replace("    Check layer visibility" & vbLf, "").Replace("  Edit boundaries", "  Check layer visibility" & vbLf & "  Edit boundaries"), host.TreeText())
-            ToolbarClick(host, host.TA.tbtnMoveStepRight)
-            Assert.Equal(sTwoRootsTree, host.TreeText())
+            host.ToolbarClick(host.TA.tbtnMoveStepUp)
+            Assert.Equal(TestHost.TwoRootsTree.Replace("    Zoom to area of interest" & vbLf, "").Replace("    Check layer visibility" & vbLf, "    Check layer visibility" & vbLf & "    Zoom to area of interest" & vbLf), host.TreeText())
+            host.ToolbarClick(host.TA.tbtnMoveStepDown)
+            Assert.Equal(TestHost.TwoRootsTree, host.TreeText())
+            host.ToolbarClick(host.TA.tbtnMoveStepLeft)
+            Assert.Equal(TestHost.TwoRootsTree.Replace("    Check layer visibility" & vbLf, "").Replace("  Edit boundaries", "  Check layer visibility" & vbLf & "  Edit boundaries"), host.TreeText())
+            host.ToolbarClick(host.TA.tbtnMoveStepRight)
+            Assert.Equal(TestHost.TwoRootsTree, host.TreeText())
         End Using
     End Sub
 
@@ -302,11 +247,11 @@ Public Class StepModelTests
             host.TA.OpenWorkflow(TestHost.DataFile("MapSteps.xml"))
             SelectNode(host, "Draw parcels")
             Using answerer As New DialogAnswerer(DialogResult.Yes)
-                ToolbarClick(host, host.TA.tbtnMoveStepLeft)
+                host.ToolbarClick(host.TA.tbtnMoveStepLeft)
                 Assert.Single(answerer.Seen)
             End Using
             Assert.Equal("Map workflow" & vbLf & "Draw parcels" & vbLf, host.TreeText())
-            Dim pStep As StepInfo = StepOf(host, "Draw parcels")
+            Dim pStep As StepInfo = host.StepOf("Draw parcels")
             Assert.Equal("", pStep.DataFrame)
             Assert.Empty(pStep.LayerInfo)
             Assert.Null(pStep.TargetLayer)
@@ -315,17 +260,17 @@ Public Class StepModelTests
 
     <Fact>
     Public Sub CopyStep_PasteWithAndWithoutChildren_FromTheContextMenu()
-        Using host As TestHost = OpenTwoRoots()
-            RightClick(host, "Prepare map")
+        Using host As TestHost = TestHost.OpenTwoRoots()
+            host.RightClick("Prepare map")
             host.TA.mnuCopyStep.PerformClick()
-            WaitFor(Function() host.TA.mnuPasteStep.Enabled)
+            TestHost.WaitFor(Function() host.TA.mnuPasteStep.Enabled)
             Assert.True(host.TA.mnuPasteStepChildren.Enabled)
-            RightClick(host, "Edit boundaries")
+            host.RightClick("Edit boundaries")
             host.TA.mnuPasteStep.PerformClick()
-            RightClick(host, "Edit boundaries")
+            host.RightClick("Edit boundaries")
             host.TA.mnuPasteStepChildren.PerformClick()
             host.TA.TreeView.ExpandAll()
-            Assert.Equal(sTwoRootsTree.Replace("  Edit boundaries" & vbLf,
+            Assert.Equal(TestHost.TwoRootsTree.Replace("  Edit boundaries" & vbLf,
                 "  Edit boundaries" & vbLf & "  Prepare map" & vbLf & "    Zoom to area of interest" & vbLf & "    Check layer visibility" & vbLf & "  Prepare map" & vbLf),
                 host.TreeText())
         End Using
@@ -333,23 +278,23 @@ Public Class StepModelTests
 
     <Fact>
     Public Sub CopyWorkflow_PastesIntoAnEmptyControl()
-        Using host As TestHost = OpenTwoRoots()
+        Using host As TestHost = TestHost.OpenTwoRoots()
             host.TA.mnuCopyWorkflow.PerformClick()
             host.TA.ClearAllSteps()
-            WaitFor(Function() host.TA.mnuPasteWorkflow.Enabled)
-            RightClick(host, Nothing)
+            TestHost.WaitFor(Function() host.TA.mnuPasteWorkflow.Enabled)
+            host.RightClick(Nothing)
             host.TA.mnuPasteWorkflow.PerformClick()
             host.TA.TreeView.ExpandAll()
-            Assert.Equal(sTwoRootsTree, host.TreeText())
+            Assert.Equal(TestHost.TwoRootsTree, host.TreeText())
         End Using
     End Sub
 
     <Fact>
     Public Sub CloseWorkflowAndCloseAll_FromTheContextMenu()
-        Using host As TestHost = OpenTwoRoots()
-            RightClick(host, "Buffer edited parcels")
+        Using host As TestHost = TestHost.OpenTwoRoots()
+            host.RightClick("Buffer edited parcels")
             host.TA.mnuCloseWorkflow.PerformClick()
-            Assert.Equal(sTwoRootsTree.Substring(0, sTwoRootsTree.IndexOf("Quality control")), host.TreeText())
+            Assert.Equal(TestHost.TwoRootsTree.Substring(0, TestHost.TwoRootsTree.IndexOf("Quality control")), host.TreeText())
             host.TA.mnuCloseAllWorkflows.PerformClick()
             Assert.Equal("", host.TreeText())
             Assert.Equal("", host.TA.WorkflowItem.FileName)
@@ -370,7 +315,7 @@ Public Class StepModelTests
         Dim sFirst As String = TempFile(Nothing)
         Dim sSecond As String = TempFile(Nothing)
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
-            ToolbarClick(host, host.TA.tbtnNew)
+            host.ToolbarClick(host.TA.tbtnNew)
             host.TA.SaveWorkflow(sFirst)
             host.TA.SaveWorkflow(sSecond)
             Assert.Equal(sSecond, host.TA.WorkflowItem.FileName)
@@ -380,12 +325,12 @@ Public Class StepModelTests
 
     <Fact>
     Public Sub ResetStep_UnderEnforcedOrder_MakesItTheNextStepAndIgnoresTheFollowingOnes()
-        Using host As TestHost = OpenTwoRoots()
+        Using host As TestHost = TestHost.OpenTwoRoots()
             host.TA.EnforceStepOrder = True
-            Dim pStep As StepInfo = StepOf(host, "Prepare map")
+            Dim pStep As StepInfo = host.StepOf("Prepare map")
             pStep.Status = StepInfo.enumStepStatus.enumStepExecuted
             SelectNode(host, "Prepare map")
-            RightClick(host, "Prepare map")
+            host.RightClick("Prepare map")
             GetType(ContextMenu).GetMethod("OnPopup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                 .Invoke(host.TA.ctxmenuWorkflow, New Object() {EventArgs.Empty})
             Assert.True(host.TA.mnuResetStep.Enabled)
@@ -393,9 +338,9 @@ Public Class StepModelTests
             Assert.Equal(StepInfo.enumStepStatus.enumNotExecuted, pStep.Status)
             Assert.Equal(StepInfo.enumStepEvaluation.enumEvaluate, pStep.Evaluation)
             For Each sText As String In {"Zoom to area of interest", "Edit boundaries", "Quality control", "Buffer edited parcels"}
-                Assert.Equal(StepInfo.enumStepEvaluation.enumIgnore, StepOf(host, sText).Evaluation)
+                Assert.Equal(StepInfo.enumStepEvaluation.enumIgnore, host.StepOf(sText).Evaluation)
             Next
-            Assert.Equal(StepInfo.enumStepEvaluation.enumEvaluate, StepOf(host, "Edit parcels").Evaluation)
+            Assert.Equal(StepInfo.enumStepEvaluation.enumEvaluate, host.StepOf("Edit parcels").Evaluation)
         End Using
     End Sub
 

@@ -48,6 +48,82 @@ Friend Class TestHost
         Next
     End Sub
 
+    ''' <summary>
+    ''' The tree of TwoRoots.xml, fully expanded, as TreeText gives it.
+    ''' </summary>
+    Public Const TwoRootsTree As String =
+        "Edit parcels" & vbLf & "  Prepare map" & vbLf & "    Zoom to area of interest" & vbLf & "    Check layer visibility" & vbLf &
+        "  Edit boundaries" & vbLf & "Quality control" & vbLf & "  Buffer edited parcels" & vbLf
+
+    ''' <summary>
+    ''' A host in design mode with TwoRoots.xml open and its tree expanded.
+    ''' </summary>
+    Public Shared Function OpenTwoRoots() As TestHost
+        Dim host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+        host.TA.OpenWorkflow(DataFile("TwoRoots.xml"))
+        host.TA.TreeView.ExpandAll()
+        Return host
+    End Function
+
+    ''' <summary>
+    ''' The first node, depth first, whose text is sText; Nothing if there is none.
+    ''' </summary>
+    Public Function NodeOf(ByVal sText As String) As TreeNode
+        Return FindNode(TA.TreeView.Nodes, sText)
+    End Function
+
+    Private Shared Function FindNode(ByVal nodes As TreeNodeCollection, ByVal sText As String) As TreeNode
+        For Each node As TreeNode In nodes
+            If node.Text = sText Then Return node
+            Dim found As TreeNode = FindNode(node.Nodes, sText)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    Public Function StepOf(ByVal sText As String) As StepInfo
+        Return CType(NodeOf(sText).Tag, StepInfo)
+    End Function
+
+    ''' <summary>
+    ''' Calls a control's protected OnXxx method (or WndProc), as Mono's message loop does for a
+    ''' real event, and lets the events it queued run.
+    ''' </summary>
+    Public Shared Sub Raise(ByVal target As Object, ByVal sMethod As String, ByVal args As Object)
+        target.GetType().GetMethod(sMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(target, New Object() {args})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' A right mouse press on the node (Nothing: on empty space); the context menu items act on it.
+    ''' </summary>
+    Public Sub RightClick(ByVal sText As String)
+        Dim pt As New Drawing.Point(2, TA.TreeView.Height - 4)
+        If sText IsNot Nothing Then pt = NodeOf(sText).Bounds.Location + New Drawing.Size(2, 2)
+        Raise(TA.tvwsteps, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, pt.X, pt.Y, 0))
+    End Sub
+
+    ''' <summary>
+    ''' A click on an enabled toolbar button, which reaches the toolbar's ItemClicked as a mouse
+    ''' click does (under Mono PerformClick doesn't).
+    ''' </summary>
+    Public Sub ToolbarClick(ByVal item As ToolStripItem)
+        Assert.True(item.Enabled, item.Name)
+        Raise(TA.tbarTaskAssistant, "OnItemClicked", New ToolStripItemClickedEventArgs(item))
+    End Sub
+
+    ''' <summary>
+    ''' Lets events run until the condition holds, for 3 s at most.
+    ''' </summary>
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
+        Dim tEnd As DateTime = DateTime.Now.AddSeconds(3)
+        While Not condition() AndAlso DateTime.Now < tEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
     Public Shared Function DataFile(ByVal sName As String) As String
         Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", sName)
     End Function

@@ -42,8 +42,7 @@ Public Class ValidationTests
         frm.SelectStep(FindStep(sName))
         Using pAnswerer As New DialogAnswerer(answer)
             ' A click on the toolbar's Fix button (Mono's PerformClick doesn't raise ItemClicked).
-            GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(frm.tbarValidate, New Object() {New ToolStripItemClickedEventArgs(frm.tbtnFixItem)})
+            TestHost.Raise(frm.tbarValidate, "OnItemClicked", New ToolStripItemClickedEventArgs(frm.tbtnFixItem))
             Assert.Single(pAnswerer.Seen)
         End Using
     End Sub
