@@ -95,31 +95,31 @@ Public Class StepInfo
     ''' written only when editing without templates, the template only when editing with them.
     ''' </summary>
     Public Sub WriteToWorkflowXMLString(ByVal sBuf As StringBuilder, ByVal bUsingEditTemplates As Boolean, ByVal sIndent As String)
-        sBuf.Append(sIndent & "<name>" & EscapeXml(Me.Name) & "</name>" & vbNewLine)
-        sBuf.Append(sIndent & "<description>" & EscapeXml(Me.Description.Description) & "</description>" & vbNewLine)
+        sBuf.Append(sIndent & "<name>" & StepInfoGlobal.EscapeXml(Me.Name) & "</name>" & vbNewLine)
+        sBuf.Append(sIndent & "<description>" & StepInfoGlobal.EscapeXml(Me.Description.Description) & "</description>" & vbNewLine)
         If Me.NodeStyle IsNot Nothing Then
-            sBuf.Append(sIndent & "<style>" & EscapeXml(Me.NodeStyle.Name) & "</style>" & vbNewLine)
+            sBuf.Append(sIndent & "<style>" & StepInfoGlobal.EscapeXml(Me.NodeStyle.Name) & "</style>" & vbNewLine)
         End If
         For Each sItem As String In mCommandItems
-            sBuf.Append(sIndent & "<arcmapcmditem>" & EscapeXml(sItem) & "</arcmapcmditem>" & vbNewLine)
+            sBuf.Append(sIndent & "<arcmapcmditem>" & StepInfoGlobal.EscapeXml(sItem) & "</arcmapcmditem>" & vbNewLine)
         Next
         For Each sItem As String In mGPItems
-            sBuf.Append(sIndent & "<arcmapgpitem>" & EscapeXml(sItem) & "</arcmapgpitem>" & vbNewLine)
+            sBuf.Append(sIndent & "<arcmapgpitem>" & StepInfoGlobal.EscapeXml(sItem) & "</arcmapgpitem>" & vbNewLine)
         Next
         If Me.DataFrame.Length > 0 Then
-            sBuf.Append(sIndent & "<dataframe>" & EscapeXml(Me.DataFrame) & "</dataframe>" & vbNewLine)
+            sBuf.Append(sIndent & "<dataframe>" & StepInfoGlobal.EscapeXml(Me.DataFrame) & "</dataframe>" & vbNewLine)
         End If
         For Each pLayer As LayerInfo In mLayerInfo
-            sBuf.Append(sIndent & "<layer name=""" & EscapeXml(pLayer.Name) & """ vertex=""" & pLayer.Vertex.ToString & """ edge=""" & pLayer.Edge.ToString & _
+            sBuf.Append(sIndent & "<layer name=""" & StepInfoGlobal.EscapeXml(pLayer.Name) & """ vertex=""" & pLayer.Vertex.ToString & """ edge=""" & pLayer.Edge.ToString & _
                         """ end=""" & pLayer.End.ToString & """ visible=""" & pLayer.Visibility.ToString & """ selectable=""" & pLayer.Selectable.ToString & _
                         """ tochighlight=""" & pLayer.TOCHighlight.ToString & """/>" & vbNewLine)
         Next
         If Me.TargetLayer IsNot Nothing AndAlso Not bUsingEditTemplates Then
-            sBuf.Append(sIndent & "<targetlayer layer=""" & EscapeXml(Me.TargetLayer.LayerName) & """ target=""" & EscapeXml(Me.TargetLayer.TargetLayer) & _
-                        """ subtype=""" & EscapeXml(Me.TargetLayer.TargetLayerSubtype) & """ dataframe=""" & EscapeXml(Me.TargetLayer.DataFrameName) & """/>" & vbNewLine)
+            sBuf.Append(sIndent & "<targetlayer layer=""" & StepInfoGlobal.EscapeXml(Me.TargetLayer.LayerName) & """ target=""" & StepInfoGlobal.EscapeXml(Me.TargetLayer.TargetLayer) & _
+                        """ subtype=""" & StepInfoGlobal.EscapeXml(Me.TargetLayer.TargetLayerSubtype) & """ dataframe=""" & StepInfoGlobal.EscapeXml(Me.TargetLayer.DataFrameName) & """/>" & vbNewLine)
         End If
         If mTemplateItem IsNot Nothing AndAlso bUsingEditTemplates Then
-            sBuf.Append(sIndent & "<template layer=""" & EscapeXml(mTemplateItem.LayerName) & """ name=""" & EscapeXml(mTemplateItem.TemplateName) & """/>" & vbNewLine)
+            sBuf.Append(sIndent & "<template layer=""" & StepInfoGlobal.EscapeXml(mTemplateItem.LayerName) & """ name=""" & StepInfoGlobal.EscapeXml(mTemplateItem.TemplateName) & """/>" & vbNewLine)
         End If
         If Me.ForceProperties Then
             sBuf.Append(sIndent & "<forceproperties>True</forceproperties>" & vbNewLine)
@@ -135,12 +135,6 @@ Public Class StepInfo
     Private Shared Function ReadFlag(ByVal node As XmlNode, ByVal sName As String) As Boolean
         Dim sValue As String = ReadAttribute(node, sName)
         Return sValue.Length > 0 AndAlso CBool(sValue)
-    End Function
-
-    Private Shared Function EscapeXml(ByVal sText As String) As String
-        If sText Is Nothing Then Return ""
-        Return sText.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;") _
-                    .Replace(vbCr, "&#13;").Replace(vbLf, "&#10;")
     End Function
 
 #End Region

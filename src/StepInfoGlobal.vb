@@ -26,4 +26,14 @@ Public Class StepInfoGlobal
     ''' </summary>
     Public Shared ReadOnly Indent As Integer = 4
 
+    ''' <summary>
+    ''' The text with the characters that XML markup takes (&amp; &lt; &gt; ") escaped, and line
+    ''' breaks as character references, so a value (an RTF description too) reads back exactly.
+    ''' </summary>
+    Friend Shared Function EscapeXml(ByVal sText As String) As String
+        If sText Is Nothing Then Return ""
+        Return sText.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;") _
+                    .Replace(vbCr, "&#13;").Replace(vbLf, "&#10;")
+    End Function
+
 End Class

@@ -167,9 +167,9 @@ Public Class WorkflowInfo
     ''' </summary>
     Public Sub WriteToWorkflowXMLString(ByVal sBuf As StringBuilder)
 
-        sBuf.Append(StepInfoGlobal.sTab & "<Author>" & Security.SecurityElement.Escape(msAuthor) & "</Author>" & vbCrLf)
-        sBuf.Append(StepInfoGlobal.sTab & "<GUID>" & Security.SecurityElement.Escape(msGuid) & "</GUID>" & vbCrLf)
-        sBuf.Append(StepInfoGlobal.sTab & "<Version>" & Security.SecurityElement.Escape(msVersion) & "</Version>" & vbCrLf)
+        sBuf.Append(StepInfoGlobal.sTab & "<Author>" & StepInfoGlobal.EscapeXml(msAuthor) & "</Author>" & vbCrLf)
+        sBuf.Append(StepInfoGlobal.sTab & "<GUID>" & StepInfoGlobal.EscapeXml(msGuid) & "</GUID>" & vbCrLf)
+        sBuf.Append(StepInfoGlobal.sTab & "<Version>" & StepInfoGlobal.EscapeXml(msVersion) & "</Version>" & vbCrLf)
         sBuf.Append(StepInfoGlobal.sTab & "<log>" & mbLogHistory.ToString & "</log>" & vbCrLf)
         sBuf.Append(StepInfoGlobal.sTab & "<LockSteps>" & mbLockStep.ToString & "</LockSteps>" & vbCrLf)
         sBuf.Append(StepInfoGlobal.sTab & "<EvalSteps>" & mbEvaluateSteps.ToString & "</EvalSteps>" & vbCrLf)
