@@ -1,16 +1,11 @@
 ' Stand-in for the outside Esri.Apf framework (Esri.Apf.Windows), which can't be had here.
 Namespace Esri.Apf.Windows
     ''' <summary>
-    ''' Renders a context menu strip in the map application's style: the professional look with
-    ''' square edges.
+    ''' Renders a context menu strip in the map application's style, the same look as its tool
+    ''' bars: the professional look with square edges.
     ''' </summary>
     Public Class ArcGISContextMenuRenderer
-        Inherits ToolStripProfessionalRenderer
-
-        Public Sub New()
-            MyBase.New()
-            Me.RoundedEdges = False
-        End Sub
+        Inherits ArcGISToolstripRenderer
 
     End Class
 End Namespace
