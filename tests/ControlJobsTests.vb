@@ -223,8 +223,7 @@ Public Class ControlJobsTests
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             host.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
             host.TA.ValidateNodes()
-            Dim frm As frmValidate = GetType(TaskAssistant).GetProperty("frmValidationItems",
-                Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(host.TA)
+            Dim frm As frmValidate = host.ValidationList()
             Try
                 Dim tvw As TreeView = frm.tvwStepItems
                 Dim click = Sub(item As ToolStripItem) TestHost.Raise(frm.tbarValidate, "OnItemClicked", New ToolStripItemClickedEventArgs(item))

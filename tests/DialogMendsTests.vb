@@ -24,7 +24,7 @@ Public Class DialogMendsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If mHost IsNot Nothing Then
-            ValidationForm().Dispose()
+            mHost.ValidationList().Dispose()
             mHost.Dispose()
         End If
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", msOldConfigHome)
@@ -32,19 +32,11 @@ Public Class DialogMendsTests
         Directory.Delete(msHome, True)
     End Sub
 
-    Private Function ValidationForm() As frmValidate
-        Return GetType(TaskAssistant).GetProperty("frmValidationItems", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mHost.TA)
-    End Function
-
-    Private Function FindStep(ByVal sName As String) As StepInfo
-        Return mHost.TA.Steps.Cast(Of StepInfo)().Single(Function(s) s.Name = sName)
-    End Function
-
     ''' <summary>
     ''' Clicks the validation list's Fix button; answer handles the fix dialog that opens.
     ''' </summary>
     Private Function ClickFix(ByVal answer As Func(Of Form, DialogResult?)) As Form
-        Dim frm As frmValidate = ValidationForm()
+        Dim frm As frmValidate = mHost.ValidationList()
         Dim dlgSeen As Form = Nothing
         Using pAnswerer As New DialogAnswerer(Function(f)
                                                   dlgSeen = f
@@ -95,7 +87,7 @@ Public Class DialogMendsTests
         mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
         mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
         mHost.TA.ValidateNodes()
-        Dim tvw As TreeView = ValidationForm().tvwStepItems
+        Dim tvw As TreeView = mHost.ValidationList().tvwStepItems
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         ' Mono hands the action (here ByKeyboard) to BeforeSelect only and raises AfterSelect with
         ' Unknown; AfterSelect is raised again with it, as Windows raises it.
@@ -108,7 +100,7 @@ Public Class DialogMendsTests
         Loop
 
         Assert.IsType(Of frmFixLayer)(ClickFix(PickLayer("Parcels")))
-        Assert.Equal("Roads,Parcels", String.Join(",", FindStep("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
+        Assert.Equal("Roads,Parcels", String.Join(",", mHost.StepOf("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
     End Sub
 
     <Fact>
@@ -116,12 +108,12 @@ Public Class DialogMendsTests
         mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
         mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
         mHost.TA.ValidateNodes()
-        ValidationForm().SelectStep(FindStep("Show layers"))
+        mHost.ValidationList().SelectStep(mHost.StepOf("Show layers"))
         ClickFix(PickLayer("Parcels"))
         ' The list still shows the missing layer until the workflow is validated again.
         ClickFix(PickLayer("Roads"))
 
-        Assert.Equal("Roads,Parcels", String.Join(",", FindStep("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
+        Assert.Equal("Roads,Parcels", String.Join(",", mHost.StepOf("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
     End Sub
 
     <Fact>
@@ -130,13 +122,13 @@ Public Class DialogMendsTests
         mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
         mHost.TA.ValidateNodes()
         ' Reset Step on "Show layers" (run before) forgets its findings; the list still shows them.
-        Dim pStep As StepInfo = FindStep("Show layers")
+        Dim pStep As StepInfo = mHost.StepOf("Show layers")
         pStep.Status = StepInfo.enumStepStatus.enumStepExecuted
         mHost.TA.TreeView.SelectedNode = pStep.TreeNode
         mHost.RightClick("Show layers")
         mHost.TA.mnuResetStep.PerformClick()
         Assert.Equal(0, pStep.ValidationItems.Count)
-        ValidationForm().SelectStep(pStep)
+        mHost.ValidationList().SelectStep(pStep)
 
         Assert.Null(ClickFix(Function(f) DialogResult.Cancel))
         Assert.Equal("Roads,Rivers", String.Join(",", pStep.LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
@@ -149,13 +141,13 @@ Public Class DialogMendsTests
         mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationTemplates.xml"))
         mHost.TA.ValidateNodes()
         ' Moved left to the root level, the step drops its template; the list still shows it.
-        Dim pStep As StepInfo = FindStep("Draw dirt road")
+        Dim pStep As StepInfo = mHost.StepOf("Draw dirt road")
         mHost.TA.TreeView.SelectedNode = pStep.TreeNode
         Using New DialogAnswerer(DialogResult.Yes)
             TestHost.Raise(mHost.TA.tbarTaskAssistant, "OnItemClicked", New ToolStripItemClickedEventArgs(mHost.TA.tbtnMoveStepLeft))
         End Using
         Assert.Null(pStep.TreeNode.Parent)
-        ValidationForm().SelectStep(pStep)
+        mHost.ValidationList().SelectStep(pStep)
 
         ClickFix(Function(f)
                      Dim dlg As frmFixTemplate = f

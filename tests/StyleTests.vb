@@ -193,10 +193,6 @@ Public Class StyleTests
         Return Path.Combine(Path.GetDirectoryName(sWorkflow), "Flow." & StyleManager.TaskManagerStyleExt)
     End Function
 
-    Private Shared Function FindStep(ByVal host As TestHost, ByVal sName As String) As StepInfo
-        Return host.TA.Steps.Cast(Of StepInfo)().First(Function(p) p.Name = sName)
-    End Function
-
     <Fact>
     Public Sub CustomStyleSavedWithAWorkflowComesBackWhenItIsOpened()
         Dim pManager As StyleManager = StepConfiguration.Instance.StyleManager
@@ -206,7 +202,7 @@ Public Class StyleTests
             Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.OK)
                 host.TA.OpenWorkflow(sFile)
                 pManager.SaveStyle(MakeStyle(sName, Color.Red))
-                Dim pStep As StepInfo = FindStep(host, "Edit boundaries")
+                Dim pStep As StepInfo = host.StepOf("Edit boundaries")
                 pStep.NodeStyle = pManager.FindStyle(sName)
                 host.TA.SaveWorkflow(sFile)
 
@@ -217,7 +213,7 @@ Public Class StyleTests
             pManager.ResetSessionStyleLists()
             Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
                 host.TA.OpenWorkflow(sFile)
-                Dim pStep As StepInfo = FindStep(host, "Edit boundaries")
+                Dim pStep As StepInfo = host.StepOf("Edit boundaries")
                 Assert.Equal(sName, pStep.NodeStyle.Name)
                 Assert.Equal(Color.Red.ToArgb(), pStep.TreeNode.ForeColor.ToArgb())
                 Assert.Equal(pStep.NodeStyle.ImageIndex, pStep.TreeNode.ImageIndex)
@@ -243,7 +239,7 @@ Public Class StyleTests
         Try
             Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.Yes)
                 host.TA.OpenWorkflow(sFile)
-                host.TA.SelectedStep = FindStep(host, "Edit boundaries")
+                host.TA.SelectedStep = host.StepOf("Edit boundaries")
 
                 ' As frmExample's mnuStyle_Click does.
                 Dim pStep As StepInfo = host.TA.SelectedStep
@@ -347,7 +343,7 @@ Public Class StyleTests
                                                          Return DialogResult.OK
                                                      End Function)
                     host.TA.OpenWorkflow(sFile)
-                    Dim pStep As StepInfo = FindStep(host, "Edit boundaries")
+                    Dim pStep As StepInfo = host.StepOf("Edit boundaries")
                     Assert.False(pStep.TreeNode.NodeFont.Bold)
 
                     host.TA.mnuStyleManager.PerformClick()
@@ -377,8 +373,8 @@ Public Class StyleTests
         Try
             Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign), answerer As New DialogAnswerer(DialogResult.OK)
                 host.TA.OpenWorkflow(sFile)
-                Dim pLeaf As StepInfo = FindStep(host, "Edit boundaries")
-                Dim pParent As StepInfo = FindStep(host, "Prepare map")
+                Dim pLeaf As StepInfo = host.StepOf("Edit boundaries")
+                Dim pParent As StepInfo = host.StepOf("Prepare map")
                 For Each pStep As StepInfo In New StepInfo() {pLeaf, pParent}
                     pStep.NodeStyle = pManager.FindStyle(sName)
                     host.TA.RefreshStep(pStep)

@@ -86,6 +86,13 @@ Friend Class TestHost
     End Function
 
     ''' <summary>
+    ''' The control's validation list (its private frmValidationItems).
+    ''' </summary>
+    Public Function ValidationList() As frmValidate
+        Return GetType(TaskAssistant).GetProperty("frmValidationItems", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TA)
+    End Function
+
+    ''' <summary>
     ''' Calls a control's protected OnXxx method (or WndProc), as Mono's message loop does for a
     ''' real event, and lets the events it queued run.
     ''' </summary>

@@ -18,19 +18,11 @@ Public Class ValidationTests
         Return mHost
     End Function
 
-    Private Function FindStep(ByVal sName As String) As StepInfo
-        Return mHost.TA.Steps.Cast(Of StepInfo)().Single(Function(s) s.Name = sName)
-    End Function
-
     ''' <summary>
     ''' The types of the step's findings, comma-separated.
     ''' </summary>
     Private Function Findings(ByVal sName As String) As String
-        Return String.Join(",", FindStep(sName).ValidationItems.Cast(Of ValidationItem)().Select(Function(v) v.ValidationType.ToString()))
-    End Function
-
-    Private Function ValidationForm() As frmValidate
-        Return GetType(TaskAssistant).GetProperty("frmValidationItems", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(mHost.TA)
+        Return String.Join(",", mHost.StepOf(sName).ValidationItems.Cast(Of ValidationItem)().Select(Function(v) v.ValidationType.ToString()))
     End Function
 
     ''' <summary>
@@ -38,8 +30,8 @@ Public Class ValidationTests
     ''' fix dialog that opens.
     ''' </summary>
     Private Sub Fix(ByVal sName As String, ByVal answer As Func(Of Form, DialogResult?))
-        Dim frm As frmValidate = ValidationForm()
-        frm.SelectStep(FindStep(sName))
+        Dim frm As frmValidate = mHost.ValidationList()
+        frm.SelectStep(mHost.StepOf(sName))
         Using pAnswerer As New DialogAnswerer(answer)
             ' A click on the toolbar's Fix button (Mono's PerformClick doesn't raise ItemClicked).
             TestHost.Raise(frm.tbarValidate, "OnItemClicked", New ToolStripItemClickedEventArgs(frm.tbtnFixItem))
@@ -49,7 +41,7 @@ Public Class ValidationTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If mHost Is Nothing Then Exit Sub
-        Dim frm As frmValidate = ValidationForm()
+        Dim frm As frmValidate = mHost.ValidationList()
         If frm IsNot Nothing Then frm.Dispose()
         mHost.Dispose()
     End Sub
@@ -61,7 +53,7 @@ Public Class ValidationTests
 
         Assert.Equal("badDataFrame", Findings("Zoom to overview"))
         Assert.Equal("badLayer", Findings("Show layers"))
-        Assert.Equal("Rivers", FindStep("Show layers").ValidationItems(0).GetErrorItem)
+        Assert.Equal("Rivers", mHost.StepOf("Show layers").ValidationItems(0).GetErrorItem)
         Assert.Equal("badTargetLayer", Findings("Set target"))
         Assert.Equal("badTargetLayer", Findings("Set target subtype"))
         Assert.Equal("BadDesignDescription", Findings("No description"))
@@ -71,9 +63,9 @@ Public Class ValidationTests
         Assert.Equal("", Findings("Map checks"))
         ' Read-only lines about its unsupported template are neither findings nor child steps.
         Assert.Equal("", Findings("Draw with a template"))
-        Assert.True(FindStep("Draw with a template").TreeNode.Nodes.Count > 0)
+        Assert.True(mHost.StepOf("Draw with a template").TreeNode.Nodes.Count > 0)
 
-        Dim frm As frmValidate = ValidationForm()
+        Dim frm As frmValidate = mHost.ValidationList()
         Assert.True(frm.Visible)
         Assert.Equal(4, frm.ErrorCount)
         Assert.Equal(3, frm.WarningCount)
@@ -96,7 +88,7 @@ Public Class ValidationTests
         For Each pStep As StepInfo In mHost.TA.Steps
             Assert.Equal(0, pStep.ValidationItems.Count)
         Next
-        Assert.False(ValidationForm().Visible)
+        Assert.False(mHost.ValidationList().Visible)
     End Sub
 
     <Fact>
@@ -114,7 +106,7 @@ Public Class ValidationTests
                                 End Function)
 
         Assert.Equal("Layers,Overview", sListed)
-        Assert.Equal("Overview", FindStep("Zoom to overview").DataFrame)
+        Assert.Equal("Overview", mHost.StepOf("Zoom to overview").DataFrame)
         mHost.TA.ValidateNodes()
         Assert.Equal("", Findings("Zoom to overview"))
     End Sub
@@ -134,7 +126,7 @@ Public Class ValidationTests
                            End Function)
 
         Assert.Equal("Parcels,Roads", sListed)
-        Assert.Equal("Roads,Parcels", String.Join(",", FindStep("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
+        Assert.Equal("Roads,Parcels", String.Join(",", mHost.StepOf("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
         mHost.TA.ValidateNodes()
         Assert.Equal("", Findings("Show layers"))
     End Sub
@@ -160,7 +152,7 @@ Public Class ValidationTests
 
         Assert.Equal("Parcels(),Roads(Paved Gravel)", sListed)
         Assert.Equal("Roads,Paved", sPicked)
-        Dim pTarget As TargetLayerItem = FindStep("Set target").TargetLayer
+        Dim pTarget As TargetLayerItem = mHost.StepOf("Set target").TargetLayer
         Assert.Equal("Roads|Paved|Layers", pTarget.LayerName & "|" & pTarget.TargetLayerSubtype & "|" & pTarget.DataFrameName)
         mHost.TA.ValidateNodes()
         Assert.Equal("", Findings("Set target"))
@@ -184,7 +176,7 @@ Public Class ValidationTests
                               End Function)
 
         Assert.Equal("Parcels(Parcel),Roads(Paved road Gravel road)", sListed)
-        Assert.Equal("Roads|Gravel road", FindStep("Draw dirt road").TemplateItem.LayerName & "|" & FindStep("Draw dirt road").TemplateItem.TemplateName)
+        Assert.Equal("Roads|Gravel road", mHost.StepOf("Draw dirt road").TemplateItem.LayerName & "|" & mHost.StepOf("Draw dirt road").TemplateItem.TemplateName)
         ' Every step is valid now: the control says so in a message box.
         Using New DialogAnswerer(DialogResult.OK)
             mHost.TA.ValidateNodes()
