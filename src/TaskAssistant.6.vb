@@ -157,7 +157,7 @@ Partial Public Class TaskAssistant
             If result = MsgBoxResult.Yes Then
                 CloseWorkflow(True)
             End If
-        ElseIf pStep.TreeNode IsNot Nothing Then
+        Else
             DoDeleteStep(pStep.TreeNode)
         End If
     End Sub

@@ -155,11 +155,9 @@ Public Class frmValidate
         If e.Node Is Nothing Then
             Exit Sub
         End If
-        ' Only mouse selections, and arrow keys onto an item, are handled here. The selection
-        ' assigned in SelectStep arrives with another action and is ignored, so it does not loop
-        ' back into SelectStep. A step node reached by the keys is left selected (moving it to its
-        ' first item would keep the Up key from passing it).
-        If e.Action = TreeViewAction.ByMouse OrElse (e.Action = TreeViewAction.ByKeyboard AndAlso e.Node.Parent IsNot Nothing) Then
+        ' Only mouse selections are handled here. The selection assigned in SelectStep arrives
+        ' with another action and is ignored, so it does not loop back into SelectStep.
+        If e.Action = TreeViewAction.ByMouse Then
             Dim itemSelected As Integer
             Dim stepSelected As Integer
             Dim selStep As TreeNode
@@ -391,14 +389,9 @@ Public Class frmValidate
                     Dim newTemplate As StepTemplateInfo = iFixTemplate.GetNewTemplate(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame), StepConfiguration.Instance.GetCompositeTemplates(curStepInfo.DataFrame), curStepInfo.TemplateItem)
                     If Not (newTemplate Is Nothing) Then
                         curStepInfo.ForceProperties = True
-                        ' Lowered again even when the step has lost its template since the list was
-                        ' loaded (moved to the root level) and the assignment throws.
-                        Try
-                            curStepInfo.TemplateItem.LayerName = newTemplate.LayerName
-                            curStepInfo.TemplateItem.TemplateName = newTemplate.TemplateName
-                        Finally
-                            curStepInfo.ForceProperties = False
-                        End Try
+                        curStepInfo.TemplateItem.LayerName = newTemplate.LayerName
+                        curStepInfo.TemplateItem.TemplateName = newTemplate.TemplateName
+                        curStepInfo.ForceProperties = False
                     End If
                 Catch ex As Exception
                 Finally

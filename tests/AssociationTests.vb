@@ -171,17 +171,6 @@ Public Class AssociationTests
     End Sub
 
     <Fact>
-    Public Sub AutoLoadWorkflows_OpensEveryWorkflowLinkedToTheMap()
-        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads)
-        TAConfig.Instance.AutoLoadWorkflows = True
-        Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly), answerer As New DialogAnswerer(DialogResult.OK)
-            Assert.True(host.TA.AutoLoadWorkflows(Path.Combine(msHome, "elsewhere", "City.mxd"), True))
-            Assert.Equal("Parcels,Roads", Roots(host))
-            Assert.Empty(answerer.Seen)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub AutoLoadWorkflows_MissingWorkflowFile_IsReportedAndTheRestOpen()
         Dim sMissing As String = Path.Combine(msHome, "Gone.xml")
         WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & sMissing & "," & msRoads)

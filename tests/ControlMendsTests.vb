@@ -75,16 +75,6 @@ Public Class ControlMendsTests
     End Sub
 
     <Fact>
-    Public Sub DeleteStep_OfAStepNotInTheTree_DoesNothing()
-        Using host As TestHost = TestHost.OpenTwoRoots(), answerer As New DialogAnswerer(DialogResult.Yes)
-            host.TA.DoDeleteStep(New StepInfo("Loose"))
-            Application.DoEvents()
-            Assert.Empty(answerer.Seen)
-            Assert.Equal(TestHost.TwoRootsTree, host.TreeText())
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub SavedAuthorWithMarkup_ReadsBack()
         Dim sFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
         Using host As TestHost = TestHost.OpenTwoRoots()

@@ -1,9 +1,8 @@
-Imports System.Reflection
 Imports Esri.Apf.Apps.TaskAssistantSDK.Common
 
 ''' <summary>
 ''' Mends in the dialogs' own code: the map extension's case in the associations, and the
-''' validation list's Fix after keyboard navigation and on findings the step no longer has.
+''' validation list's Fix of a layer fixed twice and on findings the step no longer has.
 ''' </summary>
 Public Class DialogMendsTests
     Implements IDisposable
@@ -83,27 +82,6 @@ Public Class DialogMendsTests
     End Sub
 
     <Fact>
-    Public Sub ValidationList_FixAfterArrowKeys_OpensTheFixOfTheItemSelected()
-        mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
-        mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
-        mHost.TA.ValidateNodes()
-        Dim tvw As TreeView = mHost.ValidationList().tvwStepItems
-        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        ' Mono hands the action (here ByKeyboard) to BeforeSelect only and raises AfterSelect with
-        ' Unknown; AfterSelect is raised again with it, as Windows raises it.
-        Dim eAction As TreeViewAction = TreeViewAction.Unknown
-        AddHandler tvw.BeforeSelect, Sub(s, e) eAction = e.Action
-        ' Down from the first item, over the step nodes, to the item of "Show layers".
-        Do Until tvw.SelectedNode.Parent IsNot Nothing AndAlso tvw.SelectedNode.Parent.Text = "Show layers"
-            GetType(TreeView).GetMethod("OnKeyDown", flags).Invoke(tvw, New Object() {New KeyEventArgs(Keys.Down)})
-            GetType(TreeView).GetMethod("OnAfterSelect", flags).Invoke(tvw, New Object() {New TreeViewEventArgs(tvw.SelectedNode, eAction)})
-        Loop
-
-        Assert.IsType(Of frmFixLayer)(ClickFix(PickLayer("Parcels")))
-        Assert.Equal("Roads,Parcels", String.Join(",", mHost.StepOf("Show layers").LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
-    End Sub
-
-    <Fact>
     Public Sub ValidationList_LayerFixedTwice_LeavesTheFirstReplacement()
         mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
         mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
@@ -132,30 +110,6 @@ Public Class DialogMendsTests
 
         Assert.Null(ClickFix(Function(f) DialogResult.Cancel))
         Assert.Equal("Roads,Rivers", String.Join(",", pStep.LayerInfo.Cast(Of LayerInfo)().Select(Function(l) l.Name)))
-    End Sub
-
-    <Fact>
-    Public Sub ValidationList_TemplateFixOfAStepMovedToTheRoot_LeavesForcePropertiesOff()
-        mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
-        mHost.EditTemplates = True
-        mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationTemplates.xml"))
-        mHost.TA.ValidateNodes()
-        ' Moved left to the root level, the step drops its template; the list still shows it.
-        Dim pStep As StepInfo = mHost.StepOf("Draw dirt road")
-        mHost.TA.TreeView.SelectedNode = pStep.TreeNode
-        Using New DialogAnswerer(DialogResult.Yes)
-            TestHost.Raise(mHost.TA.tbarTaskAssistant, "OnItemClicked", New ToolStripItemClickedEventArgs(mHost.TA.tbtnMoveStepLeft))
-        End Using
-        Assert.Null(pStep.TreeNode.Parent)
-        mHost.ValidationList().SelectStep(pStep)
-
-        ClickFix(Function(f)
-                     Dim dlg As frmFixTemplate = f
-                     dlg.ctrlTemplates.tvwTemplates.SelectedNode = dlg.ctrlTemplates.tvwTemplates.Nodes(1).Nodes(1)
-                     dlg.btnOk.PerformClick()
-                     Return Nothing
-                 End Function)
-        Assert.False(pStep.ForceProperties)
     End Sub
 
 End Class

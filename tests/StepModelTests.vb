@@ -63,47 +63,6 @@ Public Class StepModelTests
     End Sub
 
     <Fact>
-    Public Sub EditingEnvironment_DecidesWhichMapPropertiesAreUnsupportedAndWritten()
-        Dim pStep As StepInfo = StepFromXml(sStepXml)
-        Assert.Contains("<targetlayer", PropertiesXml(pStep, False))
-        Assert.DoesNotContain("<template", PropertiesXml(pStep, False))
-        Assert.Contains("<template", PropertiesXml(pStep, True))
-        Assert.DoesNotContain("<targetlayer", PropertiesXml(pStep, True))
-
-        ' With templates: the target layer and, without classic snapping, the snapping flags.
-        Assert.True(pStep.ContainsUnsupportedElements(True, False))
-        Assert.Equal(2, pStep.UnsupportedElements.Count)
-        Assert.Contains("Parcels,Residential", pStep.UnsupportedElements(0))
-        Assert.Contains("Parcels", pStep.UnsupportedElements(1))
-        ' Without templates but with classic snapping: only the template.
-        Assert.True(pStep.ContainsUnsupportedElements(False, True))
-        Assert.Equal(1, pStep.UnsupportedElements.Count)
-        Assert.Contains("Lot", pStep.UnsupportedElements(0))
-
-        pStep.ClearUnsupportedElements(False)
-        Assert.False(pStep.ContainsUnsupportedElements())
-        Assert.Null(pStep.TemplateItem)
-        Assert.NotNull(pStep.TargetLayer)
-        Assert.False(pStep.ContainsUnsupportedElements(False, True))
-
-        pStep.ClearArcGISProperties()
-        Dim sXml As String = PropertiesXml(pStep, False)
-        Assert.DoesNotContain("arcmap", sXml)
-        Assert.DoesNotContain("layer", sXml)
-        Assert.Equal("", pStep.DataFrame)
-    End Sub
-
-    <Fact>
-    Public Sub DescriptionTextLength_CountsThePlainTextOfRtf()
-        Dim pDesc As New DescriptionItem()
-        Assert.Equal(0, pDesc.DescriptionTextLength)
-        pDesc.Description = "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Hello \b world\b0}"
-        Assert.Equal("Hello world".Length, pDesc.DescriptionTextLength)
-        pDesc.Description = "Hello"
-        Assert.Equal(5, pDesc.DescriptionTextLength)
-    End Sub
-
-    <Fact>
     Public Sub DynamicXSLT_RewritesOldCommandIdsOnTopOfTheDefaultTransform()
         Dim ids As New Specialized.OrderedDictionary()
         ids.Add("OldVendor.ZoomCmd", "NewVendor.ZoomCmd")

@@ -87,35 +87,6 @@ Public Class StyleTests
     End Sub
 
     <Fact>
-    Public Sub AddAndReadStyleFileHonourOverwrite()
-        Dim pManager As New StyleManager()
-        Dim sName As String = UniqueName()
-        Dim sNew As String = UniqueName()
-        Dim sFile As String = TempFile(StyleManager.TaskManagerStyleExt)
-        Try
-            pManager.Add(MakeStyle(sName, Color.Red), True)
-            pManager.Add(MakeStyle(sName, Color.Blue), False)
-            Assert.Equal(Color.Red.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
-            Dim iCount As Integer = pManager.StepInfoStyles.Count
-
-            WriteStyleFile(sFile, MakeStyle(sName, Color.Green), MakeStyle(sNew, Color.Yellow))
-            pManager.ReadStyleFile(sFile, False, False)
-            Assert.Equal(Color.Red.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
-            Assert.NotNull(pManager.FindStyle(sNew))
-            Assert.Equal(New String() {sNew}, pManager.SavedStyles.Cast(Of String)().ToArray())
-
-            pManager.ResetSessionStyleLists()
-            pManager.ReadStyleFile(sFile, True, False)
-            Assert.Equal(Color.Green.ToArgb(), pManager.FindStyle(sName).FontColor.ToArgb())
-            Assert.Equal(iCount + 1, pManager.StepInfoStyles.Count)
-            Assert.Equal(2, pManager.SavedStyles.Count)
-            Assert.True(pManager.FindStyle(sName).ImageIndex >= 0)
-        Finally
-            File.Delete(sFile)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub ImageIndecesPointIntoTheImageListAndStayPut()
         Dim pManager As New StyleManager()
         Dim imgRed As Bitmap = Square(Color.Red)

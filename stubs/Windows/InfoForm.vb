@@ -9,8 +9,6 @@ Namespace Esri.Apf.Windows
 
         ''' <summary>Space between the border and the text.</summary>
         Protected Const TEXT_MARGIN As Integer = 4
-        ''' <summary>Radius of the popup's rounded corners.</summary>
-        Private Const CORNER_RADIUS As Integer = 4
 
         Private ReadOnly mrtbMessage As RichTextBox
         Private mbSizeHeightToText As Boolean
@@ -162,38 +160,13 @@ Namespace Esri.Apf.Windows
         End Sub
 
         ''' <summary>
-        ''' The popup's shape follows its size: a rectangle with rounded corners.
+        ''' The popup's Region is its bounds: the control repaints the area the popup covered from
+        ''' its Region, and Mono's Invalidate takes no Nothing for it.
         ''' </summary>
         Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
             MyBase.OnSizeChanged(e)
-            Using pShape As GraphicsPath = RoundedRectangle(New Rectangle(0, 0, Me.Width, Me.Height))
-                Me.Region = New Region(pShape)
-            End Using
+            Me.Region = New Region(New Rectangle(Point.Empty, Me.Size))
         End Sub
-
-        ''' <summary>
-        ''' Draws a thin border along the popup's shape.
-        ''' </summary>
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            Using pBorder As GraphicsPath = RoundedRectangle(New Rectangle(0, 0, Me.ClientSize.Width - 1, Me.ClientSize.Height - 1))
-                Using pPen As New Pen(SystemColors.ControlDark)
-                    e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
-                    e.Graphics.DrawPath(pPen, pBorder)
-                End Using
-            End Using
-        End Sub
-
-        Private Shared Function RoundedRectangle(ByVal tRect As Rectangle) As GraphicsPath
-            Dim iDiameter As Integer = 2 * CORNER_RADIUS
-            Dim pPath As New GraphicsPath()
-            pPath.AddArc(tRect.Left, tRect.Top, iDiameter, iDiameter, 180, 90)
-            pPath.AddArc(tRect.Right - iDiameter, tRect.Top, iDiameter, iDiameter, 270, 90)
-            pPath.AddArc(tRect.Right - iDiameter, tRect.Bottom - iDiameter, iDiameter, iDiameter, 0, 90)
-            pPath.AddArc(tRect.Left, tRect.Bottom - iDiameter, iDiameter, iDiameter, 90, 90)
-            pPath.CloseFigure()
-            Return pPath
-        End Function
 
     End Class
 End Namespace
