@@ -201,6 +201,15 @@ Public Class ControlJobsTests
             Assert.Equal(TaskAssistant.enumTAMode.modeExecuteOnly, ta.Mode)
             Assert.False(ta.mnuNewStep.Visible Or ta.mnuSaveWorkflow.Visible Or ta.tbtnNewStep.Available Or ta.tbtnMoveStepUp.Available)
             Assert.True(ta.mnuOpenWorkflow.Visible And ta.mnuRecentWorkflow.Visible And ta.tbtnOpen.Available And ta.tbtnPrint.Available)
+            ' The context menu opens with its editing items hidden: it is still open when a message
+            ' posted after it opened comes round, and that message closes it (Show returns then).
+            Dim bOpen As Boolean
+            Threading.Tasks.Task.Delay(300).ContinueWith(Sub() ta.BeginInvoke(Sub()
+                                                                                 bOpen = True
+                                                                                 GetType(ContextMenu).GetMethod("Hide", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ta.ctxmenuWorkflow, Nothing)
+                                                                             End Sub))
+            ta.ctxmenuWorkflow.Show(ta.tvwsteps, Drawing.Point.Empty)
+            Assert.True(bOpen)
 
             ta.RestrictGUIOpenCloseMode = True
             Assert.False(ta.mnuOpenWorkflow.Visible Or ta.mnuCloseWorkflow.Visible Or ta.mnuCloseAllWorkflows.Visible Or

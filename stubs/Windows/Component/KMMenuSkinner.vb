@@ -273,6 +273,8 @@ Namespace Esri.Apf.Windows.Component
             Dim item As MenuItem = DirectCast(sender, MenuItem)
             Dim g As Graphics = e.Graphics
             Dim tBounds As Rectangle = e.Bounds
+            ' Mono raises DrawItem for hidden items too, with no height.
+            If tBounds.Width <= 0 OrElse tBounds.Height <= 0 Then Return
             Dim bSelected As Boolean = (e.State And DrawItemState.Selected) = DrawItemState.Selected
             Dim bEnabled As Boolean = item.Enabled AndAlso (e.State And (DrawItemState.Disabled Or DrawItemState.Grayed)) = 0
             Dim tSideBar As New Rectangle(tBounds.Left, tBounds.Top, SIDEBAR_WIDTH, tBounds.Height)
