@@ -247,13 +247,15 @@ Partial Public Class TaskAssistant
         Dim sRootNodeName As String = String.Empty
 
         ' A dirty workflow prompts first. Cancel aborts the whole close, Yes saves, and No
-        ' continues and discards the changes.
+        ' continues and discards the changes. A save that leaves the workflow dirty (its dialog
+        ' cancelled) aborts the close as Cancel does.
         If tvwsteps.GetNodeCount(False) > 0 AndAlso mbIsDirty = True Then
             result = MsgBox(My.Resources.sWorkflowSave, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, My.Resources.sWorkflowSaveCaption)
             If result = MsgBoxResult.Cancel Then
                 Exit Sub
             ElseIf result = MsgBoxResult.Yes Then
                 SaveWorkflow(False, False)
+                If mbIsDirty Then Exit Sub
             End If
         End If
 

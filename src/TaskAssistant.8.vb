@@ -220,7 +220,8 @@ Partial Public Class TaskAssistant
         ValidateNodes(True)
 
         ' While the validation form is open, nodes are drawn as owner-drawn text with no images
-        ' and no context menu. ResetNodes restores the image list and menu.
+        ' and no context menu. ResetNodes restores the image list and menu; a validation that
+        ' finds nothing, the image list.
         If frmValidationItems.Visible Then
             tvwsteps.DrawMode = System.Windows.Forms.TreeViewDrawMode.OwnerDrawText
             tvwsteps.ImageList = Nothing
@@ -279,6 +280,8 @@ Partial Public Class TaskAssistant
             frmValidationItems.Show()
         ElseIf bShowNoErrors Then
             frmValidationItems.Hide()
+            ' The tree gets back the image list that ValidateNodes cleared, as in ResetNodes.
+            If tvwsteps.ImageList Is Nothing AndAlso Not mStyleManager Is Nothing Then tvwsteps.ImageList = mStyleManager.ImageList
             MsgBox(My.Resources.sWorkflowValidation, MsgBoxStyle.Information, My.Resources.sWorkflowValidationCaption)
         End If
 

@@ -171,11 +171,15 @@ Partial Public Class TaskAssistant
                 ' Event logging is off only for the duration of the xml load, and the previous
                 ' setting is restored afterwards.
                 LogEvents = False
-                mWorkflowReader.LoadWorkflowFile(sFile, bAppend)
+                Dim bLoaded As Boolean = mWorkflowReader.LoadWorkflowFile(sFile, bAppend)
                 LogEvents = bLogEvents
-                OnEndLoadWorkflowFile(New WorkflowEventArgs(sFile, bAppend))
-                Log("ReadWorkflowFromFile - reading and loading xml finished")
-                AddToMRUList(sFile)
+                ' A file that loaded nothing (an old format not upgraded) becomes neither the
+                ' workflow's file nor a recent one.
+                If bLoaded Then
+                    OnEndLoadWorkflowFile(New WorkflowEventArgs(sFile, bAppend))
+                    Log("ReadWorkflowFromFile - reading and loading xml finished")
+                    AddToMRUList(sFile)
+                End If
             Catch excpt As ApplicationException
                 MsgBox(My.Resources.sWorkflowLoadError & " " & excpt.Message, MsgBoxStyle.Exclamation, String.Format(My.Resources.sWorkflowLoadErrorCaption, sFile))
                 RemoveFromMRUList(sFile)

@@ -327,11 +327,9 @@ Partial Public Class TaskAssistant
             ClearCutNode() 'See prolog comments
             Dim newparent As TreeNode
             Dim nodeMove As TreeNode = Me.tvwsteps.SelectedNode
-            ' The new parent is always the adjacent sibling, the previous one if it exists and
-            ' otherwise the next one. The read-only search above only decides whether the move is
-            ' allowed at all.
-            newparent = nodeMove.PrevNode
-            If newparent Is Nothing Then newparent = nodeMove.NextNode
+            ' The new parent is the non-read-only sibling found above, the previous one if it
+            ' exists and otherwise the next one.
+            If tiPrev IsNot Nothing Then newparent = tiPrev.TreeNode Else newparent = tiNext.TreeNode
             Me.tvwsteps.BeginUpdate()
             Try
                 Me.mbIgnoreSelect = True

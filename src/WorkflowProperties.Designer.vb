@@ -54,6 +54,7 @@ Partial Class WorkflowProperties
         Me.txtTitle.Location = New System.Drawing.Point(90, 12)
         Me.txtTitle.Name = "txtTitle"
         Me.txtTitle.Size = New System.Drawing.Size(282, 20)
+        Me.txtTitle.ReadOnly = True
         '
         'lblAuthor
         '
@@ -84,6 +85,7 @@ Partial Class WorkflowProperties
         Me.txtGuid.Location = New System.Drawing.Point(90, 64)
         Me.txtGuid.Name = "txtGuid"
         Me.txtGuid.Size = New System.Drawing.Size(282, 20)
+        Me.txtGuid.ReadOnly = True
         '
         'lblVersion
         '
@@ -99,6 +101,7 @@ Partial Class WorkflowProperties
         Me.txtVersion.Location = New System.Drawing.Point(90, 90)
         Me.txtVersion.Name = "txtVersion"
         Me.txtVersion.Size = New System.Drawing.Size(282, 20)
+        Me.txtVersion.ReadOnly = True
         '
         'lblLastSaved
         '
@@ -123,6 +126,7 @@ Partial Class WorkflowProperties
         Me.chkLogHistory.Name = "chkLogHistory"
         Me.chkLogHistory.Text = "Log step history"
         Me.chkLogHistory.UseVisualStyleBackColor = True
+        Me.chkLogHistory.Enabled = False
         '
         'chkLockSteps
         '
@@ -131,6 +135,7 @@ Partial Class WorkflowProperties
         Me.chkLockSteps.Name = "chkLockSteps"
         Me.chkLockSteps.Text = "Lock executed steps"
         Me.chkLockSteps.UseVisualStyleBackColor = True
+        Me.chkLockSteps.Enabled = False
         '
         'chkEvaluateSteps
         '
@@ -139,6 +144,7 @@ Partial Class WorkflowProperties
         Me.chkEvaluateSteps.Name = "chkEvaluateSteps"
         Me.chkEvaluateSteps.Text = "Evaluate steps"
         Me.chkEvaluateSteps.UseVisualStyleBackColor = True
+        Me.chkEvaluateSteps.Enabled = False
         '
         'chkEnforceStepOrder
         '
@@ -147,6 +153,7 @@ Partial Class WorkflowProperties
         Me.chkEnforceStepOrder.Name = "chkEnforceStepOrder"
         Me.chkEnforceStepOrder.Text = "Enforce step order"
         Me.chkEnforceStepOrder.UseVisualStyleBackColor = True
+        Me.chkEnforceStepOrder.Enabled = False
         '
         'btnOK
         '

@@ -489,13 +489,13 @@ Friend Class WorkflowReader
         Return sReturn
     End Function
 
-    Public Sub LoadWorkflowFile(ByVal sFileName As String, ByVal bAppend As Boolean)
+    Public Function LoadWorkflowFile(ByVal sFileName As String, ByVal bAppend As Boolean) As Boolean
 
         Dim sFirstNode As String = ReadFirstNode(sFileName)
         Dim sWorkflowXML As String = ReadWorkflowFile(sFileName, sFirstNode)
 
-        ' An empty result means nothing is loaded and LastSaved is left unchanged.
-        If sWorkflowXML.Length = 0 Then Exit Sub
+        ' An empty result means nothing is loaded (False) and LastSaved is left unchanged.
+        If sWorkflowXML.Length = 0 Then Return False
 
         LoadWorkflowXML(CType(Nothing, TreeNode), CType(Nothing, TreeNode), sWorkflowXML, bAppend)
 
@@ -505,7 +505,8 @@ Friend Class WorkflowReader
         ' mta is dereferenced without a check, so this method needs the constructor that takes
         ' a TaskAssistant.
         mta.WorkflowItem.LastSaved = sDate
-    End Sub
+        Return True
+    End Function
 
     Friend Sub LoadWorkflowXML(ByVal sWorkflowXML As String, ByVal bAppend As Boolean)
 

@@ -87,4 +87,46 @@ Public Class ControlMendsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MoveRight_BesideTheReadOnlyRoot_GoesUnderTheStepBeyondIt()
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            host.TA.OpenWorkflow(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SampleWorkflow.xml"))
+            Assert.True(CType(host.TA.TreeView.Nodes(0).Tag, StepInfo).ReadOnly)
+            host.TA.TreeView.SelectedNode = host.NodeOf("Edit parcels")
+            host.ToolbarClick(host.TA.tbtnMoveStepRight)
+            Assert.Same(host.NodeOf("Quality control"), host.NodeOf("Edit parcels").Parent)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseAll_SaveAsCancelled_KeepsTheChangedWorkflow()
+        Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
+            host.ToolbarClick(host.TA.tbtnNew)
+            host.ToolbarClick(host.TA.tbtnNewStep)
+            ' Yes to saving the changes, then Cancel in the Save As dialog.
+            Dim eAnswers As New Queue(Of DialogResult)({DialogResult.Yes, DialogResult.Cancel})
+            Using answerer As New DialogAnswerer(Function(f) eAnswers.Dequeue())
+                host.TA.mnuCloseAllWorkflows.PerformClick()
+                Assert.Equal(2, answerer.Seen.Count)
+            End Using
+            Assert.Equal(1, host.TA.TreeView.Nodes(0).Nodes.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OldFormatNotUpgraded_IsNeitherTheWorkflowsFileNorRecent()
+        Dim bOldAutoTranslate As Boolean = TAConfig.Instance.AutoTranslateWorkflows
+        TAConfig.Instance.AutoTranslateWorkflows = False
+        Try
+            Using host As TestHost = TestHost.OpenTwoRoots(), answerer As New DialogAnswerer(DialogResult.No)
+                host.TA.OpenWorkflow(TestHost.DataFile("OldFormat.xml"))
+                Assert.Single(answerer.Seen)
+                Assert.Equal(TestHost.DataFile("TwoRoots.xml"), host.TA.WorkflowItem.FileName)
+                Assert.DoesNotContain(host.TA.mnuRecentWorkflow.MenuItems.Cast(Of MenuItem)(), Function(m) m.Text.EndsWith("OldFormat.xml"))
+            End Using
+        Finally
+            TAConfig.Instance.AutoTranslateWorkflows = bOldAutoTranslate
+        End Try
+    End Sub
+
 End Class

@@ -17,7 +17,8 @@ Public Class HostJobsTests
             Dim sShown As String = ""
             Using answerer As New DialogAnswerer(Function(f)
                                                      Dim frm As WorkflowProperties = DirectCast(f, WorkflowProperties)
-                                                     sShown = String.Join("|", frm.txtTitle.Text, frm.txtAuthor.Text, frm.chkLogHistory.Checked, frm.txtAuthor.ReadOnly)
+                                                     sShown = String.Join("|", frm.txtTitle.Text, frm.txtAuthor.Text, frm.chkLogHistory.Checked, frm.txtAuthor.ReadOnly,
+                                                                         frm.txtTitle.ReadOnly, frm.chkLockSteps.Enabled)
                                                      frm.txtAuthor.Text = "reviewer"
                                                      frm.btnOK.PerformClick()
                                                      Return Nothing
@@ -25,7 +26,7 @@ Public Class HostJobsTests
                 host.TA.WorkflowProperties()
             End Using
 
-            Assert.Equal("Edit parcels|gis_designer|True|False", sShown)
+            Assert.Equal("Edit parcels|gis_designer|True|False|True|False", sShown)
             Assert.Contains("<Author>reviewer</Author>", host.TA.WorkflowXML)
         End Using
     End Sub

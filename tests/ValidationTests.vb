@@ -184,4 +184,20 @@ Public Class ValidationTests
         Assert.Equal("", Findings("Draw dirt road"))
     End Sub
 
+    <Fact>
+    Public Sub Revalidate_WithNothingFound_GivesTheTreeItsImagesBack()
+        Open("ValidationGood.xml", False)
+        Dim pStep As StepInfo = mHost.StepOf("Set layers")
+        pStep.DataFrame = "Nowhere"
+        mHost.TA.ValidateNodes()
+        Assert.Null(mHost.TA.TreeView.ImageList)
+        pStep.DataFrame = "layers"
+        Dim frm As frmValidate = mHost.ValidationList()
+        Using New DialogAnswerer(DialogResult.OK)
+            TestHost.Raise(frm.tbarValidate, "OnItemClicked", New ToolStripItemClickedEventArgs(frm.tbtnRevalidate))
+        End Using
+        Assert.False(frm.Visible)
+        Assert.NotNull(mHost.TA.TreeView.ImageList)
+    End Sub
+
 End Class
