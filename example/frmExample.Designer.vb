@@ -93,6 +93,7 @@ Partial Class frmExample
         '
         Me.TaskAssistant1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TaskAssistant1.Name = "TaskAssistant1"
+        Me.TaskAssistant1.ShowTooltips = True
         '
         'dlgOpenMap
         '

@@ -4,7 +4,8 @@ Imports Esri.Apf.Apps.TaskAssistantSDK.Common
 ''' <summary>
 ''' The example host: a form holding a real TaskAssistant, doing the map application's part. It
 ''' hands itself in as the control's host, sets the mode, opens the workflow files named on the
-''' command line, loads the map description that ships with it and fills the palette. Its Host
+''' command line and loads the map description that ships with it. Each selected step fills the
+''' palette again and, in execute-only mode, is run as the map application would run it. Its Host
 ''' menu starts what only a host starts: validation, workflow properties, a step's style, the
 ''' summary viewer and the auto-load of workflows when a map document opens.
 ''' </summary>
@@ -57,9 +58,10 @@ Public Class frmExample
         Next
 
         Me.TaskAssistant1.Host = Me
-        ' The data files (the summary's XSLT) are copied beside the program, as an install would.
-        TAConfig.Instance.InstallDataPath = Application.StartupPath
-        StepConfiguration.Instance.LoadMapDescription(Path.Combine(Application.StartupPath, sMAP_DESCRIPTION))
+        ' The data files (the summary's XSLT) are copied beside the program, as an install would (the
+        ' base folder is the program's, or the tests' when they create this form).
+        TAConfig.Instance.InstallDataPath = AppDomain.CurrentDomain.BaseDirectory
+        StepConfiguration.Instance.LoadMapDescription(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sMAP_DESCRIPTION))
     End Sub
 
 #Region "ITaskAssistantControlHost"
@@ -81,11 +83,24 @@ Public Class frmExample
 #End Region
 
     ''' <summary>
-    ''' Once the control has started: the mode, the map, the palette and the workflows.
+    ''' Once the control has started: the mode and the workflows.
     ''' </summary>
     Private Sub frmExample_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.TaskAssistant1.Mode = Me.meMode
 
+        For Each sFile As String In Me.msWorkflowFiles
+            Me.TaskAssistant1.OpenWorkflow(sFile)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The control empties the palette on every reset and close, so each selection fills it
+    ''' again. In execute-only mode ArcMap would run the selected step: the example says which it
+    ''' would run and marks it executed, unless enforced order makes the control ignore it, and
+    ''' under enforced order the next step becomes the one to evaluate.
+    ''' </summary>
+    Private Sub TaskAssistant1_AfterStepSelected(ByVal sender As Object, ByVal e As StepEventArgs) Handles TaskAssistant1.AfterStepSelected
+        Me.TaskAssistant1.ResetPalette()
         Dim pCmdItem As New ArcCommandItemConfig
         pCmdItem.msProgId = "esriArcMapUI.ZoomInTool"
         pCmdItem.msCaption = "Zoom In"
@@ -100,9 +115,22 @@ Public Class frmExample
         pGPItem.mToolType = GPItemConfig.GPToolType.enumTool
         Me.TaskAssistant1.AddItemToPalette(pGPItem)
 
-        For Each sFile As String In Me.msWorkflowFiles
-            Me.TaskAssistant1.OpenWorkflow(sFile)
-        Next
+        Dim pStep As StepInfo = e.StepInfo
+        If Me.TaskAssistant1.Mode <> TaskAssistant.enumTAMode.modeExecuteOnly Then Return
+        If pStep.Evaluation = StepInfo.enumStepEvaluation.enumIgnore Then
+            Me.lblStatus.Text = "Can't run now: " & pStep.Name
+            Return
+        End If
+        Me.lblStatus.Text = "Would run step: " & pStep.Name
+        pStep.Status = StepInfo.enumStepStatus.enumStepExecuted
+        Me.TaskAssistant1.RefreshStep(pStep)
+        If Me.TaskAssistant1.EnforceStepOrder Then
+            For Each pNextStep As StepInfo In Me.TaskAssistant1.GetFollowingSteps(pStep)
+                pNextStep.Evaluation = StepInfo.enumStepEvaluation.enumEvaluate
+                Me.TaskAssistant1.RefreshStep(pNextStep)
+                Exit For
+            Next
+        End If
     End Sub
 
     ''' <summary>

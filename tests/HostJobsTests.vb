@@ -3,7 +3,7 @@ Imports Esri.Apf.Windows
 
 ''' <summary>
 ''' The jobs that only a host starts, called as the example host calls them: workflow properties,
-''' the summary for the viewer, validation and the palette.
+''' the summary for the viewer, validation, the palette and the example host's run of a selected step.
 ''' </summary>
 Public Class HostJobsTests
 
@@ -120,6 +120,26 @@ Public Class HostJobsTests
 
             Assert.Equal(1, pClicked.Count)
             Assert.Same(pGPMenuItem, pClicked(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExampleHost_InExecuteMode_RunsTheSelectedStep_AndTheNextOneIsToBeEvaluated()
+        Using frm As New TaskAssistantExample.frmExample({"-execute", TestHost.DataFile("OrderedSteps.xml")})
+            ' The tree selects its first step when it gets the focus, so the example has run it.
+            frm.Show()
+            Application.DoEvents()
+            Dim pTA As TaskAssistant = frm.TaskAssistant1
+            Dim pSecond As StepInfo = pTA.TreeView.Nodes(0).Nodes(0).Tag
+            Dim pThird As StepInfo = pTA.TreeView.Nodes(0).Nodes(1).Tag
+
+            pTA.TreeView.SelectedNode = pThird.TreeNode
+            Assert.Equal(StepInfo.enumStepStatus.enumNotExecuted, pThird.Status)
+            pTA.TreeView.SelectedNode = pSecond.TreeNode
+
+            Assert.Equal(StepInfo.enumStepStatus.enumStepExecuted, pSecond.Status)
+            Assert.Equal(StepInfo.enumStepEvaluation.enumEvaluate, pThird.Evaluation)
+            Assert.Equal(2, pTA.tbtnPalette.DropDownItems.Count)
         End Using
     End Sub
 
