@@ -90,7 +90,7 @@ Public Class ControlMendsTests
     <Fact>
     Public Sub MoveRight_BesideTheReadOnlyRoot_GoesUnderTheStepBeyondIt()
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
-            host.TA.OpenWorkflow(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SampleWorkflow.xml"))
+            host.TA.OpenWorkflow(TestHost.ExampleFile("SampleWorkflow.xml"))
             Assert.True(CType(host.TA.TreeView.Nodes(0).Tag, StepInfo).ReadOnly)
             host.TA.TreeView.SelectedNode = host.NodeOf("Edit parcels")
             host.ToolbarClick(host.TA.tbtnMoveStepRight)

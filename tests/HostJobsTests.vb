@@ -54,9 +54,9 @@ Public Class HostJobsTests
     <Fact>
     Public Sub ValidateNodes_ListsTheStepsThatDontFitTheHostsMap_ButNotInViewOnlyMode()
         ' The example's map description and workflow, copied here by the reference to the example.
-        StepConfiguration.Instance.LoadMapDescription(ExampleFile("SampleMap.xml"))
+        StepConfiguration.Instance.LoadMapDescription(TestHost.ExampleFile("SampleMap.xml"))
         Using host As New TestHost(TaskAssistant.enumTAMode.modeExecuteOnly)
-            host.TA.OpenWorkflow(ExampleFile("SampleWorkflow.xml"))
+            host.TA.OpenWorkflow(TestHost.ExampleFile("SampleWorkflow.xml"))
 
             host.TA.ValidateNodes()
 
@@ -67,7 +67,7 @@ Public Class HostJobsTests
         End Using
 
         Using host As New TestHost(TaskAssistant.enumTAMode.modeViewOnly)
-            host.TA.OpenWorkflow(ExampleFile("SampleWorkflow.xml"))
+            host.TA.OpenWorkflow(TestHost.ExampleFile("SampleWorkflow.xml"))
             host.TA.ValidateNodes()
             Assert.False(host.TA.ValidatingSteps)
         End Using
@@ -143,10 +143,6 @@ Public Class HostJobsTests
             Assert.Equal(2, pTA.tbtnPalette.DropDownItems.Count)
         End Using
     End Sub
-
-    Private Shared Function ExampleFile(ByVal sName As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sName)
-    End Function
 
     Private Shared Function CountCheckBoxes(ByVal sHtml As String) As Integer
         Return Regex.Matches(sHtml, "<input[^>]*type\s*=\s*[""']checkbox[""']", RegexOptions.IgnoreCase).Count

@@ -135,6 +135,13 @@ Friend Class TestHost
         Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", sName)
     End Function
 
+    ''' <summary>
+    ''' A file the example host ships with (SampleMap.xml, SampleWorkflow.xml), copied beside the tests.
+    ''' </summary>
+    Public Shared Function ExampleFile(ByVal sName As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sName)
+    End Function
+
 End Class
 
 ''' <summary>
