@@ -96,7 +96,7 @@ Public Class frmExample
     ''' <summary>
     ''' The control empties the palette on every reset and close, so each selection fills it
     ''' again. In execute-only mode ArcMap would run the selected step: the example says which it
-    ''' would run and marks it executed, unless enforced order makes the control ignore it, and
+    ''' would run and marks it executed, unless the control ignores it or greys it as already run, and
     ''' under enforced order the next step becomes the one to evaluate.
     ''' </summary>
     Private Sub TaskAssistant1_AfterStepSelected(ByVal sender As Object, ByVal e As StepEventArgs) Handles TaskAssistant1.AfterStepSelected
@@ -117,7 +117,8 @@ Public Class frmExample
 
         Dim pStep As StepInfo = e.StepInfo
         If Me.TaskAssistant1.Mode <> TaskAssistant.enumTAMode.modeExecuteOnly Then Return
-        If pStep.Evaluation = StepInfo.enumStepEvaluation.enumIgnore Then
+        Dim bDone As Boolean = pStep.Status = StepInfo.enumStepStatus.enumStepExecuted And (Me.TaskAssistant1.LockSteps Or Me.TaskAssistant1.EnforceStepOrder)
+        If pStep.Evaluation = StepInfo.enumStepEvaluation.enumIgnore Or bDone Then
             Me.lblStatus.Text = "Can't run now: " & pStep.Name
             Return
         End If

@@ -119,10 +119,11 @@ Public Class ControlMendsTests
         TAConfig.Instance.AutoTranslateWorkflows = False
         Try
             Using host As TestHost = TestHost.OpenTwoRoots(), answerer As New DialogAnswerer(DialogResult.No)
-                host.TA.OpenWorkflow(TestHost.DataFile("OldFormat.xml"))
+                Dim sFile As String = TestHost.TempFile("OldFormat.xml")
+                host.TA.OpenWorkflow(sFile)
                 Assert.Single(answerer.Seen)
                 Assert.Equal(TestHost.DataFile("TwoRoots.xml"), host.TA.WorkflowItem.FileName)
-                Assert.DoesNotContain(host.TA.mnuRecentWorkflow.MenuItems.Cast(Of MenuItem)(), Function(m) m.Text.EndsWith("OldFormat.xml"))
+                Assert.DoesNotContain(host.TA.mnuRecentWorkflow.MenuItems.Cast(Of MenuItem)(), Function(m) m.Text.EndsWith(sFile))
             End Using
         Finally
             TAConfig.Instance.AutoTranslateWorkflows = bOldAutoTranslate

@@ -141,6 +141,8 @@ Public Class HostJobsTests
             Assert.Equal(StepInfo.enumStepStatus.enumStepExecuted, pSecond.Status)
             Assert.Equal(StepInfo.enumStepEvaluation.enumEvaluate, pThird.Evaluation)
             Assert.Equal(2, pTA.tbtnPalette.DropDownItems.Count)
+            pTA.TreeView.SelectedNode = pTA.TreeView.Nodes(0)
+            Assert.StartsWith("Can't run now", frm.lblStatus.Text)
         End Using
     End Sub
 

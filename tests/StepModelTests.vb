@@ -82,12 +82,6 @@ Public Class StepModelTests
 
 #Region "Jobs through the control"
 
-    Private Shared Function TempFile(ByVal sCopyOf As String) As String
-        Dim sFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
-        If sCopyOf IsNot Nothing Then File.Copy(TestHost.DataFile(sCopyOf), sFile)
-        Return sFile
-    End Function
-
     Private Shared Sub SelectNode(ByVal host As TestHost, ByVal sText As String)
         host.TA.TreeView.SelectedNode = host.NodeOf(sText)
         Application.DoEvents()
@@ -103,7 +97,7 @@ Public Class StepModelTests
 
     <Fact>
     Public Sub SaveFromTheToolbar_ThenOpen_GivesTheSameStepsAndProperties()
-        Dim sFile As String = TempFile("MapSteps.xml")
+        Dim sFile As String = TestHost.TempFile("MapSteps.xml")
         Dim sBefore As String
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             host.ClassicSnapping = True
@@ -128,7 +122,7 @@ Public Class StepModelTests
 
     <Fact>
     Public Sub OpenInDesign_ShowsWhatTheEditingEnvironmentDoesNotSupport_AndSaveLeavesItOut()
-        Dim sFile As String = TempFile("MapSteps.xml")
+        Dim sFile As String = TestHost.TempFile("MapSteps.xml")
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             host.EditTemplates = True
             host.TA.OpenWorkflow(sFile)
@@ -271,8 +265,8 @@ Public Class StepModelTests
 
     <Fact>
     Public Sub SaveUnderAnotherName_PutsThePreviousFileInTheRecentList()
-        Dim sFirst As String = TempFile(Nothing)
-        Dim sSecond As String = TempFile(Nothing)
+        Dim sFirst As String = TestHost.TempFile(Nothing)
+        Dim sSecond As String = TestHost.TempFile(Nothing)
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             host.ToolbarClick(host.TA.tbtnNew)
             host.TA.SaveWorkflow(sFirst)

@@ -136,6 +136,15 @@ Friend Class TestHost
     End Function
 
     ''' <summary>
+    ''' A new file name in the temporary folder, holding a copy of a data file when one is named.
+    ''' </summary>
+    Public Shared Function TempFile(ByVal sCopyOf As String) As String
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        If sCopyOf IsNot Nothing Then File.Copy(DataFile(sCopyOf), sFile)
+        Return sFile
+    End Function
+
+    ''' <summary>
     ''' A file the example host ships with (SampleMap.xml, SampleWorkflow.xml), copied beside the tests.
     ''' </summary>
     Public Shared Function ExampleFile(ByVal sName As String) As String
