@@ -420,7 +420,7 @@ Partial Public Class TaskAssistant
                 pTargetNode = tvwsteps.GetNodeAt(mptMouse)
             End If
 
-            If Not bPasteUnderNode And mNodeCut Is Nothing Then
+            If Not bPasteUnderNode And mNodeCut IsNot Nothing Then
                 'If the target treenode happens to be one of its parents, show error message and get out.
                 If mtvwWrapper.NodeHasNodeAsParent(pTargetNode, mNodeCut) Then
                     MsgBox(My.Resources.sNodePasteError, MsgBoxStyle.OkCancel + MsgBoxStyle.Exclamation, My.Resources.sNodePasteErrorCaption)
@@ -508,6 +508,7 @@ Partial Public Class TaskAssistant
                             AddNewStep(pNewStep, pTargetNode)
                         End If
                     Catch
+                        Throw
                     Finally
                         xmlDoc = Nothing
                     End Try

@@ -257,6 +257,9 @@ Partial Public Class TaskAssistant
             Next
 
         Catch ex As Exception
+            ' A step that can't be validated is reported, and the workflow is not said to be valid.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, My.Resources.sWorkflowValidationCaption)
+            bShowNoErrors = False
         Finally
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try

@@ -555,7 +555,7 @@ Partial Public Class TaskAssistant
         ' Passing False for bNoMessages means errors are shown as messages instead of thrown, so
         ' bSuccess reflects the outcome.
         Dim bSuccess As Boolean = WriteWorkflowToFile(sFile, False, True)
-        mbIsDirty = False
+        If bSuccess Then mbIsDirty = False
 
         ' The confirmation appears only on success; failures are already reported by
         ' WriteWorkflowToFile.
@@ -586,8 +586,7 @@ Partial Public Class TaskAssistant
 
         ClearCutNode()
         Log("Writing workflow to '" & sWorkflowFile & "'...")
-        WriteWorkflowToFile(sWorkflowFile, False, True)
-        mbIsDirty = False
+        If WriteWorkflowToFile(sWorkflowFile, False, True) Then mbIsDirty = False
 
     End Sub
 

@@ -141,7 +141,7 @@ Public Class UserProfileParameters
   End Function
 
   Public Sub RemoveMxdAssocations()
-    Dim mxdKeys As System.Collections.ICollection = Me.UserParams.RawParameters.Keys
+    Dim mxdKeys As System.Collections.ICollection = New ArrayList(Me.UserParams.RawParameters.Keys)
     For Each key As String In mxdKeys
       If (key.EndsWith(".mxd")) Then
         Me.UserParams.Remove(key)

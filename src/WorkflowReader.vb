@@ -274,8 +274,7 @@ Friend Class WorkflowReader
 
             Dim sValue As String
             ' Reached only when every earlier check misses. When an earlier XPath already
-            ' returned True, m_CustomTransformIds can still be Nothing when UpgradeWorkflowXML
-            ' runs, and the plain transform file is used instead.
+            ' returned True, UpgradeWorkflowXML loads m_CustomTransformIds itself.
             If m_CustomTransformIds Is Nothing Then
                 m_CustomTransformIds = GetTransformItems()
             End If
@@ -606,6 +605,8 @@ Friend Class WorkflowReader
             Dim nodeSteps As Xml.XmlNode
             For Each nodeSteps In xNodeList
                 LoadWorkflowSteps(nodeSteps, tNodeStart, tNodeSibling)
+                ' The next step goes after the one just inserted, keeping document order.
+                If tNodeSibling IsNot Nothing Then tNodeSibling = tNodeSibling.NextNode
             Next
         End If
     End Sub
@@ -659,6 +660,7 @@ Friend Class WorkflowReader
         ' Nothing, ConvertWorkflowXML returns an empty string, and the build is retried on the
         ' next call.
         If mpUpgradeTransform Is Nothing Then
+            If m_CustomTransformIds Is Nothing Then m_CustomTransformIds = GetTransformItems()
             If m_CustomTransformIds IsNot Nothing Then
                 Dim sTransformFile As String = CheckTransformPath(msUpgradeTransformFileName)
                 If sTransformFile.Length = 0 Then Return ""

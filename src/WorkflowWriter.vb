@@ -34,8 +34,10 @@ Friend Class WorkflowWriter
     Public Sub WriteWorkflowToFile(ByVal sFile As String)
         Dim sw As StreamWriter = Nothing
         Try
+            ' The XML is built before the file is opened, so a failure leaves the file as it was.
+            Dim sXML As String = WriteWorkflowToString(Nothing, True)
             sw = New StreamWriter(sFile)
-            sw.Write(WriteWorkflowToString(Nothing, True))
+            sw.Write(sXML)
         Catch ex As Exception
             ' Any failure, including one while building the XML, is wrapped with the file name,
             ' and the original exception is kept as the inner exception.

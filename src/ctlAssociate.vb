@@ -288,23 +288,22 @@ Public Class ctlAssociate
         Dim sWorkflows As String
         If lstMXD.SelectedIndices.Count < 0 Then Exit Sub
 
-        ' lstWorkflows shows only the workflows of the focused map. Every selected map gets that
-        ' same remaining list.
+        ' lstWorkflows shows only the workflows of the focused map. Every selected map keeps its
+        ' own workflows less the ones selected there.
         For iIdx = 0 To lstMXD.SelectedIndices.Count - 1
             iIdx2 = lstMXD.SelectedIndices(iIdx)
             sMXD = lstMXD.Items(iIdx2).ToString()
             sWorkflows = ""
             If lstWorkflows.SelectedIndices.Count > 0 Then
-                Dim iIdx3 As Integer
-                ' Rebuilds the list from the unselected workflows, so the kept entries are stored
-                ' in their short-path form. If no workflow is selected, the list stays empty and
-                ' the whole map entry is removed.
-                For iIdx3 = 0 To lstWorkflows.Items.Count - 1
-                    If Not lstWorkflows.SelectedIndices.Contains(iIdx3) Then
+                ' Rebuilds the map's list from its unselected workflows, so the kept entries are
+                ' stored in their short-path form. If no workflow is selected, or none is left, the
+                ' list stays empty and the whole map entry is removed.
+                For Each sWorkflow As String In mpParams.RawParameters(sMXD).ToString.Split(","c)
+                    If Not lstWorkflows.SelectedItems.Contains(ShortPathWorkflow(sWorkflow.Trim) & " ") Then
                         If sWorkflows.Length = 0 Then
-                            sWorkflows = lstWorkflows.Items(iIdx3).ToString().Trim()
+                            sWorkflows = ShortPathWorkflow(sWorkflow.Trim)
                         Else
-                            sWorkflows &= "," & lstWorkflows.Items(iIdx3).ToString().Trim()
+                            sWorkflows &= "," & ShortPathWorkflow(sWorkflow.Trim)
                         End If
                     End If
                 Next

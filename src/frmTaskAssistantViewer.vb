@@ -20,7 +20,8 @@ Public Class frmTaskAssistantViewer
                 WebBrowser1.DocumentText = value
             End If
 
-            Me.WebBrowser1.Refresh()
+            ' The form is repainted; WebBrowser1.Refresh would reload the blank page over the content.
+            Me.Refresh()
         End Set
     End Property
 

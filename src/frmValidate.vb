@@ -155,9 +155,9 @@ Public Class frmValidate
         If e.Node Is Nothing Then
             Exit Sub
         End If
-        ' Only mouse selections are handled here. The selection assigned in SelectStep arrives
-        ' with another action and is ignored, so it does not loop back into SelectStep.
-        If e.Action = TreeViewAction.ByMouse Then
+        ' Only mouse and keyboard selections are handled here. The selection assigned in SelectStep
+        ' arrives with another action and is ignored, so it does not loop back into SelectStep.
+        If e.Action = TreeViewAction.ByMouse Or e.Action = TreeViewAction.ByKeyboard Then
             Dim itemSelected As Integer
             Dim stepSelected As Integer
             Dim selStep As TreeNode

@@ -147,14 +147,16 @@ Public Class AssociationTests
 
     <Fact>
     Public Sub Remove_DropsTheSelectedWorkflows_OrTheWholeMapWhenNoneIsSelected()
-        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads, "Harbour.mxd", msRoads)
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels & "," & msRoads, "Docks.mxd", msParcels, "Harbour.mxd", msRoads)
         Using host As New TestHost(TaskAssistant.enumTAMode.modeDesign)
             Using answerer As New DialogAnswerer(Function(f)
                                                      If Not TypeOf f Is frmAssociate Then Return DialogResult.OK
                                                      Dim ctl As ctlAssociate = DirectCast(f, frmAssociate).CtlAssociate1
                                                      Return Later(f, Sub()
+                                                                         ' Parcels goes from City (the map shown) and from Docks.
                                                                          ctl.lstMXD.SelectedIndices.Clear()
                                                                          ctl.lstMXD.SelectedIndices.Add(0)
+                                                                         ctl.lstMXD.SelectedIndices.Add(1)
                                                                          ctl.lstWorkflows.SelectedIndices.Add(0)
                                                                          ctl.btnRemove.PerformClick()
                                                                          ctl.lstMXD.SelectedIndices.Clear()
@@ -167,7 +169,18 @@ Public Class AssociationTests
             End Using
         End Using
         Assert.Equal(msRoads, ReadProfile().ReadString("City.mxd"))
+        Assert.False(ReadProfile().HasParameter("Docks.mxd"))
         Assert.False(ReadProfile().HasParameter("Harbour.mxd"))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveMxdAssocations_DropsEveryMapLink_AndKeepsTheRest()
+        WriteProfile(TAMCommon.CurrentUserDataPath, "City.mxd", msParcels, "Harbour.mxd", msRoads, "OverwriteStyles", "True")
+        Dim pProfile As New UserProfileParameters(TAMCommon.CurrentUserDataPath)
+        pProfile.RemoveMxdAssocations()
+        Assert.False(pProfile.UserParams.HasParameter("City.mxd"))
+        Assert.False(pProfile.UserParams.HasParameter("Harbour.mxd"))
+        Assert.True(pProfile.UserParams.HasParameter("OverwriteStyles"))
     End Sub
 
     <Fact>

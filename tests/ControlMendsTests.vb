@@ -61,6 +61,46 @@ Public Class ControlMendsTests
     End Sub
 
     <Fact>
+    Public Sub PasteBesideAStep_KeepsTheStepsInOrder_AndReportsBrokenXml()
+        Using host As TestHost = TestHost.OpenTwoRoots(), answerer As New DialogAnswerer(DialogResult.OK)
+            Clipboard.SetDataObject("<?xml version=""1.0""?><root><task_step><name>A</name></task_step><task_step><name>B</name></task_step></root>")
+            TestHost.WaitFor(Function() host.TA.mnuPasteStepChildren.Enabled)
+            host.RightClick("Prepare map")
+            host.TA.mnuPasteStepChildren.PerformClick()
+            host.TA.TreeView.ExpandAll()
+            Assert.Equal(TestHost.TwoRootsTree.Replace("  Edit boundaries" & vbLf, "  A" & vbLf & "  B" & vbLf & "  Edit boundaries" & vbLf), host.TreeText())
+            Assert.Empty(answerer.Seen)
+            Clipboard.SetDataObject("<?xml version=""1.0""?><root><task_step>")
+            host.RightClick("A")
+            host.TA.mnuPasteStep.PerformClick()
+            Assert.Single(answerer.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FailedSave_LeavesTheFileAsItWas_AndTheWorkflowChanged()
+        Dim sFile As String = TestHost.TempFile("TwoRoots.xml")
+        ' Each failed save is reported (OK); Close All then asks to save the changes (Cancel).
+        Dim eAnswers As New Queue(Of DialogResult)({DialogResult.OK, DialogResult.Cancel, DialogResult.OK, DialogResult.Cancel})
+        Using host As TestHost = TestHost.OpenTwoRoots(), answerer As New DialogAnswerer(Function(f) eAnswers.Dequeue())
+            host.TA.TreeView.SelectedNode = host.NodeOf("Edit boundaries")
+            host.ToolbarClick(host.TA.tbtnNewStep)
+            ' A node the host added with no step, out of sight (it can't be drawn), can't be written.
+            host.NodeOf("Quality control").Collapse()
+            host.NodeOf("Quality control").Nodes.Add("Not a step")
+            host.TA.SaveWorkflow(sFile)
+            host.TA.mnuCloseAllWorkflows.PerformClick()
+            host.TA.WorkflowItem.FileName = sFile
+            host.ToolbarClick(host.TA.tbtnSave)
+            host.TA.mnuCloseAllWorkflows.PerformClick()
+            Assert.Equal(4, answerer.Seen.Count)
+            ' Other tests' style changes reach this control through the shared style manager.
+            host.NodeOf("Not a step").Remove()
+        End Using
+        Assert.Equal(File.ReadAllText(TestHost.DataFile("TwoRoots.xml")), File.ReadAllText(sFile))
+    End Sub
+
+    <Fact>
     Public Sub ToolbarCopyAndPasteStep_UseTheSelectedStep()
         Using host As TestHost = TestHost.OpenTwoRoots()
             host.RightClick("Edit boundaries")

@@ -95,6 +95,21 @@ Public Class DialogMendsTests
     End Sub
 
     <Fact>
+    Public Sub ValidationList_StepChosenWithTheKeyboard_IsTheOneFixed()
+        mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
+        mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))
+        mHost.TA.ValidateNodes()
+        Dim tvw As TreeView = mHost.ValidationList().tvwStepItems
+        Dim nStep As TreeNode = tvw.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Show layers")
+        Assert.NotSame(nStep, tvw.SelectedNode.Parent)
+        ' An arrow key selects the step as Windows reports it (Mono's TreeView gives no action).
+        tvw.SelectedNode = nStep
+        TestHost.Raise(tvw, "OnAfterSelect", New TreeViewEventArgs(nStep, TreeViewAction.ByKeyboard))
+
+        Assert.IsType(Of frmFixLayer)(ClickFix(Function(f) DialogResult.Cancel))
+    End Sub
+
+    <Fact>
     Public Sub ValidationList_FixOfAStepResetSinceValidation_DoesNothing()
         mHost = New TestHost(TaskAssistant.enumTAMode.modeDesign)
         mHost.TA.OpenWorkflow(TestHost.DataFile("ValidationBad.xml"))

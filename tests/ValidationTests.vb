@@ -89,6 +89,17 @@ Public Class ValidationTests
             Assert.Equal(0, pStep.ValidationItems.Count)
         Next
         Assert.False(mHost.ValidationList().Visible)
+
+        ' A node the host added with no step, out of sight (it can't be drawn), can't be validated:
+        ' that is said, not "no errors".
+        mHost.TA.TreeView.Nodes(0).Collapse()
+        mHost.TA.TreeView.Nodes(0).Nodes.Add("Not a step")
+        Using pAnswerer As New DialogAnswerer(DialogResult.OK)
+            mHost.TA.ValidateNodes()
+            Assert.DoesNotContain(Esri.Apf.Apps.TaskAssistantSDK.My.Resources.Resources.sWorkflowValidation, Assert.Single(pAnswerer.Seen))
+        End Using
+        ' Other tests' style changes reach this control through the shared style manager.
+        mHost.NodeOf("Not a step").Remove()
     End Sub
 
     <Fact>
