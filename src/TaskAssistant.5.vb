@@ -304,6 +304,7 @@ Partial Public Class TaskAssistant
                         MsgBox(My.Resources.sDragDropError, MsgBoxStyle.Exclamation, My.Resources.sDragDropErrorCaption)
                         mbDragging = False
                         mptInitial = Point.Empty
+                        Exit Sub
                     End Try
                     asFiles = New String() {msTempFileName}
                     oData = New DataObject(DataFormats.FileDrop, asFiles)
@@ -318,6 +319,7 @@ Partial Public Class TaskAssistant
                     Log("DoDragDrop is complete")
                     mbDragging = False
                     If msTempFileName.Length > 0 Then
+                        File.Delete(msTempFileName)
                         msTempFileName = ""
                     End If
                 End If

@@ -305,9 +305,10 @@ Partial Public Class TaskAssistant
         MyBase.ShowPopup(toShow, ptLoc)
     End Sub
     Private Function MeasureText(ByVal sText As String) As Size
-        Dim tGraph As Graphics = CreateGraphics()
-        ' ToSize truncates, so a width of 80.7 becomes 80.
-        Return tGraph.MeasureString(sText, tvwsteps.Font).ToSize()
+        Using tGraph As Graphics = CreateGraphics()
+            ' ToSize truncates, so a width of 80.7 becomes 80.
+            Return tGraph.MeasureString(sText, tvwsteps.Font).ToSize()
+        End Using
     End Function
     ''' <summary>
     ''' The messages are posted, not sent, so the repaint is queued until the current handler

@@ -183,6 +183,7 @@ Partial Public Class TaskAssistant
                 'Get available MXD File
                 Dim frm As New frmAssociate(mpCurrentUserProfile, mCurrentWorkflow.FileName)
                 frm.ShowDialog(ParentForm)
+                frm.Dispose()
 
                 ' The profile is written after the dialog closes, whatever the dialog result.
                 WriteUserProfileParameters(mpCurrentUserProfile)
@@ -617,14 +618,14 @@ Partial Public Class TaskAssistant
 
         mTooltipNode = e.Node
 
+        ' Description won't be populated globally any longer.  Populate it now for a particular StepInfo.
+        RaiseEvent ShowStepHelp(Nothing, New StepEventArgs(pStepInfo))
+
         If Not mbShowDescTooltip Then
             bShowDesc = False
         ElseIf pStepInfo.Description.DescriptionTextLength = 0 Then
             bShowDesc = False
         End If
-
-        ' Description won't be populated globally any longer.  Populate it now for a particular StepInfo.
-        RaiseEvent ShowStepHelp(Nothing, New StepEventArgs(pStepInfo))
 
         If Not mbShowStepState Then
             bShowStat = False

@@ -252,6 +252,7 @@ Partial Public Class TaskAssistant
                 End If
             End If
         Finally
+            LogEvents = bLogEvents
 
             ' Runs even when loading failed. View-only expands everything and shows the first
             ' root. Other modes scroll to the last root; EnsureVisible does not change the
@@ -331,8 +332,10 @@ Partial Public Class TaskAssistant
                 LogEvents = bLogEvents
                 OnEndLoadWorkflowXML(New WorkflowXMLEventArgs(sWorkflowXML, bAppend))
             Catch excpt As ApplicationException
+                LogEvents = bLogEvents
                 MsgBox(My.Resources.sWorkflowLoadError & excpt.Message, MsgBoxStyle.Exclamation, My.Resources.sWorkflowLoadErrorCaption2)
             Catch exp As Exception
+                LogEvents = bLogEvents
                 MsgBox(My.Resources.sWorkflowLoadError3, MsgBoxStyle.Exclamation, My.Resources.sWorkflowLoadErrorCaption2)
             End Try
 
@@ -631,14 +634,14 @@ Partial Public Class TaskAssistant
             If bNoMessages = True Then
                 Throw
             Else
-                MsgBox(String.Format(My.Resources.sWorkflowWriteError3, ex.Message), MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.Question, String.Format(My.Resources.sWorkflowWriteErrorCaption, sFile))
+                MsgBox(String.Format(My.Resources.sWorkflowWriteError3, ex.Message), MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, String.Format(My.Resources.sWorkflowWriteErrorCaption, sFile))
             End If
         Catch ex As Exception
             bSucceed = False
             If bNoMessages = True Then
                 Throw
             Else
-                MsgBox(String.Format(My.Resources.sWorkflowWriteError4, ex.Message), MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.Question, String.Format(My.Resources.sWorkflowWriteErrorCaption, sFile))
+                MsgBox(String.Format(My.Resources.sWorkflowWriteError4, ex.Message), MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, String.Format(My.Resources.sWorkflowWriteErrorCaption, sFile))
             End If
         Finally
             Cursor = Cursors.Default

@@ -31,7 +31,9 @@ Partial Public Class TaskAssistant
 
         ' The full node bounds are cleared first, so text from a longer previous label does not
         ' remain.
-        e.Graphics.FillRectangle(New SolidBrush(tvwsteps.BackColor), e.Bounds)
+        Using brBack As New SolidBrush(tvwsteps.BackColor)
+            e.Graphics.FillRectangle(brBack, e.Bounds)
+        End Using
 
         Dim rectBox As Rectangle
         Dim forecolor As Color
@@ -148,8 +150,9 @@ Partial Public Class TaskAssistant
         Else
             ' Unselected labels get a white background, not the tree BackColor.
             e.Graphics.FillRectangle(Brushes.White, rectBox)
-            Dim fgBrush As New SolidBrush(forecolor)
-            e.Graphics.DrawString(sControlText, nodefont, fgBrush, rectBox.Left, rectBox.Top)
+            Using fgBrush As New SolidBrush(forecolor)
+                e.Graphics.DrawString(sControlText, nodefont, fgBrush, rectBox.Left, rectBox.Top)
+            End Using
         End If
 
     End Sub
@@ -589,6 +592,7 @@ Partial Public Class TaskAssistant
             Else
                 Dim frmAttr As New frmAssociate(Me.mpCurrentUserProfile, mCurrentWorkflow.FileName)
                 frmAttr.ShowDialog(ParentForm)
+                frmAttr.Dispose()
                 WriteUserProfileParameters(mpCurrentUserProfile)
             End If
         ElseIf context_item Is mnuStyleManager Then
@@ -635,6 +639,8 @@ Partial Public Class TaskAssistant
             bm.MakeTransparent(ptransparentcolor)
             frmAbout.AboutHeaderImage = bm
             frmAbout.ShowDialog(ParentForm)
+            frmAbout.Dispose()
+            bm.Dispose()
 
         ElseIf context_item Is mnuCloseWorkflow Then
             If mbRunningInArcmap Then

@@ -419,7 +419,9 @@ Public Class frmValidate
 
     Private Sub tvwStepItems_DrawNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles tvwStepItems.DrawNode
 
-        e.Graphics.FillRectangle(New SolidBrush(tvwStepItems.BackColor), e.Bounds)
+        Using brBack As New SolidBrush(tvwStepItems.BackColor)
+            e.Graphics.FillRectangle(brBack, e.Bounds)
+        End Using
 
         If e.Node Is Nothing Then
             Exit Sub
