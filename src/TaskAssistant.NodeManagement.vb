@@ -332,11 +332,11 @@ Partial Public Class TaskAssistant
                 LogEvents = bLogEvents
                 OnEndLoadWorkflowXML(New WorkflowXMLEventArgs(sWorkflowXML, bAppend))
             Catch excpt As ApplicationException
-                LogEvents = bLogEvents
                 MsgBox(My.Resources.sWorkflowLoadError & excpt.Message, MsgBoxStyle.Exclamation, My.Resources.sWorkflowLoadErrorCaption2)
             Catch exp As Exception
-                LogEvents = bLogEvents
                 MsgBox(My.Resources.sWorkflowLoadError3, MsgBoxStyle.Exclamation, My.Resources.sWorkflowLoadErrorCaption2)
+            Finally
+                LogEvents = bLogEvents
             End Try
 
             'file load succeeded, look for element-features that could not be loaded

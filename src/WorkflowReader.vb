@@ -661,7 +661,7 @@ Friend Class WorkflowReader
         ' next call.
         If mpUpgradeTransform Is Nothing Then
             If m_CustomTransformIds Is Nothing Then m_CustomTransformIds = GetTransformItems()
-            If m_CustomTransformIds IsNot Nothing Then
+            If m_CustomTransformIds IsNot Nothing AndAlso m_CustomTransformIds.RawParameters.Count > 0 Then
                 Dim sTransformFile As String = CheckTransformPath(msUpgradeTransformFileName)
                 If sTransformFile.Length = 0 Then Return ""
 

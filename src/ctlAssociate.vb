@@ -299,11 +299,12 @@ Public Class ctlAssociate
                 ' stored in their short-path form. If no workflow is selected, or none is left, the
                 ' list stays empty and the whole map entry is removed.
                 For Each sWorkflow As String In mpParams.RawParameters(sMXD).ToString.Split(","c)
-                    If Not lstWorkflows.SelectedItems.Contains(ShortPathWorkflow(sWorkflow.Trim) & " ") Then
+                    Dim sShortWorkflow As String = ShortPathWorkflow(sWorkflow.Trim)
+                    If Not lstWorkflows.SelectedItems.Contains(sShortWorkflow & " ") Then
                         If sWorkflows.Length = 0 Then
-                            sWorkflows = ShortPathWorkflow(sWorkflow.Trim)
+                            sWorkflows = sShortWorkflow
                         Else
-                            sWorkflows &= "," & ShortPathWorkflow(sWorkflow.Trim)
+                            sWorkflows &= "," & sShortWorkflow
                         End If
                     End If
                 Next
