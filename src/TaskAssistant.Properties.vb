@@ -452,13 +452,13 @@ Public ReadOnly Property Steps(ByVal ipStartStep As StepInfo) As ICollection
     Get
       Dim stringStyles As New StringCollection()
       Dim stepCol As ICollection = Me.Steps
-      Dim step_Renamed As StepInfo
-      For Each step_Renamed In stepCol
+      Dim oStep As StepInfo
+      For Each oStep In stepCol
         ' Names are compared exactly, so names differing only in case are both listed.
-        If Not step_Renamed.NodeStyle Is Nothing AndAlso Not stringStyles.Contains(step_Renamed.NodeStyle.Name) Then
-          stringStyles.Add(step_Renamed.NodeStyle.Name)
+        If Not oStep.NodeStyle Is Nothing AndAlso Not stringStyles.Contains(oStep.NodeStyle.Name) Then
+          stringStyles.Add(oStep.NodeStyle.Name)
         End If
-      Next step_Renamed
+      Next oStep
 
       Return stringStyles
     End Get
@@ -480,15 +480,15 @@ Public ReadOnly Property Steps(ByVal ipStartStep As StepInfo) As ICollection
       Dim usedNames As New StringCollection()
 
       Dim stepCol As ICollection = Me.Steps
-      Dim step_Renamed As StepInfo
-      For Each step_Renamed In stepCol
+      Dim oStep As StepInfo
+      For Each oStep In stepCol
         ' Reserved style names are left out. When several steps share a style name, only the
         ' first step's style object is kept.
-        If Not step_Renamed.NodeStyle Is Nothing AndAlso Not StyleManager.IsReservedStyleName(step_Renamed.NodeStyle.Name) AndAlso Not usedNames.Contains(step_Renamed.NodeStyle.Name) Then
-          usedNames.Add(step_Renamed.NodeStyle.Name)
-          styleList.Add(step_Renamed.NodeStyle)
+        If Not oStep.NodeStyle Is Nothing AndAlso Not StyleManager.IsReservedStyleName(oStep.NodeStyle.Name) AndAlso Not usedNames.Contains(oStep.NodeStyle.Name) Then
+          usedNames.Add(oStep.NodeStyle.Name)
+          styleList.Add(oStep.NodeStyle)
         End If
-      Next step_Renamed
+      Next oStep
 
       Return styleList
     End Get
@@ -496,11 +496,11 @@ Public ReadOnly Property Steps(ByVal ipStartStep As StepInfo) As ICollection
   <Browsable(False)> _
   Public Property SelectedStep() As StepInfo
     Get
-      Dim selectedStep_Renamed As StepInfo = Nothing
+      Dim oSelStep As StepInfo = Nothing
       If tvwsteps.SelectedNode IsNot Nothing Then
-        selectedStep_Renamed = CType(tvwsteps.SelectedNode.Tag, StepInfo)
+        oSelStep = CType(tvwsteps.SelectedNode.Tag, StepInfo)
       End If
-      Return selectedStep_Renamed
+      Return oSelStep
     End Get
     Set(ByVal value As StepInfo)
       ' Nothing is ignored silently, but a step that is not in the tree is an error.
