@@ -448,7 +448,6 @@ Partial Public Class TaskAssistant
                         wParam = New IntPtr(e.KeyValue)
                         Dim hWnd As IntPtr = New IntPtr(mhArcMapParentHwnd)
                         SetFocus(hWnd)
-                        hWnd = New IntPtr(mhArcMapParentHwnd)
                         PostMessage(hWnd, WM_KEYDOWN, wParam, IntPtr.Zero)
                     End If
             End Select
@@ -601,7 +600,6 @@ Partial Public Class TaskAssistant
         If CheckDragDropData(e) Then
             e.Effect = DragDropEffects.Copy
             mbDragHasLeftControl = False
-            e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
