@@ -343,7 +343,7 @@ Partial Public Class TaskAssistant
             End Try
 
             ' mNodeClose is reset even after a failed removal. EndUpdate sits in its own Try
-            ' so it still pairs with BeginUpdate at 274, and any error in this tail is
+            ' so it still pairs with the BeginUpdate above, and any error in this tail is
             ' swallowed.
             mNodeClose = Nothing
             Try
@@ -600,7 +600,7 @@ Partial Public Class TaskAssistant
         End If
         pHashTable = Nothing
 
-        Dim bLoadInProgress As Boolean
+        Dim bLoadAssociatedWF As Boolean
         If sWorkflows.Length = 0 Then
             Log("AutoLoadWorkflows: No workflows found for '" & sMXDNameToCheck & "'")
             ' Only when the current user's profile, read next, has no link either.
@@ -609,16 +609,16 @@ Partial Public Class TaskAssistant
                        & vbCrLf & vbCrLf & String.Format(My.Resources.sWorkflowAutoloadCheckConfig, sMXDNameToCheck), _
                        MsgBoxStyle.OkCancel + MsgBoxStyle.Exclamation, String.Format(My.Resources.sWorkflowAutoloadNoneFoundCaption, sMXDNameToCheck))
             End If
-            bLoadInProgress = False
+            bLoadAssociatedWF = False
         Else
-            bLoadInProgress = Me.LoadWorkflowFiles(sWorkflows, sMXDNameToCheck, bPrompt)
+            bLoadAssociatedWF = Me.LoadWorkflowFiles(sWorkflows, sMXDNameToCheck, bPrompt)
         End If
 
         ' User profile workflows load whether or not any associated files loaded. True is
         ' returned if either source loaded something.
         Dim bLoadUserWF As Boolean = Me.LoadUserProfileWorkflows(sMXDNameToCheck, bPrompt)
 
-        Return bLoadInProgress Or bLoadUserWF
+        Return bLoadAssociatedWF Or bLoadUserWF
     End Function
 
     ''' <summary>
@@ -731,8 +731,7 @@ Partial Public Class TaskAssistant
             Else
                 transform = TAConfig.Instance.InstallDataPath & "Resources\xslt\TAM_Print.xsl"
             End If
-            Dim output As String = mWorkflowReader.ConvertWorkflowXML(xml, transform)
-            Return output
+            Return mWorkflowReader.ConvertWorkflowXML(xml, transform)
         Finally
             Log("TransformWorkflow " & sWorkflowFileName & " finished")
         End Try
