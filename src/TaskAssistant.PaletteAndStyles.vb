@@ -18,10 +18,6 @@ Partial Public Class TaskAssistant
     Inherits BaseControl
 
 
-    'These fields track where we initially clicked
-
-    'Timer to allow the UI to update itself
-
     ''' <summary>
     ''' Inline renaming is allowed only in design mode and only for steps that are not ReadOnly.
     ''' Passing True first moves the selection to the node under the last recorded mouse point.
@@ -69,7 +65,7 @@ Partial Public Class TaskAssistant
         ' first item gets 0. UpdatePalette copies it to the button to record the last chosen
         ' entry.
         mnuMenuItem.Tag = tbtnPalette.DropDownItems.Count
-        If Not (pCmdItemConfig.mBmpImage Is Nothing) Then mnuMenuItem.Image = CType(pCmdItemConfig.mBmpImage, System.Drawing.Image)
+        If Not (pCmdItemConfig.mBmpImage Is Nothing) Then mnuMenuItem.Image = pCmdItemConfig.mBmpImage
         tbtnPalette.DropDownItems.Add(mnuMenuItem)
         tbtnPalette.Enabled = True
         tbtnPalette.Visible = True
@@ -147,7 +143,7 @@ Partial Public Class TaskAssistant
     ''' second click before the timer fires replaces the first.
     ''' </summary>
     Private Sub ContextPaletteToolStripItem_Click(ByVal sender As Object, ByVal e As ArcGISToolStripMenuItemEventArgs)
-        UpdatePalette(CType(e.ArcGISToolStripMenuItem, ArcGISToolStripMenuItem))
+        UpdatePalette(e.ArcGISToolStripMenuItem)
         If mbRunningInArcmap Then
             mePaletteItemEventForTimer = e
             mWorkForTimer = enumWorkForTimer.enumWorkCmdMenuItemClicked
@@ -199,7 +195,7 @@ Partial Public Class TaskAssistant
             'Force "design mode" - don't let Arcmap run in executeonly
             Mode = enumTAMode.modeDesign
         Else
-            If CBool(TAConfig.Instance.ExecuteOnlyMode) = True Then
+            If TAConfig.Instance.ExecuteOnlyMode = True Then
                 Mode = enumTAMode.modeExecuteOnly
             Else
                 Mode = enumTAMode.modeDesign
@@ -300,9 +296,8 @@ Partial Public Class TaskAssistant
     ''' </summary>
     Protected Overloads Overrides Sub ShowPopup(ByVal objToShow As Object, ByVal ptLocation As Point)
         Dim tSiz As Size = MeasureText(tvwsteps.SelectedNode.Text)
-        Dim toShow As Object = objToShow
         Dim ptLoc As New Point(ptLocation.X + tSiz.Width, ptLocation.Y)
-        MyBase.ShowPopup(toShow, ptLoc)
+        MyBase.ShowPopup(objToShow, ptLoc)
     End Sub
     Private Function MeasureText(ByVal sText As String) As Size
         Using tGraph As Graphics = CreateGraphics()
@@ -524,7 +519,6 @@ Partial Public Class TaskAssistant
             Return 0
         End If
 
-        Dim nodStep As TreeNode = pStep.TreeNode
         'make a best effort to return something, even if we can not find the configured style - a bug in the xml file probably caused it to be lost.
         Dim iDefaultImage As Int32 = -1
         If pStep.NodeStyle IsNot Nothing Then
