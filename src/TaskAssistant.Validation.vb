@@ -505,18 +505,18 @@ Partial Public Class TaskAssistant
         Dim sWorkflowFiles As String
         Dim bLoadSuccess As Boolean
         Dim pUserParams As ConfigParameters = mpCurrentUserProfile.UserParams 'from Task Assistant Profile
-        Dim stmp As String
+        Dim sMXDFileName As String
 
-        stmp = sMXDNameToCheck
-        stmp = Path.GetFileNameWithoutExtension(stmp)
-        stmp = stmp & ".mxd"
+        sMXDFileName = sMXDNameToCheck
+        sMXDFileName = Path.GetFileNameWithoutExtension(sMXDFileName)
+        sMXDFileName = sMXDFileName & ".mxd"
 
         'Added usage of the custom Task Assistant User Profile 
         bLoadSuccess = False
-        If pUserParams.HasParameter(stmp) Then
+        If pUserParams.HasParameter(sMXDFileName) Then
             'The current document name may be different than the retrieved name. 
             'On OpenDocument event, the document is not updated yet. 
-            bLoadSuccess = LoadWorkflowFiles(pUserParams.ReadString(stmp), _
+            bLoadSuccess = LoadWorkflowFiles(pUserParams.ReadString(sMXDFileName), _
                                              sMXDNameToCheck, bPrompt)
 
         End If
@@ -684,11 +684,11 @@ Partial Public Class TaskAssistant
             'Ensure that the Description is hidden
             If frmDescTooltip.Visible Then frmDescTooltip.Hide()
 
-            ' The tooltip is placed WM_ERASEBKGND (20) pixels right of the label's end, at its
+            ' The tooltip is placed 20 pixels right of the label's end, at its
             ' bottom. Node bounds are in tree-view coordinates but PointToScreen is called on this
             ' control, so the toolbar height is added. For example, right=120, bottom=40 and a
             ' 25-pixel toolbar give (140, 65).
-            nTooltipLeft = e.Node.Bounds.Right + WM_ERASEBKGND
+            nTooltipLeft = e.Node.Bounds.Right + 20
             nTooltipTop = e.Node.Bounds.Bottom
             If tbarTaskAssistant.Visible Then
                 nTooltipTop += tbarTaskAssistant.Bounds.Height
@@ -730,7 +730,7 @@ Partial Public Class TaskAssistant
             Dim ptDescTooltip As System.Drawing.Point
             Dim rgnPreviousBounds As System.Drawing.Region
 
-            nDescLeft = e.Node.Bounds.Right + WM_ERASEBKGND
+            nDescLeft = e.Node.Bounds.Right + 20
             nDescTop = e.Node.Bounds.Bottom
             If tbarTaskAssistant.Visible Then
                 nDescTop += tbarTaskAssistant.Bounds.Height
@@ -810,19 +810,14 @@ Partial Public Class TaskAssistant
     ''' Otherwise it returns the step's FollowingSteps.
     ''' </summary>
     Public Function GetFollowingSteps(ByVal ipStepInfo As StepInfo) As ICollection
-        Dim pFollowingSteps As ArrayList
-
         If ipStepInfo Is Nothing Then
             Return New ArrayList
         End If
 
-        Dim ipNode As System.Windows.Forms.TreeNode = ipStepInfo.TreeNode
         If EnforceStepOrder Then
-            pFollowingSteps = ipStepInfo.FollowingSteps
-            Return pFollowingSteps
+            Return ipStepInfo.FollowingSteps
         ElseIf EvaluateSteps Then
-            pFollowingSteps = ipStepInfo.FollowingSteps
-            Return pFollowingSteps
+            Return ipStepInfo.FollowingSteps
         Else
             Return New ArrayList
         End If
@@ -841,9 +836,7 @@ Partial Public Class TaskAssistant
             pStepInfo = pNode.Tag
             If pStepInfo.ReadOnly Then
                 If pStepInfo.LinkedSteps.Count > 0 Then
-                    Dim pLinkedStepInfo As StepInfo
-                    pLinkedStepInfo = pStepInfo.LinkedSteps.Item(0)
-                    pStepInfo = pLinkedStepInfo
+                    pStepInfo = pStepInfo.LinkedSteps.Item(0)
                 End If
             End If
             Return pStepInfo
@@ -863,17 +856,17 @@ Public Class MyTreeView
     End Sub
 
     Public Sub AttachNodeMouseClickHandler()
-        AddHandler NodeMouseClick, AddressOf CustomTreeView_NodeMouseClick
+        AddHandler NodeMouseClick, AddressOf MyTreeView_NodeMouseClick
     End Sub
 
-    Private nodeLastClickedOnCheckBox As Boolean = False
+    Private mbLastClickOnCheckBox As Boolean = False
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' &H203 is WM_LBUTTONDBLCLK. The message never reaches the base TreeView, so its own
         ' double-click handling is suppressed. Instead, the selected node is toggled unless the
         ' last click landed on a checkbox.
         If m.Msg = &H203 Then
             m.Result = IntPtr.Zero
-            If Me.SelectedNode IsNot Nothing And nodeLastClickedOnCheckBox = False Then
+            If Me.SelectedNode IsNot Nothing And mbLastClickOnCheckBox = False Then
                 Me.SelectedNode.Toggle()
             End If
         Else
@@ -881,10 +874,10 @@ Public Class MyTreeView
         End If
     End Sub
 
-    Private Sub CustomTreeView_NodeMouseClick( _
+    Private Sub MyTreeView_NodeMouseClick( _
      ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs)
         ' A click at least 20 pixels left of the label counts as a checkbox click. For example,
         ' with the label's left edge at 60, a click at X=35 qualifies because 35 <= 40.
-        nodeLastClickedOnCheckBox = e.X <= e.Node.Bounds.Left - 20
+        mbLastClickOnCheckBox = e.X <= e.Node.Bounds.Left - 20
     End Sub
 End Class
