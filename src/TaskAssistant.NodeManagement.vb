@@ -193,7 +193,7 @@ Partial Public Class TaskAssistant
             'file load succeeded, look for element-features that could not be loaded
 
             If Not Mode = enumTAMode.modeViewOnly Then
-                Dim sNextStep As StepInfo = Nothing
+                Dim pNextStep As StepInfo = Nothing
                 Dim iNextRootStep As Int32 = 0
 
                 'did the first root-node being touched contain any unsupported workflow elements?
@@ -201,7 +201,7 @@ Partial Public Class TaskAssistant
                 If tnodeStartOfLoad Is Nothing Then
                     'not appending ... look at root level siblings, find first root-level step
                     If tvwsteps.Nodes.Count > 0 Then
-                        sNextStep = CType(tvwsteps.Nodes(0).Tag, StepInfo)
+                        pNextStep = CType(tvwsteps.Nodes(0).Tag, StepInfo)
                     End If
                 Else
                     'appending ... look for next sibling step being read as start of load operation
@@ -209,41 +209,41 @@ Partial Public Class TaskAssistant
                     Try
                         'test if there is another root node
                         If tvwsteps.Nodes.Count > iRootIdx + 1 Then
-                            sNextStep = CType(tvwsteps.Nodes(iRootIdx + 1).Tag, StepInfo)
+                            pNextStep = CType(tvwsteps.Nodes(iRootIdx + 1).Tag, StepInfo)
                             iNextRootStep = iRootIdx + 1
                         End If
                     Catch ex As Exception
-                        sNextStep = Nothing 'no more steps, we are at end...next sibling step does not exist
+                        pNextStep = Nothing 'no more steps, we are at end...next sibling step does not exist
                     End Try
                 End If
 
                 'if next step is not nothing, check for unsupported workflow elements
                 'since iterator does not return first element, check separately if there are any unsupported elements
-                If sNextStep IsNot Nothing Then
+                If pNextStep IsNot Nothing Then
                     ' The warning step and the checked step are linked both ways. The warning node
                     ' is inserted at iNextRootStep, so it sits directly before the checked root
                     ' and pushes it down by one. For example, when appending after root 2, the
                     ' warning goes to index 3.
-                    If ContainsUnsupportedWorkflowElements(sNextStep) Then
+                    If ContainsUnsupportedWorkflowElements(pNextStep) Then
                         'add "special" step node with all the unsupported workflow elements
-                        Dim sWorkflowElementsNode As New StepInfo(My.Resources.sWorkflowUnsupportedElementsExist)
-                        sWorkflowElementsNode.NodeStyle = StepConfiguration.Instance.StyleManager.WarningStyle
+                        Dim pWorkflowElementsStep As New StepInfo(My.Resources.sWorkflowUnsupportedElementsExist)
+                        pWorkflowElementsStep.NodeStyle = StepConfiguration.Instance.StyleManager.WarningStyle
                         If Mode = enumTAMode.modeDesign Then
-                            sWorkflowElementsNode.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsDesigner
+                            pWorkflowElementsStep.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsDesigner
                         Else
-                            sWorkflowElementsNode.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsUser
+                            pWorkflowElementsStep.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsUser
                         End If
 
 
                         'set step to read-only
-                        sWorkflowElementsNode.ReadOnly = True
-                        If sNextStep IsNot Nothing Then
-                            sWorkflowElementsNode.AddLinkedStep(sNextStep)
-                            sNextStep.AddLinkedStep(sWorkflowElementsNode)
+                        pWorkflowElementsStep.ReadOnly = True
+                        If pNextStep IsNot Nothing Then
+                            pWorkflowElementsStep.AddLinkedStep(pNextStep)
+                            pNextStep.AddLinkedStep(pWorkflowElementsStep)
                         End If
 
                         'add root step
-                        Dim tnodeWorkflowElements = AddStep(sWorkflowElementsNode, Nothing, iNextRootStep)
+                        AddStep(pWorkflowElementsStep, Nothing, iNextRootStep)
 
                         ' In design mode each step with unsupported elements also gets child nodes
                         ' listing them.
@@ -278,7 +278,7 @@ Partial Public Class TaskAssistant
             Me.Cursor = Cursors.Default
         End Try
 
-        Dim bSvgIgnoreEvents = mbIgnoreEvents
+        Dim bSavedIgnoreEvents = mbIgnoreEvents
 
         ' mbIgnoreEvents is raised while refreshing and focusing so handlers ignore the events
         ' this causes. It is restored to its saved value, not to False, so a caller that had
@@ -290,7 +290,7 @@ Partial Public Class TaskAssistant
         Catch ex As Exception
 
         Finally
-            mbIgnoreEvents = bSvgIgnoreEvents
+            mbIgnoreEvents = bSavedIgnoreEvents
         End Try
     End Sub
 
@@ -345,45 +345,45 @@ Partial Public Class TaskAssistant
                 'did the first root-node being touched contain any unsupported workflow elements?
                 'note: for appended workflow, the first unsupported elements node is always located in front of the new workflow and style (not at its end). 
 
-                Dim sNextStep As StepInfo = Nothing
+                Dim pNextStep As StepInfo = Nothing
                 Dim iNextRootStep As Int32 = 0
                 If tnodeStartOfLoad Is Nothing Then
                     'not appending ... look at root level siblings, find first root-level step
-                    If tvwsteps.Nodes.Count > 0 Then sNextStep = CType(tvwsteps.Nodes(0).Tag, StepInfo)
+                    If tvwsteps.Nodes.Count > 0 Then pNextStep = CType(tvwsteps.Nodes(0).Tag, StepInfo)
                 Else
                     'appending ... look for next sibling step being read as start of load operation
                     Dim iRootIdx = tvwsteps.Nodes.IndexOf(tnodeStartOfLoad)
                     ' When no root follows the remembered node, the index is out of range and the
-                    ' catch leaves sNextStep as Nothing.
+                    ' catch leaves pNextStep as Nothing.
                     Try
                         'test if there is another root node
-                        sNextStep = CType(tvwsteps.Nodes(iRootIdx + 1).Tag, StepInfo)
+                        pNextStep = CType(tvwsteps.Nodes(iRootIdx + 1).Tag, StepInfo)
                         iNextRootStep = iRootIdx + 1
                     Catch exCurrent As Exception
-                        sNextStep = Nothing 'no more steps, we are at end...next sibling step does not exist
+                        pNextStep = Nothing 'no more steps, we are at end...next sibling step does not exist
                     End Try
                 End If
 
                 'test is next step is not nothing... if there are any unsupported nodes
                 'call method only if we found the step (if nothing then we are at end of xml / or wrong xml)
-                If sNextStep IsNot Nothing Then
-                    If ContainsUnsupportedWorkflowElements(sNextStep) Then
+                If pNextStep IsNot Nothing Then
+                    If ContainsUnsupportedWorkflowElements(pNextStep) Then
 
                         'add "special" step node with all the unsupported workflow elements
-                        Dim sWorkflowElementsNode As New StepInfo(My.Resources.sWorkflowUnsupportedElementsExist)
-                        sWorkflowElementsNode.NodeStyle = StepConfiguration.Instance.StyleManager.WarningStyle
+                        Dim pWorkflowElementsStep As New StepInfo(My.Resources.sWorkflowUnsupportedElementsExist)
+                        pWorkflowElementsStep.NodeStyle = StepConfiguration.Instance.StyleManager.WarningStyle
                         If Me.Mode = enumTAMode.modeDesign Then
-                            sWorkflowElementsNode.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsDesigner
+                            pWorkflowElementsStep.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsDesigner
                         Else
-                            sWorkflowElementsNode.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsUser
+                            pWorkflowElementsStep.Description.Description = My.Resources.sWorkflowUnsupportedElements & vbNewLine & vbNewLine & My.Resources.sWorkflowUnsupportedElementsUser
                         End If
-                        sWorkflowElementsNode.ReadOnly = True
-                        If sNextStep IsNot Nothing Then 'add step dependency
-                            sWorkflowElementsNode.AddLinkedStep(sNextStep)
-                            sNextStep.AddLinkedStep(sWorkflowElementsNode)
+                        pWorkflowElementsStep.ReadOnly = True
+                        If pNextStep IsNot Nothing Then 'add step dependency
+                            pWorkflowElementsStep.AddLinkedStep(pNextStep)
+                            pNextStep.AddLinkedStep(pWorkflowElementsStep)
                         End If
 
-                        Dim tnodeWorkflowElements = AddStep(sWorkflowElementsNode, Nothing, iNextRootStep)
+                        AddStep(pWorkflowElementsStep, Nothing, iNextRootStep)
 
                         'if un designer, expand unsupported elements node when loading a single xml
                         If Mode = enumTAMode.modeDesign Then ExpandUnsupportedWorkflowElements()
@@ -414,7 +414,7 @@ Partial Public Class TaskAssistant
             Cursor = Cursors.Default
         End Try
 
-        Dim bSvgIgnoreEvents = mbIgnoreEvents
+        Dim bSavedIgnoreEvents = mbIgnoreEvents
 
         Try 'correcting tree refresh issue which occurs sometimes
             mbIgnoreEvents = True
@@ -423,7 +423,7 @@ Partial Public Class TaskAssistant
         Catch ex As Exception
 
         Finally
-            mbIgnoreEvents = bSvgIgnoreEvents
+            mbIgnoreEvents = bSavedIgnoreEvents
         End Try
 
         ' Loading from XML always marks the workflow as changed. Loading from a file does not
@@ -486,7 +486,7 @@ Partial Public Class TaskAssistant
                         tUEstep.NodeStyle = tstepStyle
                     End If
 
-                    Dim tnode As TreeNode = AddStep(tUEstep, tStepNode)
+                    AddStep(tUEstep, tStepNode)
                 Next
                 tStep.ClearUnsupportedElements(bUsingEditTemplates)
             End If
@@ -673,17 +673,17 @@ Partial Public Class TaskAssistant
 
     Private Sub PrintWorkflowSummary()
         Dim pfrmViewer = New frmTaskAssistantViewer()
-        Dim sXMLFile As String = WorkflowXML
-        Dim sOutFile As String
+        Dim sWorkflowXML As String = WorkflowXML
+        Dim sOutput As String
         ' InstallDataPath is concatenated directly, so it must end with a separator. For example,
         ' "C:\Data\" gives "C:\Data\Resources\xslt\TAM_Print.xsl".
         Dim sXSLT As String = TAConfig.Instance.InstallDataPath & "Resources\xslt\TAM_Print.xsl"
 
-        sOutFile = mWorkflowReader.ConvertWorkflowXML(sXMLFile, sXSLT)
+        sOutput = mWorkflowReader.ConvertWorkflowXML(sWorkflowXML, sXSLT)
 
         pfrmViewer.WorkflowText = ""
         pfrmViewer.Refresh()
-        pfrmViewer.WorkflowText = sOutFile
+        pfrmViewer.WorkflowText = sOutput
         pfrmViewer.ForcePrint()
 
         pfrmViewer = Nothing
