@@ -43,7 +43,7 @@ Partial Public Class TaskAssistant
         Dim iLeftNodeEdge As Integer
         Dim bIsValidating As Boolean
         Dim iImageIndex As Integer
-        Dim imScreenTip As Image
+        Dim imStyle As Image
         Dim iValidationImageIndex As Integer
         Dim bDrawError As Boolean
 
@@ -69,8 +69,8 @@ Partial Public Class TaskAssistant
                 iImageIndex = GetStyleImage(tvi, enumStyleImageType.DefaultImage, Not bIsValidating)
             End If
             If iImageIndex >= 0 Then
-                imScreenTip = mStyleManager.ImageList.Images(iImageIndex)
-                e.Graphics.DrawImageUnscaled(imScreenTip, iLeftNodeEdge, e.Node.Bounds.Top, 16, 16)
+                imStyle = mStyleManager.ImageList.Images(iImageIndex)
+                e.Graphics.DrawImageUnscaled(imStyle, iLeftNodeEdge, e.Node.Bounds.Top, 16, 16)
                 ' The text is shifted right by the image width plus a 2 px gap. For example, a 16
                 ' px image pushes the text 18 px right.
                 iLeftNodeEdge = iLeftNodeEdge + mStyleManager.ImageList.ImageSize.Width + 2
@@ -137,15 +137,15 @@ Partial Public Class TaskAssistant
         ' A selected node always gets a system highlight fill and white text, whatever the style
         ' colour is.
         If ((e.State And TreeNodeStates.Selected) <> 0) Then
-            Dim slenSelectRectangle As Integer
+            Dim iSelectRectangleWidth As Integer
 
             'Ensure correct brush is selected because tree selectedbackcolor does not always seem to work?
             If sControlText.Length > 40 Then
-                slenSelectRectangle = rectBox.Width + 8
+                iSelectRectangleWidth = rectBox.Width + 8
             Else
-                slenSelectRectangle = rectBox.Width
+                iSelectRectangleWidth = rectBox.Width
             End If
-            e.Graphics.FillRectangle(SystemBrushes.Highlight, New Rectangle(rectBox.Left, rectBox.Top, slenSelectRectangle, rectBox.Height))
+            e.Graphics.FillRectangle(SystemBrushes.Highlight, New Rectangle(rectBox.Left, rectBox.Top, iSelectRectangleWidth, rectBox.Height))
             e.Graphics.DrawString(sControlText, nodefont, Brushes.White, rectBox.Left, rectBox.Top)
         Else
             ' Unselected labels get a white background, not the tree BackColor.
@@ -218,17 +218,17 @@ Partial Public Class TaskAssistant
             Dim iIndex As Integer
             Dim tvi As StepInfo
             Dim tvi_parent As StepInfo
-            Dim temp As TreeNode = Me.tvwsteps.SelectedNode 'Capture the selected node
-            Dim tmptemp As TreeNode = temp.Parent
+            Dim nodeMove As TreeNode = Me.tvwsteps.SelectedNode 'Capture the selected node
+            Dim nodeOldParent As TreeNode = nodeMove.Parent
             ' The index is captured before removal because RemoveAt below needs the node's old
             ' position.
-            iIndex = temp.Parent.Nodes.IndexOf(temp)
-            tvi = CType(temp.Tag, StepInfo)
-            tvi_parent = CType(tmptemp.Tag, StepInfo)
+            iIndex = nodeMove.Parent.Nodes.IndexOf(nodeMove)
+            tvi = CType(nodeMove.Tag, StepInfo)
+            tvi_parent = CType(nodeOldParent.Tag, StepInfo)
 
             ' The parent is a root node, so this step would itself become a root node. The user
             ' must confirm first. On No, nothing has changed yet.
-            If tmptemp.Parent Is Nothing Then
+            If nodeOldParent.Parent Is Nothing Then
                 If MsgBox(My.Resources.sNodeMoveLeftError2, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, tbtnMoveStepLeft.ToolTipText) = MsgBoxResult.No Then Return
                 ' A step promoted to root level drops its ArcGIS properties before it is moved.
                 tvi.ClearArcGISProperties()
@@ -239,42 +239,42 @@ Partial Public Class TaskAssistant
                 ' is cleared after the Try, so it is reset even when an exception was caught.
                 Me.mbIgnoreSelect = True
                 'Delete the node 
-                tmptemp.Nodes.RemoveAt(iIndex)
-                'Reinsert the temp node one level up. and place it to the right of the node it was the child of
-                If tmptemp.Parent Is Nothing Then
+                nodeOldParent.Nodes.RemoveAt(iIndex)
+                'Reinsert the node one level up. and place it to the right of the node it was the child of
+                If nodeOldParent.Parent Is Nothing Then
                     ' The former parent stays in place, so its Index is still valid. The promoted
                     ' node lands directly after it.
-                    tvwsteps.Nodes.Insert(tmptemp.Index + 1, temp)
+                    tvwsteps.Nodes.Insert(nodeOldParent.Index + 1, nodeMove)
                     ' Only nodes without their own NodeStyle get their default images reassigned.
                     ' Styled nodes keep the images they have.
                     If tvi.NodeStyle Is Nothing Then
-                        If temp.IsExpanded Then
-                            temp.ImageIndex = GetDefaultStyleImage(tvi, enumStyleImageType.OpenImage, ShowStepState)
+                        If nodeMove.IsExpanded Then
+                            nodeMove.ImageIndex = GetDefaultStyleImage(tvi, enumStyleImageType.OpenImage, ShowStepState)
                         Else
-                            temp.ImageIndex = GetDefaultStyleImage(tvi, enumStyleImageType.DefaultImage, ShowStepState)
+                            nodeMove.ImageIndex = GetDefaultStyleImage(tvi, enumStyleImageType.DefaultImage, ShowStepState)
                         End If
-                        temp.SelectedImageIndex = GetDefaultStyleImage(tvi, enumStyleImageType.SelectedImage, ShowStepState)
+                        nodeMove.SelectedImageIndex = GetDefaultStyleImage(tvi, enumStyleImageType.SelectedImage, ShowStepState)
                     End If
                 Else
 
-                    tmptemp.Parent.Nodes.Insert(tmptemp.Index + 1, temp)
+                    nodeOldParent.Parent.Nodes.Insert(nodeOldParent.Index + 1, nodeMove)
                 End If
 
                 ' A non-root former parent that has just lost its last child has its default
                 ' images reassigned, unless it has its own NodeStyle.
-                If tmptemp.Nodes.Count = 0 Then
-                    If (tmptemp.Parent IsNot Nothing) AndAlso (tvi_parent.NodeStyle Is Nothing) Then
-                        If tmptemp.IsExpanded Then
-                            tmptemp.ImageIndex = GetDefaultStyleImage(tvi_parent, enumStyleImageType.OpenImage, ShowStepState)
+                If nodeOldParent.Nodes.Count = 0 Then
+                    If (nodeOldParent.Parent IsNot Nothing) AndAlso (tvi_parent.NodeStyle Is Nothing) Then
+                        If nodeOldParent.IsExpanded Then
+                            nodeOldParent.ImageIndex = GetDefaultStyleImage(tvi_parent, enumStyleImageType.OpenImage, ShowStepState)
                         Else
-                            tmptemp.ImageIndex = GetDefaultStyleImage(tvi_parent, enumStyleImageType.DefaultImage, ShowStepState)
+                            nodeOldParent.ImageIndex = GetDefaultStyleImage(tvi_parent, enumStyleImageType.DefaultImage, ShowStepState)
                         End If
-                        tmptemp.SelectedImageIndex = GetDefaultStyleImage(tvi_parent, enumStyleImageType.SelectedImage, ShowStepState)
+                        nodeOldParent.SelectedImageIndex = GetDefaultStyleImage(tvi_parent, enumStyleImageType.SelectedImage, ShowStepState)
                     End If
                 End If
 
-                temp.EnsureVisible()
-                tvwsteps.SelectedNode = temp
+                nodeMove.EnsureVisible()
+                tvwsteps.SelectedNode = nodeMove
 
             Catch ex As Exception
                 LogException("Exception on tbtnMoveStepLeft:", ex)
@@ -478,14 +478,14 @@ Partial Public Class TaskAssistant
 
             Me.tvwsteps.BeginUpdate()
 
-            Dim temp As TreeNode = Me.tvwsteps.SelectedNode
+            Dim nodeMove As TreeNode = Me.tvwsteps.SelectedNode
             Try
                 Me.mbIgnoreSelect = True
-                If temp.Parent Is Nothing Then
+                If nodeMove.Parent Is Nothing Then
 
-                    iIndex = tvwsteps.Nodes.IndexOf(temp)
+                    iIndex = tvwsteps.Nodes.IndexOf(nodeMove)
                     tvwsteps.Nodes.RemoveAt(iIndex)
-                    tvwsteps.Nodes.Insert(iIndex + 1, temp)
+                    tvwsteps.Nodes.Insert(iIndex + 1, nodeMove)
                     ' Moving the root node at index 0 down puts its next sibling first, so the
                     ' workflow Title and Description are taken from the new Nodes(0).
                     If iIndex = 0 Then
@@ -498,14 +498,14 @@ Partial Public Class TaskAssistant
                     End If
                 Else
                     Dim tvParent As TreeNode
-                    tvParent = temp.Parent
+                    tvParent = nodeMove.Parent
                     iIndex = tvParent.Nodes.IndexOf(tvwsteps.SelectedNode)
                     tvParent.Nodes.RemoveAt(iIndex)
-                    tvParent.Nodes.Insert(iIndex + 1, temp)
+                    tvParent.Nodes.Insert(iIndex + 1, nodeMove)
 
                 End If
-                tvwsteps.SelectedNode = temp
-                temp.EnsureVisible()
+                tvwsteps.SelectedNode = nodeMove
+                nodeMove.EnsureVisible()
             Catch ex As Exception
                 LogException("Exception on tbtnMoveStepDown:", ex)
                 MsgBox(My.Resources.sNodeMoveError, MsgBoxStyle.Exclamation, tbtnMoveStepDown.ToolTipText)
@@ -590,9 +590,9 @@ Partial Public Class TaskAssistant
                 Me.mWorkForTimer = TaskAssistant.enumWorkForTimer.enumWorkAssociateWorkflow
                 Timer1.Start()
             Else
-                Dim frmAttr As New frmAssociate(Me.mpCurrentUserProfile, mCurrentWorkflow.FileName)
-                frmAttr.ShowDialog(ParentForm)
-                frmAttr.Dispose()
+                Dim frmAssoc As New frmAssociate(Me.mpCurrentUserProfile, mCurrentWorkflow.FileName)
+                frmAssoc.ShowDialog(ParentForm)
+                frmAssoc.Dispose()
                 WriteUserProfileParameters(mpCurrentUserProfile)
             End If
         ElseIf context_item Is mnuStyleManager Then
