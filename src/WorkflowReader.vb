@@ -18,7 +18,7 @@ Friend Class WorkflowReader
 
     Private mpUpgradeTransform As TransformUtil
     Private mta As TaskAssistant
-    Private m_CustomTransformIds As Esri.Apf.Common.Config.ConfigParameters
+    Private mpCustomTransformIds As Esri.Apf.Common.Config.ConfigParameters
     ''' <summary>
     ''' If the config cannot be read, the transform name stays empty. An empty name fails the
     ''' File.Exists check in CheckTransformPath, so the user is later asked to pick a transform
@@ -166,12 +166,12 @@ Friend Class WorkflowReader
         ' The custom ids are loaded once and cached for the life of this reader.
         ' UpgradeWorkflowXML reads the same cache to decide between a dynamically built XSLT
         ' and the plain transform file.
-        If m_CustomTransformIds Is Nothing Then
-            m_CustomTransformIds = GetTransformItems()
+        If mpCustomTransformIds Is Nothing Then
+            mpCustomTransformIds = GetTransformItems()
         End If
-        If Not m_CustomTransformIds Is Nothing AndAlso m_CustomTransformIds.RawParameters.Count > 0 Then
+        If Not mpCustomTransformIds Is Nothing AndAlso mpCustomTransformIds.RawParameters.Count > 0 Then
             sXPath = "//arcmapcmditem["
-            For Each sValue In m_CustomTransformIds.RawParameters.Keys
+            For Each sValue In mpCustomTransformIds.RawParameters.Keys
                 sXPath &= "starts-with(normalize-space(.),'" & sValue & "') or "
             Next
             ' Drops the trailing " or " (4 characters) and closes the predicate. Keys "A" and
@@ -274,13 +274,13 @@ Friend Class WorkflowReader
 
             Dim sValue As String
             ' Reached only when every earlier check misses. When an earlier XPath already
-            ' returned True, UpgradeWorkflowXML loads m_CustomTransformIds itself.
-            If m_CustomTransformIds Is Nothing Then
-                m_CustomTransformIds = GetTransformItems()
+            ' returned True, UpgradeWorkflowXML loads mpCustomTransformIds itself.
+            If mpCustomTransformIds Is Nothing Then
+                mpCustomTransformIds = GetTransformItems()
             End If
-            If Not m_CustomTransformIds Is Nothing AndAlso m_CustomTransformIds.RawParameters.Count > 0 Then
+            If Not mpCustomTransformIds Is Nothing AndAlso mpCustomTransformIds.RawParameters.Count > 0 Then
                 sXPath = "//arcmapcmditem["
-                For Each sValue In m_CustomTransformIds.RawParameters.Keys
+                For Each sValue In mpCustomTransformIds.RawParameters.Keys
                     sXPath &= "starts-with(normalize-space(.),'" & sValue & "') or "
                 Next
                 ' Same trimming as in the DOM overload: 4 characters remove the last " or "
@@ -405,9 +405,9 @@ Friend Class WorkflowReader
         sPath = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
         sPath = FileName.EnsureHasTrailingSeparator(sPath) & "ESRI\WMX10.1\Transform\TAM_WMXTranslation.xml"
         If IO.File.Exists(sPath) Then
-            Dim pFileConfig1 As Esri.Apf.Common.Config.ConfigParameters
-            pFileConfig1 = Esri.Apf.Common.Config.ConfigParameters.ReadFromXMLFile("translate", sPath)
-            pConfig.Add(pFileConfig1.RawParameters)
+            Dim pWMXConfig As Esri.Apf.Common.Config.ConfigParameters
+            pWMXConfig = Esri.Apf.Common.Config.ConfigParameters.ReadFromXMLFile("translate", sPath)
+            pConfig.Add(pWMXConfig.RawParameters)
         End If
 
         Return pConfig
@@ -437,9 +437,8 @@ Friend Class WorkflowReader
             Dim pDialog As New CommonDlgSupport()
             pDialog.InitialFolder = TAConfig.Instance.InstallDataPath
             Dim pParent As System.Windows.Forms.IWin32Window = Nothing
-            ' The cast requires mta to be a ContainerControl. Its parent form is used as the
-            ' owner of the file dialog.
-            If Not mta Is Nothing Then pParent = CType(mta, System.Windows.Forms.ContainerControl).ParentForm
+            ' The parent form of mta is used as the owner of the file dialog.
+            If Not mta Is Nothing Then pParent = mta.ParentForm
             sTransformFile = CommonDlgSupport.OpenFile(pParent, My.Resources.sTransformFileCaption2, "XSLT files (*.xslt)|*.xslt|XSL files (*.xsl)|*.xsl|All files (*.*)|*.*")
             If sTransformFile Is Nothing Then sTransformFile = ""
         End If
@@ -459,7 +458,7 @@ Friend Class WorkflowReader
     Public Function ReadWorkflowFile(ByVal sFileName As String, ByVal sRoot As String) As String
         Dim sReturn As String = ""
         ' This check runs before UpgradeWorkflowFile on purpose, because it fills
-        ' m_CustomTransformIds, which the upgrade reads.
+        ' mpCustomTransformIds, which the upgrade reads.
         If IsOldFormatWorkflowFile(sFileName) Then
             Try
                 sReturn = UpgradeWorkflowFile(sFileName, sRoot)
@@ -496,7 +495,7 @@ Friend Class WorkflowReader
         ' An empty result means nothing is loaded (False) and LastSaved is left unchanged.
         If sWorkflowXML.Length = 0 Then Return False
 
-        LoadWorkflowXML(CType(Nothing, TreeNode), CType(Nothing, TreeNode), sWorkflowXML, bAppend)
+        LoadWorkflowXML(Nothing, Nothing, sWorkflowXML, bAppend)
 
         Dim sDate As String = ""
         Dim sTime As String = ""
@@ -514,7 +513,7 @@ Friend Class WorkflowReader
 
         If sContent.Length = 0 Then Exit Sub
 
-        LoadWorkflowXML(CType(Nothing, TreeNode), CType(Nothing, TreeNode), sContent, bAppend)
+        LoadWorkflowXML(Nothing, Nothing, sContent, bAppend)
     End Sub
 
     ''' <summary>
@@ -660,16 +659,16 @@ Friend Class WorkflowReader
         ' Nothing, ConvertWorkflowXML returns an empty string, and the build is retried on the
         ' next call.
         If mpUpgradeTransform Is Nothing Then
-            If m_CustomTransformIds Is Nothing Then m_CustomTransformIds = GetTransformItems()
-            If m_CustomTransformIds IsNot Nothing AndAlso m_CustomTransformIds.RawParameters.Count > 0 Then
+            If mpCustomTransformIds Is Nothing Then mpCustomTransformIds = GetTransformItems()
+            If mpCustomTransformIds IsNot Nothing AndAlso mpCustomTransformIds.RawParameters.Count > 0 Then
                 Dim sTransformFile As String = CheckTransformPath(msUpgradeTransformFileName)
                 If sTransformFile.Length = 0 Then Return ""
 
-                Dim pPDocument As New DynamicXSLT(sTransformFile)
+                Dim pDynamicXSLT As New DynamicXSLT(sTransformFile)
 
-                Dim pTDocument As Xml.XmlDocument = pPDocument.BuildXSLT(m_CustomTransformIds.RawParameters)
-                If pTDocument IsNot Nothing Then
-                    mpUpgradeTransform = New TransformUtil(pTDocument, True)
+                Dim pXSLTDocument As Xml.XmlDocument = pDynamicXSLT.BuildXSLT(mpCustomTransformIds.RawParameters)
+                If pXSLTDocument IsNot Nothing Then
+                    mpUpgradeTransform = New TransformUtil(pXSLTDocument, True)
                 End If
             Else
                 mpUpgradeTransform = LoadTransform(msUpgradeTransformFileName, True)
@@ -750,7 +749,7 @@ Friend Class WorkflowReader
                     ' get file to save
                     Dim dialog As New CommonDlgSupport
                     Dim pParent As System.Windows.Forms.IWin32Window = Nothing
-                    If Not mta Is Nothing Then pParent = CType(mta, System.Windows.Forms.ContainerControl).ParentForm
+                    If Not mta Is Nothing Then pParent = mta.ParentForm
                     Dim sFile As String = CommonDlgSupport.SaveFileAs(pParent, My.Resources.sWorkflowSaveAs, CommonDlgSupport.XMLFILEFILTER)
                     If sFile.Length > 0 Then
                         ' Save it to the file
