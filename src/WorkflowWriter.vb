@@ -81,17 +81,17 @@ Friend Class WorkflowWriter
 
                     While enumerator.MoveNext()
                         Dim nodeThisStep As TreeNode = CType(enumerator.Current, TreeNode)
-                        Dim step1 As StepInfo = CType(nodeThisStep.Tag, StepInfo)
+                        Dim pStep As StepInfo = CType(nodeThisStep.Tag, StepInfo)
 
                         ' A read-only root task is skipped together with all its descendants. If
                         ' every root is read-only, bValidWorkflowOutput stays False.
-                        If Not step1.ReadOnly() Then
+                        If Not pStep.ReadOnly() Then
                             bValidWorkflowOutput = True
                             msBuf.Append(StepInfoGlobal.sTab & "<root_task>" + vbNewLine)
                             ' Properties sit one level deeper than the root_task tag. With iIndent
                             ' 1 and an Indent of 4, that is 8 indent characters.
-                            step1.WriteToWorkflowXMLString(msBuf, bEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (iIndent + 1)))
-                            step1 = Nothing
+                            pStep.WriteToWorkflowXMLString(msBuf, bEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (iIndent + 1)))
+                            pStep = Nothing
                             'write all descendents
                             WriteWorkflowSteps(nodeThisStep, (iIndent + 1), bEditTemplates)
                             msBuf.Append(StepInfoGlobal.sTab & "</root_task>" + vbNewLine)
@@ -107,17 +107,16 @@ Friend Class WorkflowWriter
             'write out just the given node...
             If tNode.Parent Is Nothing Then
                 'just this node if it is a root node
-                Dim node1 As TreeNode = tNode
                 ' The Tag must hold a StepInfo. Any other type fails the cast, and an empty Tag
                 ' fails when ReadOnly is read.
-                Dim step1 As StepInfo = CType(node1.Tag, StepInfo)
-                If Not step1.ReadOnly Then
+                Dim pStep As StepInfo = CType(tNode.Tag, StepInfo)
+                If Not pStep.ReadOnly Then
                     bValidWorkflowOutput = True
                     msBuf.Append(StepInfoGlobal.sTab & "<root_task>" + vbNewLine)
-                    step1.WriteToWorkflowXMLString(msBuf, bEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (iIndent + 1)))
-                    step1 = Nothing
+                    pStep.WriteToWorkflowXMLString(msBuf, bEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (iIndent + 1)))
+                    pStep = Nothing
                     'write all descendents
-                    WriteWorkflowSteps(node1, (iIndent + 1), bEditTemplates)
+                    WriteWorkflowSteps(tNode, (iIndent + 1), bEditTemplates)
                     msBuf.Append(StepInfoGlobal.sTab & "</root_task>" + vbNewLine)
                 End If
             Else
@@ -125,9 +124,9 @@ Friend Class WorkflowWriter
                 bValidWorkflowOutput = True
                 msBuf.Append(StepInfoGlobal.sTab & "<task_step>" + vbNewLine)
                 'write out this step's properties
-                Dim step1 As StepInfo = CType(tNode.Tag, StepInfo)
-                step1.WriteToWorkflowXMLString(msBuf, bEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (iIndent + 1)))
-                step1 = Nothing
+                Dim pStep As StepInfo = CType(tNode.Tag, StepInfo)
+                pStep.WriteToWorkflowXMLString(msBuf, bEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (iIndent + 1)))
+                pStep = Nothing
                 'write all descendents
                 WriteWorkflowSteps(tNode, (iIndent + 1), bEditTemplates)
                 msBuf.Append(StepInfoGlobal.sTab & "</task_step>" + vbNewLine)
@@ -178,12 +177,12 @@ Friend Class WorkflowWriter
             While enumerator.MoveNext()
                 Dim nodeChild As TreeNode = CType(enumerator.Current, TreeNode)
                 ' A read-only step (a line about an unsupported element) is not saved.
-                Dim step1 As StepInfo = CType(nodeChild.Tag, StepInfo)
-                If step1.ReadOnly Then Continue While
+                Dim pStep As StepInfo = CType(nodeChild.Tag, StepInfo)
+                If pStep.ReadOnly Then Continue While
                 msBuf.Append(sIndent & "<task_step>" + vbNewLine)
                 'write out this step's properties
-                step1.WriteToWorkflowXMLString(msBuf, bUsingEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (depth + 1)))
-                step1 = Nothing
+                pStep.WriteToWorkflowXMLString(msBuf, bUsingEditTemplates, New String(StepInfoGlobal.sIndentChar, StepInfoGlobal.Indent * (depth + 1)))
+                pStep = Nothing
                 'write all descendents
                 WriteWorkflowSteps(nodeChild, (depth + 1), bUsingEditTemplates)
                 msBuf.Append(sIndent & "</task_step>" + vbNewLine)
