@@ -120,13 +120,11 @@ Public Class UserProfileParameters
 
       Dim dictParams As IDictionary
       dictParams = Me.UserParams.RawParameters
-      Dim de As DictionaryEntry
       Dim sKey As String
 
-      For Each deIn As DictionaryEntry In dictParams
+      For Each de As DictionaryEntry In dictParams
 
 
-        de = deIn
         sKey = de.Key.ToString
         ' Every key ending in ".mxd" is taken as a map-document link, with the key trimmed.
         If (sKey.EndsWith(".mxd")) Then
