@@ -81,11 +81,9 @@ Public Class TAConfig
 
   Public ReadOnly Property DefaultTransformFile() As String
     Get
-      Dim sDefaultTransFile As String
       ' Relies on InstallDataPath ending in a separator. For example, C:\D\ gives
       ' C:\D\Resources\xslt\old_xml_to_new2.xslt. Reading this can also write UserDataPath.
-      sDefaultTransFile = InstallDataPath & "Resources\xslt\" & DefaultTransformFileName
-      Return sDefaultTransFile
+      Return InstallDataPath & "Resources\xslt\" & DefaultTransformFileName
     End Get
   End Property
 
