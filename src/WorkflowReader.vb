@@ -320,7 +320,7 @@ Friend Class WorkflowReader
     Private Function ReadFirstNodeUsingTextReader(ByVal sContent As String, ByVal bIsFile As Boolean) As String
         Dim xTR As Xml.XmlTextReader = Nothing
         Try
-            Dim bHaveName As Boolean
+            Dim bUseDescription As Boolean
             Dim sNode As String, sName As String
             If bIsFile Then
                 xTR = New Xml.XmlTextReader(sContent)
@@ -330,18 +330,18 @@ Friend Class WorkflowReader
             End If
             ' External resources are not resolved while scanning for the name.
             xTR.XmlResolver = Nothing
-            bHaveName = True
+            bUseDescription = True
             Do While xTR.Read
                 sNode = xTR.Name 'likely to be opentag or closetag
                 Select Case sNode
                     Case "name"
-                        bHaveName = False
+                        bUseDescription = False
                         sName = xTR.ReadElementContentAsString()
                         If sName.Trim.Length > 0 Then
                             Return sName
                         End If
                     Case "description"
-                        If bHaveName = True Then
+                        If bUseDescription = True Then
                             sName = xTR.ReadElementContentAsString()
                             If sName.Trim.Length > 0 Then
                                 Return sName
