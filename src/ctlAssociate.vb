@@ -486,18 +486,17 @@ Public Class ctlAssociate
         'draw line between general options and specific options
         Dim pen As New Pen(Drawing.Color.Gray, 1)
         Dim iX1 As Integer
-        Dim iX2 As Integer
+        Dim iY1 As Integer
         ' Insets the line by DockPadding.Left, with a minimum of 5 px.
         If 5 > DockPadding.Left Then
             iX1 = 5
         Else
             iX1 = DockPadding.Left
         End If
-        iX2 = Panel1.Top + Panel1.Height
+        iY1 = Panel1.Top + Panel1.Height
         ' Places the line halfway between the lists and the buttons. Example: Panel1 bottom 200
         ' and btnRemove top 210 gives y=205.
-        iX2 += (btnRemove.Top - iX2) / 2
-        Dim iY1 As Integer = iX2
+        iY1 += (btnRemove.Top - iY1) / 2
 
         e.Graphics.DrawLine(pen, iX1, iY1, ClientRectangle.Width - iX1, iY1)
         pen.Dispose()
