@@ -7,9 +7,9 @@ Public Class frmFixLayer
     lblError.Text = sErr
 
     cmbLayers.Items.Clear()
-    Dim s As LayerItemConfig
-    For Each s In lstLayers
-      cmbLayers.Items.Add(s.LayerName)
+    Dim pLayer As LayerItemConfig
+    For Each pLayer In lstLayers
+      cmbLayers.Items.Add(pLayer.LayerName)
     Next
 
     If (Me.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
