@@ -17,12 +17,12 @@ Imports System.Collections.Specialized
 ''' -----------------------------------------------------------------------------
 Public Class frmImportExportAssociations
 
+  Private mbImport As Boolean = True
+  Private mpParams As ConfigParameters
   ''' <summary>
   ''' Stays Nothing unless an import is confirmed, so callers treat Nothing as "closed without
   ''' importing".
   ''' </summary>
-  Private mbImport As Boolean = True
-  Private mpParams As ConfigParameters
   Private mSelItems As ConfigParameters = Nothing
 
 #Region " Constant variables in winform"
@@ -118,7 +118,7 @@ Public Class frmImportExportAssociations
   Private Sub btnImportExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImportExport.Click
     ' Each entry is a one-pair dictionary of map name to workflow name, for example "a.mxd" ->
     ' "Edit". Only fully checked children are added.
-    Dim pExcludedItems As New ConfigParameters("Associations")
+    Dim pSelectedItems As New ConfigParameters("Associations")
     Dim node, child As TreeNode
     For Each node In Me.tvwAssociations.Nodes
       If Me.tvwAssociations.GetChecked(node) <> TriStateTreeView.CheckState.Unchecked Then
@@ -126,7 +126,7 @@ Public Class frmImportExportAssociations
           If Me.tvwAssociations.GetChecked(child) = TriStateTreeView.CheckState.Checked Then
             Dim newItem As New HybridDictionary
             newItem.Add(node.Text, child.Text)
-            pExcludedItems.Add(newItem)
+            pSelectedItems.Add(newItem)
           End If
         Next
       End If
@@ -135,15 +135,15 @@ Public Class frmImportExportAssociations
       If mbImport Then
         ' Nothing selected: show a message and keep the form open, leaving SelectedItems as
         ' Nothing.
-        If pExcludedItems.RawParameters.Count = 0 Then
+        If pSelectedItems.RawParameters.Count = 0 Then
           MsgBox(My.Resources.sImportAssociationsError, MsgBoxStyle.Information, My.Resources.sImportAssocationsCaption)
           Exit Sub
         End If
         ' Only the import path sets the result and closes. Export leaves the form open.
-        mSelItems = pExcludedItems
+        mSelItems = pSelectedItems
         Me.Close()
       Else
-        If pExcludedItems.RawParameters.Count = 0 Then
+        If pSelectedItems.RawParameters.Count = 0 Then
           MsgBox(My.Resources.sImportAssociationsSelError, MsgBoxStyle.Information, My.Resources.sExportAssocationsCaption)
           Exit Sub
         End If
@@ -165,7 +165,7 @@ Public Class frmImportExportAssociations
         Dim sErrMsg As String = ""
         Try
           ' If the XML comes back empty, no file is written and no message is shown.
-          sXmlStr = pExcludedItems.WriteToXML(True)
+          sXmlStr = pSelectedItems.WriteToXML(True)
           If sXmlStr.Length > 0 Then
             Try
               TextFileIO.PutFileAsString(sFileName, sXmlStr)
@@ -183,7 +183,7 @@ Public Class frmImportExportAssociations
         End If
       End If
     Finally
-      pExcludedItems = Nothing
+      pSelectedItems = Nothing
     End Try
   End Sub
 
