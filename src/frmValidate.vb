@@ -65,21 +65,21 @@ Public Class frmValidate
         mErrorCount = 0
         mWarningCount = 0
 
-        For Each iStepInfo As StepInfo In colStepInfoItems
+        For Each pStepInfo As StepInfo In colStepInfoItems
             Dim bAddStep As Boolean = True
             ' Outside the designer, steps with no errors are left out completely. Their warnings
             ' are then neither shown nor counted.
-            If bIsDesigner = False AndAlso iStepInfo.ValidationItems.ErrorCount = 0 Then bAddStep = False
+            If bIsDesigner = False AndAlso pStepInfo.ValidationItems.ErrorCount = 0 Then bAddStep = False
             If bAddStep Then
                 Dim nStep As TreeNode = Nothing
-                For Each iValidationItem As ValidationItem In iStepInfo.ValidationItems
-                    If iValidationItem.IsError Then
+                For Each pValidationItem As ValidationItem In pStepInfo.ValidationItems
+                    If pValidationItem.IsError Then
                         mErrorCount += 1
                         If nStep Is Nothing Then
-                            nStep = tvwStepItems.Nodes.Add(iStepInfo.Name)
-                            nStep.Tag = iStepInfo
+                            nStep = tvwStepItems.Nodes.Add(pStepInfo.Name)
+                            nStep.Tag = pStepInfo
                         End If
-                        nStep.Nodes.Add(iValidationItem.ToStringInternal)
+                        nStep.Nodes.Add(pValidationItem.ToStringInternal)
                         ' An item node's Tag is the ImageList1 index read by DrawNode: 0 for the
                         ' error icon, 1 for the warning icon. A step node's Tag holds its StepInfo
                         ' instead.
@@ -90,10 +90,10 @@ Public Class frmValidate
                         mWarningCount += 1
                         If bIsDesigner And tbtnWarnings.Checked Then
                             If nStep Is Nothing Then
-                                nStep = tvwStepItems.Nodes.Add(iStepInfo.Name)
-                                nStep.Tag = iStepInfo
+                                nStep = tvwStepItems.Nodes.Add(pStepInfo.Name)
+                                nStep.Tag = pStepInfo
                             End If
-                            nStep.Nodes.Add(iValidationItem.ToStringInternal)
+                            nStep.Nodes.Add(pValidationItem.ToStringInternal)
                             nStep.Nodes(nStep.Nodes.Count - 1).Tag = 1
                         End If
                     End If
@@ -127,10 +127,10 @@ Public Class frmValidate
 
     Public Sub SelectStep(ByVal ipStepInfo As StepInfo)
         If mbIgnoreEvent = True Then Exit Sub
-        For Each iStepNode As TreeNode In tvwStepItems.Nodes
+        For Each pStepNode As TreeNode In tvwStepItems.Nodes
             ' The step is matched by object identity with the StepInfo stored in the node's Tag.
-            If iStepNode.Tag Is ipStepInfo Then
-                Me.SelectStep(iStepNode.Index, 0)
+            If pStepNode.Tag Is ipStepInfo Then
+                Me.SelectStep(pStepNode.Index, 0)
                 Exit For
             End If
         Next
@@ -224,11 +224,11 @@ Public Class frmValidate
     End Sub
 
     Private Sub SelectNextStep()
-        Dim iStepNode As TreeNode = tvwStepItems.Nodes(mSelStep)
+        Dim pStepNode As TreeNode = tvwStepItems.Nodes(mSelStep)
         mSelItem += 1
         ' Past the last item of a step, navigation wraps to item 0 of the next step. Next is
         ' disabled on the final item, so mSelStep stays in range.
-        If mSelItem = iStepNode.Nodes.Count Then
+        If mSelItem = pStepNode.Nodes.Count Then
             mSelItem = 0
             mSelStep += 1
         End If
@@ -236,14 +236,14 @@ Public Class frmValidate
     End Sub
 
     Private Sub SelectPrevStep()
-        Dim iStepNode As TreeNode = tvwStepItems.Nodes(mSelStep)
+        Dim pStepNode As TreeNode = tvwStepItems.Nodes(mSelStep)
         mSelItem -= 1
         ' Before the first item of a step, navigation moves to the last item of the previous step.
         ' Prev is disabled at step 0, item 0.
         If mSelItem < 0 Then
             mSelStep -= 1
-            iStepNode = tvwStepItems.Nodes(mSelStep)
-            mSelItem = iStepNode.Nodes.Count - 1
+            pStepNode = tvwStepItems.Nodes(mSelStep)
+            mSelItem = pStepNode.Nodes.Count - 1
         End If
         SelectStep(mSelStep, mSelItem)
     End Sub
@@ -310,11 +310,11 @@ Public Class frmValidate
         Dim itemNode As TreeNode = stepNode.Nodes(mSelItem)
         Dim curStepInfo As StepInfo = CType(stepNode.Tag, StepInfo)
         Dim validateItem As ValidationItem = Nothing
-        For Each iValidateItem As ValidationItem In curStepInfo.ValidationItems
+        For Each pValidateItem As ValidationItem In curStepInfo.ValidationItems
             ' The tree node keeps only the item's text, so the validation item is found again by
             ' comparing text without regard to case.
-            If iValidateItem.ToStringInternal.ToLower.CompareTo(itemNode.Text.ToLower) = 0 Then
-                validateItem = iValidateItem
+            If pValidateItem.ToStringInternal.ToLower.CompareTo(itemNode.Text.ToLower) = 0 Then
+                validateItem = pValidateItem
                 Exit For
             End If
         Next
@@ -323,10 +323,10 @@ Public Class frmValidate
         Dim strNewItem As String = ""
         Select Case validateItem.ValidationType
             Case enumValidationItemType.badDataFrame
-                Dim iFixDF As frmFixDataframe = Nothing
+                Dim pFixDF As frmFixDataframe = Nothing
                 Try
-                    iFixDF = New frmFixDataframe
-                    strNewItem = iFixDF.GetNewDataFrame(validateItem.ValidationMsg, StepConfiguration.Instance.GetDataFrameNames)
+                    pFixDF = New frmFixDataframe
+                    strNewItem = pFixDF.GetNewDataFrame(validateItem.ValidationMsg, StepConfiguration.Instance.GetDataFrameNames)
                     ' An empty result means no new map frame was chosen, and the step is left
                     ' unchanged.
                     If strNewItem.Length > 0 Then
@@ -334,40 +334,40 @@ Public Class frmValidate
                     End If
                 Catch ex As Exception
                 Finally
-                    iFixDF = Nothing
+                    pFixDF = Nothing
                 End Try
             Case enumValidationItemType.badLayer
-                Dim iFixLayer As frmFixLayer = Nothing
+                Dim pFixLayer As frmFixLayer = Nothing
                 Try
                     Dim strOldItem As String = validateItem.GetErrorItem
-                    iFixLayer = New frmFixLayer
-                    strNewItem = iFixLayer.GetNewLayer(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame))
+                    pFixLayer = New frmFixLayer
+                    strNewItem = pFixLayer.GetNewLayer(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame))
                     If strNewItem.Length > 0 Then
-                        Dim iOldLayerInfo As LayerInfo = Nothing
-                        For Each iLayerInfo As LayerInfo In curStepInfo.LayerInfo
-                            If iLayerInfo.Name.ToLower.CompareTo(strOldItem.ToLower) = 0 Then
-                                iOldLayerInfo = iLayerInfo
+                        Dim pOldLayerInfo As LayerInfo = Nothing
+                        For Each pLayerInfo As LayerInfo In curStepInfo.LayerInfo
+                            If pLayerInfo.Name.ToLower.CompareTo(strOldItem.ToLower) = 0 Then
+                                pOldLayerInfo = pLayerInfo
                                 Exit For
                             End If
                         Next
-                        If iOldLayerInfo Is Nothing = False Then
-                            Dim iNewLayerInfo As LayerInfo = _
-                              New LayerInfo(strNewItem, "", iOldLayerInfo.Vertex, iOldLayerInfo.Edge, iOldLayerInfo.End, iOldLayerInfo.Visibility, iOldLayerInfo.Selectable, iOldLayerInfo.TOCHighlight)
+                        If pOldLayerInfo Is Nothing = False Then
+                            Dim pNewLayerInfo As LayerInfo = _
+                              New LayerInfo(strNewItem, "", pOldLayerInfo.Vertex, pOldLayerInfo.Edge, pOldLayerInfo.End, pOldLayerInfo.Visibility, pOldLayerInfo.Selectable, pOldLayerInfo.TOCHighlight)
                             ' The replacement keeps every setting of the old layer entry except
                             ' its name. It is added before the old entry is removed.
-                            curStepInfo.LayerInfo.Add(iNewLayerInfo)
-                            curStepInfo.LayerInfo.Remove(iOldLayerInfo)
+                            curStepInfo.LayerInfo.Add(pNewLayerInfo)
+                            curStepInfo.LayerInfo.Remove(pOldLayerInfo)
                         End If
                     End If
                 Catch ex As Exception
                 Finally
-                    iFixLayer = Nothing
+                    pFixLayer = Nothing
                 End Try
             Case enumValidationItemType.badTargetLayer
-                Dim iFixTL As frmFixTargetLayer = Nothing
+                Dim pFixTL As frmFixTargetLayer = Nothing
                 Try
-                    iFixTL = New frmFixTargetLayer
-                    Dim newTLI As TargetLayerItem = iFixTL.GetNewTargetLayer(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame))
+                    pFixTL = New frmFixTargetLayer
+                    Dim newTLI As TargetLayerItem = pFixTL.GetNewTargetLayer(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame))
                     If Not (newTLI Is Nothing) Then
                         ' The chosen target layer is tied to the step's current map frame.
                         newTLI.DataFrameName = curStepInfo.DataFrame
@@ -379,14 +379,14 @@ Public Class frmValidate
                     End If
                 Catch ex As Exception
                 Finally
-                    iFixTL = Nothing
+                    pFixTL = Nothing
                 End Try
             Case enumValidationItemType.badTemplate
-                Dim iFixTemplate As frmFixTemplate = Nothing
+                Dim pFixTemplate As frmFixTemplate = Nothing
                 Try
-                    iFixTemplate = New frmFixTemplate
+                    pFixTemplate = New frmFixTemplate
                     'pass in the designtemplateitem, this will be null for task workflows
-                    Dim newTemplate As StepTemplateInfo = iFixTemplate.GetNewTemplate(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame), StepConfiguration.Instance.GetCompositeTemplates(curStepInfo.DataFrame), curStepInfo.TemplateItem)
+                    Dim newTemplate As StepTemplateInfo = pFixTemplate.GetNewTemplate(validateItem.ValidationMsg, StepConfiguration.Instance.GetLayerItems(curStepInfo.DataFrame), StepConfiguration.Instance.GetCompositeTemplates(curStepInfo.DataFrame), curStepInfo.TemplateItem)
                     If Not (newTemplate Is Nothing) Then
                         curStepInfo.ForceProperties = True
                         curStepInfo.TemplateItem.LayerName = newTemplate.LayerName
@@ -395,7 +395,7 @@ Public Class frmValidate
                     End If
                 Catch ex As Exception
                 Finally
-                    iFixTemplate = Nothing
+                    pFixTemplate = Nothing
                 End Try
             Case enumValidationItemType.error
                 MessageBox.Show(My.Resources.sValidateFixError & vbCrLf & My.Resources.sValidateFixError4, My.Resources.sValidateFixErrorCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -431,15 +431,15 @@ Public Class frmValidate
         End If
 
         Dim nodeBounds As Rectangle = e.Node.Bounds
-        Dim Left As Integer = nodeBounds.Left
+        Dim iLeft As Integer = nodeBounds.Left
 
         ' Only leaf nodes, which are validation items, get an icon. Step nodes hold a StepInfo in
         ' their Tag, which is not an image index.
         If e.Node.Nodes.Count = 0 AndAlso ImageList1.Images.Count > 0 Then
             Try
                 Dim iImage As Integer = CInt(e.Node.Tag)
-                e.Graphics.DrawImageUnscaled(ImageList1.Images(iImage), Left, e.Node.Bounds.Top, 4, 16)
-                Left += 4
+                e.Graphics.DrawImageUnscaled(ImageList1.Images(iImage), iLeft, e.Node.Bounds.Top, 4, 16)
+                iLeft += 4
             Catch ex As Exception
 
             End Try
@@ -447,7 +447,7 @@ Public Class frmValidate
 
         ' The text starts right after the 4-pixel icon. For example, a node at Left 40 draws its
         ' icon over 40–43 and its text from 44.
-        Dim textBounds As New Rectangle(Left, e.Node.Bounds.Top, e.Node.Bounds.Width, e.Node.Bounds.Height)
+        Dim textBounds As New Rectangle(iLeft, e.Node.Bounds.Top, e.Node.Bounds.Width, e.Node.Bounds.Height)
 
         Dim nodeFont As Font = e.Node.NodeFont
         If nodeFont Is Nothing Then
