@@ -143,7 +143,7 @@ Partial Public Class TaskAssistant
     ''' second click before the timer fires replaces the first.
     ''' </summary>
     Private Sub ContextPaletteToolStripItem_Click(ByVal sender As Object, ByVal e As ArcGISToolStripMenuItemEventArgs)
-        UpdatePalette(e.ArcGISToolStripMenuItem)
+        UpdatePalette(CType(e.ArcGISToolStripMenuItem, ArcGISToolStripMenuItem))
         If mbRunningInArcmap Then
             mePaletteItemEventForTimer = e
             mWorkForTimer = enumWorkForTimer.enumWorkCmdMenuItemClicked
