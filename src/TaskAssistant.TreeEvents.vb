@@ -310,8 +310,9 @@ Partial Public Class TaskAssistant
                     oData = New DataObject(DataFormats.FileDrop, asFiles)
                     Log("Beginning tvwSteps.DoDragDrop")
                     Try
-                        ' DoDragDrop blocks until the drop completes or is cancelled, so the
-                        ' flags reset below apply only after the whole drag is over.
+                        ' DoDragDrop returns once the button is released, so the flags reset
+                        ' below apply only after the drag is over. The temporary file is kept:
+                        ' the drop target may read it after that.
                         tvwsteps.DoDragDrop(oData, DragDropEffects.All)
                     Catch ex As Exception
                         LogException("tvwSteps_MouseMove exception initiating tvwSteps.DoDragDrop:", ex)
@@ -319,7 +320,6 @@ Partial Public Class TaskAssistant
                     Log("DoDragDrop is complete")
                     mbDragging = False
                     If msTempFileName.Length > 0 Then
-                        File.Delete(msTempFileName)
                         msTempFileName = ""
                     End If
                 End If
