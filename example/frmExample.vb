@@ -97,7 +97,8 @@ Public Class frmExample
     ''' The control empties the palette on every reset and close, so each selection fills it
     ''' again. In execute-only mode ArcMap would run the selected step: the example says which it
     ''' would run and marks it executed, unless the control ignores it or greys it as already run, and
-    ''' under enforced order the next step becomes the one to evaluate.
+    ''' under enforced order the next step becomes the one to evaluate. A selection that the control
+    ''' makes for itself (IgnoreSelect: Shift+click for the details, a workflow opened) runs nothing.
     ''' </summary>
     Private Sub TaskAssistant1_AfterStepSelected(ByVal sender As Object, ByVal e As StepEventArgs) Handles TaskAssistant1.AfterStepSelected
         Me.TaskAssistant1.ResetPalette()
@@ -116,7 +117,7 @@ Public Class frmExample
         Me.TaskAssistant1.AddItemToPalette(pGPItem)
 
         Dim pStep As StepInfo = e.StepInfo
-        If Me.TaskAssistant1.Mode <> TaskAssistant.enumTAMode.modeExecuteOnly Then Return
+        If Me.TaskAssistant1.Mode <> TaskAssistant.enumTAMode.modeExecuteOnly Or Me.TaskAssistant1.IgnoreSelect Then Return
         Dim bDone As Boolean = pStep.Status = StepInfo.enumStepStatus.enumStepExecuted And (Me.TaskAssistant1.LockSteps Or Me.TaskAssistant1.EnforceStepOrder)
         If pStep.Evaluation = StepInfo.enumStepEvaluation.enumIgnore Or bDone Then
             Me.lblStatus.Text = "Can't run now: " & pStep.Name

@@ -209,7 +209,6 @@ Partial Public Class TaskAssistant
             If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
                 mbIgnoreSelect = True
                 tvwsteps.SelectedNode = oNode
-                mbIgnoreSelect = False
                 If Mode <> enumTAMode.modeViewOnly Then
                     If tvwsteps.SelectedNode IsNot Nothing Then
                         oSelStep = CType(tvwsteps.SelectedNode.Tag, StepInfo)
@@ -343,6 +342,9 @@ Partial Public Class TaskAssistant
     Private Sub tvwSteps_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles tvwsteps.MouseUp
         ' Clearing the origin here lets the next press record a fresh drag start point.
         mptInitial = Point.Empty
+        ' A Shift+click's selection stays ignored until the button is up, since the tree may
+        ' select the pressed node once more on release.
+        mbIgnoreSelect = False
         If e.Button = MouseButtons.Right Then
             Dim oStep As StepInfo = GetStepAt(e.X, e.Y)
             ' Read-only steps get no context menu.

@@ -143,6 +143,11 @@ Public Class HostJobsTests
             Assert.Equal(2, pTA.tbtnPalette.DropDownItems.Count)
             pTA.TreeView.SelectedNode = pTA.TreeView.Nodes(0)
             Assert.StartsWith("Can't run now", frm.lblStatus.Text)
+
+            ' OpenWorkflow raises the selection again with IgnoreSelect set: the host runs no step.
+            frm.lblStatus.Text = ""
+            pTA.OpenWorkflow(TestHost.DataFile("OrderedSteps.xml"))
+            Assert.Equal("", frm.lblStatus.Text)
         End Using
     End Sub
 
